@@ -1,0 +1,37 @@
+Imports Microsoft.Office
+Imports Microsoft.Win32
+Imports System.Windows.Forms
+Imports Microsoft.Office.Core
+Imports ExcelPlanAddin.Access
+Public Module ChangeExcelMenu
+
+    Public newCellMenu As Microsoft.Office.Core.CommandBarPopup
+    Public newCellMenu_TimeItem As Microsoft.Office.Core.CommandBarButton
+    Public DelSheetMenu As Microsoft.Office.Core.CommandBarControl
+    Private Sub MyAddDateItem(ByVal Cancel As CommandBarButton, ByRef Handled As Boolean)
+        Dim XDraw As ExcelPlanDraw = GetActiveExcelPlanDraw()
+        Dim box As New TimeItemSet(XDraw.SelectedTimeItem, 0)
+        box.ShowDialog()
+    End Sub
+    ''' <summary>
+    ''' Routes the command bar control with this Id to the KeyActionCatchDelSheet macro, so clicking
+    ''' it runs that macro. ResSht clears OnAction to undo this.
+    ''' </summary>
+    Public Sub DelSht()
+        DelSheetMenu = AddInAccessor.ThisAddIn.Application.CommandBars.FindControl(Id:=847)
+        DelSheetMenu.OnAction = KeyActionCatchDelSheet
+    End Sub
+    Public Sub ResSht()
+
+        DelSheetMenu = AddInAccessor.ThisAddIn.Application.CommandBars.FindControl(Id:=847)
+        DelSheetMenu.OnAction = ""
+    End Sub
+    Public Sub MyDelSht()
+        ' CodeName is compared because it stays the same when the user renames the sheet tab.
+        If CType(AddInAccessor.ThisAddIn.Application.ActiveSheet, Microsoft.Office.Interop.Excel.Worksheet).CodeName = dataWorkSheetName Then
+            MsgBox(DisableDeleteSPsDailog)
+            Exit Sub
+        End If
+        CType(AddInAccessor.ThisAddIn.Application.ActiveSheet, Microsoft.Office.Interop.Excel.Worksheet).Delete()
+    End Sub
+End Module

@@ -1,0 +1,4 @@
+Partial Public Class ExcelPlanRibbon
+    Inherits Microsoft.Office.Tools.Ribbon.OfficeRibbon
+
+End Class

@@ -1,0 +1,1019 @@
+Imports System.IO
+Imports ExcelPlanAddin.ExcelPlanModule
+
+Partial Public Class ProjectMpxjReadWrite
+    Public Enum EnumProjectType
+        MSProject
+        Primavera
+        PrimaveraNet
+        PrimaveraSqlite
+        Powerproject
+        Planer
+        Phoenix
+        Fastrack
+        GanttProject
+        TurboProject
+        SDEF
+    End Enum
+    ''' <summary>
+    ''' Used only for PrimaveraNet to choose the jTDS or the Oracle JDBC URL.
+    ''' </summary>
+    Public Enum EnumDataServerType
+        MSSQL
+        ORACLE
+    End Enum
+
+    Private planOwner As ExcelPlanDraw
+    Private _filename As String
+    Private mppReader As net.sf.mpxj.mpp.MPPReader
+    Private MXPreader As net.sf.mpxj.mpx.MPXReader
+    Private XMLreader As net.sf.mpxj.mspdi.MSPDIReader
+    Private MPDReader As net.sf.mpxj.mpd.MPDDatabaseReader
+    Private PlannerReader As net.sf.mpxj.planner.PlannerReader
+    Private PrimaveraReader As net.sf.mpxj.primavera.PrimaveraXERFileReader
+    Public PrimaveraNetReader As net.sf.mpxj.primavera.PrimaveraDatabaseReader
+    Private PrimaveraPMReader As net.sf.mpxj.primavera.PrimaveraPMFileReader
+    Private AstaReader As net.sf.mpxj.asta.AstaFileReader
+    Private AstaDatabaseReader As net.sf.mpxj.asta.AstaDatabaseReader
+    Private phoexReader As net.sf.mpxj.phoenix.PhoenixReader
+    Private fastrackReader As net.sf.mpxj.fasttrack.FastTrackReader
+    Private GanttprojectReader As net.sf.mpxj.ganttproject.GanttProjectReader
+    Private TurboProjectReader As net.sf.mpxj.turboproject.TurboProjectReader
+    Private MXPwriter As net.sf.mpxj.mpx.MPXWriter
+    Private MSPDIwriter As net.sf.mpxj.mspdi.MSPDIWriter
+    Private PrimaveraPMwriter As net.sf.mpxj.primavera.PrimaveraPMFileWriter
+    Private PlannerWriter As net.sf.mpxj.planner.PlannerWriter
+    Private SDEFwriter As net.sf.mpxj.sdef.SDEFWriter
+    Private PlannerWriterWrite As net.sf.mpxj.planner.PlannerWriter
+    Private plane As java.util.List
+    Private mpxjfile As net.sf.mpxj.ProjectFile
+
+    Private _projectType As EnumProjectType
+    Private mojibunway As enstojibunaka
+    Private _dataServerType As EnumDataServerType
+    Private _primaveraServer As String
+    Private _primaverDataBaseName As String
+    Private _primaveraUser As String
+    Private _primaveraPass As String
+    Public selectedProjectID As Integer
+    Private bFeiGongwak As Boolean = True
+    Private bTaskAsFinishPercent As Boolean = False
+    ''' <summary>
+    ''' This name is shared by createdalender, which creates the calendar, and settaskvalue, which
+    ''' looks it up.
+    ''' </summary>
+    Private defaultcalender As String = "Standard"
+    Private maxtask As Integer = 0
+
+    Public Sub New()
+
+    End Sub
+    ''' <summary>
+    ''' If reading the ini fails, only a message box is shown, and the instance keeps its default
+    ''' flags.
+    ''' </summary>
+    Public Sub New(ownerplan As ExcelPlanDraw, FileName As String)
+        planOwner = ownerplan
+        _filename = FileName
+        Try
+            Rw_inifile_get()
+        Catch ex As Exception
+            MsgBox(ex.Message)
+        End Try
+    End Sub
+    Private Sub Rw_inifile_get()
+        ' The ini file is read from the add-in folder. If it is missing, both flags keep their
+        ' field defaults.
+        Dim file As System.IO.FileInfo = New System.IO.FileInfo(ExcelPlanModule.ExcelAddinPath + "mpxj.ini") ' <---------------- The INI File Name.
+        Dim ini As New ReadWriteINIFile
+        If (file.Exists) Then
+            Using objReader As StreamReader = file.OpenText()
+                ini.Contents = objReader.ReadToEnd()
+                objReader.Close()
+            End Using
+            ' Any value other than exactly "false", including a missing key, keeps this True.
+            bFeiGongwak = IIf(ini.GetValue("mpxjreadwrite", "always_Resource_Allocation") = "false", False, True)
+            ' Only exactly "true" turns this on.
+            bTaskAsFinishPercent = IIf(ini.GetValue("mpxjreadwrite", "Task_As_Finish_Percent") = "true", True, False)
+        End If
+    End Sub
+    Public Sub ReadProject()
+        ' The extension is the text after the last dot. A name without a dot yields the whole
+        ' name.
+        Dim fianals() As String = _filename.Split(".")
+        Dim susexp As String
+        Try
+            ' The extension picks the reader only for MSProject, Primavera and Powerproject. An
+            ' extension that matches nothing leaves mojibunway at its previous value.
+            Select Case Me.ProjectType
+                Case EnumProjectType.MSProject
+                    susexp = CStr(fianals.GetValue(fianals.Length - 1)).ToLower
+                    If susexp = "mpp" Then
+                        mojibunway = enstojibunaka.mpp
+                    ElseIf susexp = "mpt" Then
+                        mojibunway = enstojibunaka.XML
+                    ElseIf susexp = "mpx" Then
+                        mojibunway = enstojibunaka.MPX
+                    ElseIf susexp = "xml" Then
+                        mojibunway = enstojibunaka.XML
+                    ElseIf susexp = "mpd" Then
+                        mojibunway = enstojibunaka.mpd
+                    End If
+                Case EnumProjectType.Primavera
+                    susexp = CStr(fianals.GetValue(fianals.Length - 1)).ToLower
+                    If susexp = "xer" Then
+                        mojibunway = enstojibunaka.PrimaveraXer
+                    ElseIf susexp = "mpt" Then
+                        mojibunway = enstojibunaka.PrimaveraPMdb
+                    End If
+                Case EnumProjectType.PrimaveraNet
+                    Select Case Me.DataServerType
+                        Case EnumDataServerType.MSSQL
+                            mojibunway = enstojibunaka.primaveraNet
+                        Case EnumDataServerType.ORACLE
+                            mojibunway = enstojibunaka.primaveraNetOracle
+                    End Select
+                Case EnumProjectType.PrimaveraSqlite
+                    mojibunway = enstojibunaka.ssrcADO
+                Case EnumProjectType.Powerproject
+                    susexp = CStr(fianals.GetValue(fianals.Length - 1)).ToLower
+                    If susexp = "ppw" Then
+                        mojibunway = enstojibunaka.Asta
+                    ElseIf susexp = "mdb" Then
+                        mojibunway = enstojibunaka.AstaDataBase
+                    End If
+                Case EnumProjectType.Planer
+                    mojibunway = enstojibunaka.PlannerXml
+                Case EnumProjectType.Phoenix
+                    mojibunway = enstojibunaka.phoenix
+                Case EnumProjectType.Fastrack
+                    mojibunway = enstojibunaka.fastrack
+                Case EnumProjectType.GanttProject
+                    mojibunway = enstojibunaka.GanttProjectXml
+                Case EnumProjectType.TurboProject
+                    mojibunway = enstojibunaka.TurboProject
+                Case EnumProjectType.SDEF
+                    mojibunway = enstojibunaka.SDEF
+            End Select
+            Select Case mojibunway
+                Case enstojibunaka.mpp
+                    readMPPfile()
+                Case enstojibunaka.XML
+                    readXMLfile()
+                Case enstojibunaka.MPX
+                    readMPXfile()
+                Case enstojibunaka.mpd
+                    readMPDfile()
+                Case enstojibunaka.PrimaveraXer
+                    ReadPrimaveraFile()
+                Case enstojibunaka.PrimaveraPMdb
+                    ReadprimaveraPMdb()
+                Case enstojibunaka.ssrcADO
+                    ReadprimaveraSSR()
+                Case enstojibunaka.primaveraNet
+                    ReadprimaveraNet()
+                Case enstojibunaka.primaveraNetOracle
+                    ReadprimaveraNet()
+                Case enstojibunaka.Asta
+                    ReadAstadb()
+                Case enstojibunaka.AstaDataBase
+                    ReadAstaDataBase()
+                Case enstojibunaka.PlannerXml
+                    ReadPlannerXML()
+                Case enstojibunaka.phoenix
+                    ReadphoexProject()
+                Case enstojibunaka.fastrack
+                    ReadFastrackProject()
+                Case enstojibunaka.GanttProjectXml
+                    ReadGanttprojectProject()
+                Case enstojibunaka.TurboProject
+                    ReadTurboProject()
+                Case enstojibunaka.SDEF
+            End Select
+            ' Any exception from a reader lands in the Catch below, so Writeintoplan is skipped.
+            Writeintoplan()
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly, "ReadProject")
+        End Try
+
+    End Sub
+    ''' <summary>
+    ''' The order matters. Rows must exist before createGanttbar scans them for predecessors, and
+    ''' finishpercentical needs both rows and links to build keys and relation text.
+    ''' </summary>
+    Private Sub Writeintoplan()
+        Try
+            setbaondarylink()
+            do_outlinelevl(plane)
+            ' Links are built only while always_Resource_Allocation is not exactly "false".
+            ' Without them, every TimeItemRelation string stays empty.
+            If bFeiGongwak Then
+                createGanttbar()
+            End If
+            addlinkitem()
+            finishpercentical()
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly, "Writeintoplan")
+        End Try
+    End Sub
+    ''' <summary>
+    ''' Each reader replaces mpxjfile and plane. getAllTasks is the flat list of all tasks, nested
+    ''' ones included.
+    ''' </summary>
+    Private Sub readMPPfile()
+        mppReader = New net.sf.mpxj.mpp.MPPReader
+        mpxjfile = mppReader.read(_filename)
+        plane = mpxjfile.getAllTasks()
+    End Sub
+    Private Sub readMPXfile()
+        MXPreader = New net.sf.mpxj.mpx.MPXReader
+        mpxjfile = MXPreader.read(_filename)
+        plane = mpxjfile.getAllTasks()
+    End Sub
+    Private Sub readXMLfile()
+
+        XMLreader = New net.sf.mpxj.mspdi.MSPDIReader()
+        mpxjfile = XMLreader.read(_filename)
+        plane = mpxjfile.getAllTasks
+    End Sub
+    Private Sub readMPDfile()
+        MPDReader = New net.sf.mpxj.mpd.MPDDatabaseReader
+        mpxjfile = MPDReader.read(_filename)
+        plane = mpxjfile.getAllTasks()
+    End Sub
+    Private Sub ReadPlannerFile()
+        PlannerReader = New net.sf.mpxj.planner.PlannerReader
+        mpxjfile = PlannerReader.read(_filename)
+        plane = mpxjfile.getAllTasks
+    End Sub
+    Private Sub ReadPrimaveraFile()
+        PrimaveraReader = New net.sf.mpxj.primavera.PrimaveraXERFileReader
+        mpxjfile = PrimaveraReader.read(_filename)
+        plane = mpxjfile.getAllTasks()
+    End Sub
+    Private Sub ReadprimaveraPMdb()
+        PrimaveraPMReader = New net.sf.mpxj.primavera.PrimaveraPMFileReader
+        mpxjfile = PrimaveraPMReader.read(_filename)
+        plane = mpxjfile.getAllTasks
+    End Sub
+    Private Sub ReadprimaveraSSR()
+        PrimaveraNetReader = New net.sf.mpxj.primavera.PrimaveraDatabaseReader
+
+        Dim cn As java.sql.Connection
+        Dim props As java.util.Properties = New java.util.Properties()
+        props.setProperty("driver", "com.microsoft.sqlserver.jdbc.SQLServerDriver")
+        props.setProperty("user", "sa")
+        props.setProperty("password", "YOUR_DB_PASSWORD")
+        ' Here _filename carries the server part of the JDBC URL, not a file path.
+        cn = java.sql.DriverManager.getConnection("jdbc:sqlserver://" + _filename, props)
+
+        PrimaveraNetReader.setProjectID(selectedProjectID)
+        PrimaveraNetReader.setConnection(cn)
+        mpxjfile = PrimaveraNetReader.readAll().get(selectedProjectID)
+        plane = mpxjfile.getAllTasks()
+    End Sub
+    Private Sub ReadprimaveraNet()
+        Dim cn As java.sql.Connection
+        PrimaveraNetReader = New net.sf.mpxj.primavera.PrimaveraDatabaseReader
+        Select Case Me.DataServerType
+            Case EnumDataServerType.MSSQL
+                ' jTDS URL built from server and database name, with credentials passed
+                ' separately.
+                cn = java.sql.DriverManager.getConnection("jdbc:jtds:sqlserver://" + PrimaveraServer + ";databaseName=" + PrimaverDataBaseName, PrimaveraUser, PrimaveraPass)
+            Case EnumDataServerType.ORACLE
+                ' The Oracle thin URL is the server value, a colon, then PrimaverDataBaseName.
+                cn = java.sql.DriverManager.getConnection("jdbc:oracle:thin:@" + PrimaveraServer + ":" + PrimaverDataBaseName, PrimaveraUser, PrimaveraPass)
+        End Select
+        PrimaveraNetReader.setConnection(cn)
+        PrimaveraNetReader.setProjectID(selectedProjectID)
+        If Not PrimaveraNetReader Is Nothing Then
+            mpxjfile = PrimaveraNetReader.readAll().get(selectedProjectID)
+            plane = mpxjfile.getAllTasks()
+        End If
+    End Sub
+    Private Sub ReadAstadb()
+        AstaReader = New net.sf.mpxj.asta.AstaFileReader()
+        mpxjfile = AstaReader.read(_filename)
+        plane = mpxjfile.getAllTasks
+    End Sub
+    Private Sub ReadAstaDataBase()
+        AstaDatabaseReader = New net.sf.mpxj.asta.AstaDatabaseReader
+        mpxjfile = AstaDatabaseReader.read(_filename)
+        plane = mpxjfile.getAllTasks
+    End Sub
+    Private Sub ReadPlannerXML()
+        PlannerReader = New net.sf.mpxj.planner.PlannerReader
+        mpxjfile = PlannerReader.read(_filename)
+        plane = mpxjfile.getAllTasks
+    End Sub
+    Private Sub ReadphoexProject()
+        phoexReader = New net.sf.mpxj.phoenix.PhoenixReader
+        mpxjfile = phoexReader.read(_filename)
+        plane = mpxjfile.getAllTasks
+    End Sub
+    Private Sub ReadFastrackProject()
+        fastrackReader = New net.sf.mpxj.fasttrack.FastTrackReader
+        mpxjfile = fastrackReader.read(_filename)
+        plane = mpxjfile.getAllTasks
+    End Sub
+    Private Sub ReadGanttprojectProject()
+        GanttprojectReader = New net.sf.mpxj.ganttproject.GanttProjectReader
+        mpxjfile = GanttprojectReader.read(_filename)
+        plane = mpxjfile.getAllTasks
+    End Sub
+    Private Sub ReadTurboProject()
+        TurboProjectReader = New net.sf.mpxj.turboproject.TurboProjectReader
+        mpxjfile = TurboProjectReader.read(_filename)
+        plane = mpxjfile.getAllTasks
+    End Sub
+    ''' <summary>
+    ''' Two passes over the flat task list. The first finds the deepest outline level. The second
+    ''' starts only from level-1 tasks and walks their children, so rows are added depth-first with
+    ''' each parent before its children. Tasks at level 0 or with no level are not added as roots.
+    ''' </summary>
+    Private Sub do_outlinelevl(aa As java.util.List)
+        Dim i As Integer = 0
+        Dim exproject As TimeItem
+
+        For i = 0 To aa.size - 1
+            If Not CType(aa.[get](i), net.sf.mpxj.Task).getOutlineLevel() Is Nothing Then
+                maxtask = Math.Max(maxtask, CType(aa.[get](i), net.sf.mpxj.Task).getOutlineLevel().intValue())
+            End If
+        Next
+
+
+        For i = 0 To aa.size - 1
+            If Not CType(aa.[get](i), net.sf.mpxj.Task).getOutlineLevel() Is Nothing Then
+                If CType(aa.[get](i), net.sf.mpxj.Task).getOutlineLevel().intValue() = 1 Then
+                    exproject = creatgantttimeitem(CType(aa.[get](i), net.sf.mpxj.Task))
+                    planOwner.ExcelGanttRows.Add(exproject)
+                    If CType(aa.[get](i), net.sf.mpxj.Task).getChildTasks().size > 0 Then
+                        ' Summary rows count levels up from the bottom. For example, if maxtask is
+                        ' 3, a level-1 summary gets 2, a level-2 summary gets 1, and every leaf
+                        ' gets 0.
+                        exproject.TimeItemJibie = maxtask - CType(aa.[get](i), net.sf.mpxj.Task).getOutlineLevel().intValue()
+                        exproject.TimeItemType = TimeItem.Timeitemtype.activity
+                        If planOwner.TimeItemLayouts.Count >= 3 Then
+                            exproject.TimeItemLayoutName = planOwner.TimeItemLayouts(2)._name
+                        End If
+                        ' Name and code are set again here because creatgantttimeitem returns
+                        ' before setting them when a task has no start date.
+                        exproject.TimeItemCode = IIf(Not CType(aa.[get](i), net.sf.mpxj.Task).getText(1) Is Nothing, CType(aa.[get](i), net.sf.mpxj.Task).getText(1), CType(aa.[get](i), net.sf.mpxj.Task).getWBS())
+                        exproject.TimeItemName = CType(aa.[get](i), net.sf.mpxj.Task).getName()
+                        do_task_level(CType(aa.[get](i), net.sf.mpxj.Task).getChildTasks())
+                    Else
+                        exproject.TimeItemJibie = 0
+                    End If
+                End If
+            End If
+        Next
+    End Sub
+    ''' <summary>
+    ''' Recursive step for child lists. It gives the same rules as the top-level pass: leaves get 0,
+    ''' summaries get maxtask minus their outline level.
+    ''' </summary>
+    Private Sub do_task_level(aa As java.util.List)
+        Dim i As Integer = 0
+        Dim exproject As TimeItem
+        For i = 0 To aa.size - 1
+            exproject = creatgantttimeitem(CType(aa.[get](i), net.sf.mpxj.Task))
+            planOwner.ExcelGanttRows.Add(exproject)
+
+            If CType(aa.[get](i), net.sf.mpxj.Task).getChildTasks().size = 0 Then
+                exproject.TimeItemJibie = 0
+            Else
+                exproject.TimeItemJibie = maxtask - CType(aa.[get](i), net.sf.mpxj.Task).getOutlineLevel().intValue()
+                exproject.TimeItemType = TimeItem.Timeitemtype.activity
+                If planOwner.TimeItemLayouts.Count >= 3 Then
+                    exproject.TimeItemLayoutName = planOwner.TimeItemLayouts(2)._name
+                End If
+                exproject.TimeItemCode = IIf(Not CType(aa.[get](i), net.sf.mpxj.Task).getText(1) Is Nothing, CType(aa.[get](i), net.sf.mpxj.Task).getText(1), CType(aa.[get](i), net.sf.mpxj.Task).getWBS())
+                exproject.TimeItemName = CType(aa.[get](i), net.sf.mpxj.Task).getName()
+
+                do_task_level(CType(aa.[get](i), net.sf.mpxj.Task).getChildTasks())
+            End If
+        Next
+    End Sub
+    Private Sub setbaondarylink()
+    End Sub
+    ''' <summary>
+    ''' Converts one MPXJ task into a TimeItem. Its TaskLinkData keeps the unique ID, leaf
+    ''' predecessors, link codes, lags in ticks and the baseline duration in hours for
+    ''' createGanttbar.
+    ''' </summary>
+    Private Function creatgantttimeitem(aa As net.sf.mpxj.Task) As TimeItem
+        Dim i As Integer
+        Dim newTimeItem As New TimeItem(Nothing)
+        Dim obj As New TaskLinkData
+        obj.Predecessors = New ArrayList()
+        obj.LinkTypes = New ArrayList()
+        obj.LagValues = New ArrayList()
+        obj.SpareValues = New ArrayList()
+        obj.ReservedValues = New ArrayList()
+        obj.BaselineDurations = New ArrayList()
+        ' A task without a start still gets a TaskLinkData, so later casts of UserReference work.
+        ' Its UniqueId stays 0, and it has no name or dates.
+        If aa.getStart Is Nothing Then
+            newTimeItem.UserReference = obj
+            Return newTimeItem
+        End If
+        Try
+            newTimeItem.TimeItemName = aa.getName()
+            newTimeItem.TimeItemCode = IIf(Not aa.getText(1) Is Nothing, aa.getText(1), aa.getWBS())
+        Catch ex As Exception
+
+        End Try
+
+        If Not aa.getStart Is Nothing Then
+            newTimeItem.TimeItemEStarTime = datetimce4ms(aa.getStart)
+        Else
+            newTimeItem.TimeItemEStarTime = Date.Now
+        End If
+        If Not aa.getFinish Is Nothing Then
+            newTimeItem.TimeItemEEndTime = datetimce4ms(aa.getFinish)
+        Else
+            newTimeItem.TimeItemEEndTime = Date.Now
+        End If
+        If Not aa.getPercentageComplete Is Nothing Then
+            ' MPXJ gives percent from 0 to 100, and the plan stores a fraction, so 75 becomes
+            ' 0.75.
+            newTimeItem.FinishPercentage = aa.getPercentageComplete().floatValue() / 100
+        End If
+        ' Clamps a finish before the start so the period below is never negative.
+        If newTimeItem.TimeItemEEndTime < newTimeItem.TimeItemEStarTime Then
+            newTimeItem.TimeItemEEndTime = newTimeItem.TimeItemEStarTime
+        End If
+        ' Set by the Task_As_Finish_Percent ini key. This runs before the period is computed, so
+        ' the period covers the widened whole days.
+        If bTaskAsFinishPercent Then
+            settimereslution(newTimeItem, TimeResolution.days)
+        End If
+        ' The period is in .NET ticks of 100 ns. For example, a one-day span is 864,000,000,000
+        ' ticks.
+        newTimeItem.TimeItemPeriod = (newTimeItem.TimeItemEEndTime.Subtract(newTimeItem.TimeItemEStarTime)).Ticks
+        If aa.getMilestone Then
+            newTimeItem.TimeItemType = TimeItem.Timeitemtype.milemarker
+            newTimeItem.TimeItemLayoutName = planOwner.TimeItemLayouts(3)._name
+        End If
+        ' MPXJ constraint types are shared instances, so Is compares them. A type that matches
+        ' none of these leaves TimeItemLimitType at its default.
+        If aa.getConstraintType Is net.sf.mpxj.ConstraintType.AS_SOON_AS_POSSIBLE Then
+            newTimeItem.TimeItemLimitType = TimeItem.TimeLimitEnum.Early
+        End If
+        If aa.getConstraintType Is net.sf.mpxj.ConstraintType.AS_LATE_AS_POSSIBLE Then
+            newTimeItem.TimeItemLimitType = TimeItem.TimeLimitEnum.Late
+        End If
+        If aa.getConstraintType Is net.sf.mpxj.ConstraintType.FINISH_NO_EARLIER_THAN Then
+            newTimeItem.TimeItemLimitType = TimeItem.TimeLimitEnum.NotEarlyFinished
+        End If
+        If aa.getConstraintType Is net.sf.mpxj.ConstraintType.FINISH_NO_LATER_THAN Then
+            newTimeItem.TimeItemLimitType = TimeItem.TimeLimitEnum.MustFinishedBefore
+        End If
+        If aa.getConstraintType Is net.sf.mpxj.ConstraintType.MUST_FINISH_ON Then
+            newTimeItem.TimeItemLimitType = TimeItem.TimeLimitEnum.MustFinishedAt
+        End If
+        If aa.getConstraintType Is net.sf.mpxj.ConstraintType.MUST_START_ON Then
+            newTimeItem.TimeItemLimitType = TimeItem.TimeLimitEnum.MustStartAt
+        End If
+        If aa.getConstraintType Is net.sf.mpxj.ConstraintType.START_NO_EARLIER_THAN Then
+            newTimeItem.TimeItemLimitType = TimeItem.TimeLimitEnum.NotEarlyStart
+        End If
+        If aa.getConstraintType Is net.sf.mpxj.ConstraintType.START_NO_LATER_THAN Then
+            newTimeItem.TimeItemLimitType = TimeItem.TimeLimitEnum.MustStartBefore
+        End If
+        ' A missing constraint date falls back to the current time.
+        If Not aa.getConstraintDate Is Nothing Then
+            newTimeItem.LimitedTime = datetimce4ms(aa.getConstraintDate)
+        Else
+            newTimeItem.LimitedTime = Date.Now
+        End If
+
+        Dim ass As java.util.List = aa.getPredecessors
+        obj.UniqueId = aa.getUniqueID.intValue
+        If Not ass Is Nothing Then
+            For i = 0 To ass.size - 1
+                ' Only predecessors with no child tasks are kept, so links to summary tasks are
+                ' dropped. Predecessors, LagValues and LinkTypes are read back by the same index j
+                ' in createGanttbar.
+                If CType(ass.[get](i), net.sf.mpxj.Relation).getTargetTask.getChildTasks().size() = 0 Then
+                    obj.Predecessors.Add(CType(ass.[get](i), net.sf.mpxj.Relation).getTargetTask().getUniqueID().intValue())
+                    ' The lag unit is matched by its text form. Units other than h, d and m give a
+                    ' lag of 0.
+                    Select Case CType(ass.[get](i), net.sf.mpxj.Relation).getLag.getUnits().toString()
+                        Case "h"
+                            ' 36,000,000,000 ticks make one hour, so a 2 h lag becomes
+                            ' 72,000,000,000 ticks.
+                            obj.LagValues.Add(CType(ass.[get](i), net.sf.mpxj.Relation).getLag.getDuration * 36000000000.0)
+                        Case "d"
+                            ' Days go through the project's minutes per day. With 480 minutes per
+                            ' day, a 1 d lag is 480 × 600,000,000 = 288,000,000,000 ticks.
+                            obj.LagValues.Add(CType(ass.[get](i), net.sf.mpxj.Relation).getLag.getDuration * mpxjfile.getProjectProperties().getMinutesPerDay().intValue * 600000000.0)
+                        Case "m"
+                            obj.LagValues.Add(CType(ass.[get](i), net.sf.mpxj.Relation).getLag.getDuration * 600000000.0)
+                        Case Else
+                            obj.LagValues.Add(0)
+                    End Select
+                    ' The codes 0 to 3 are cast straight to TimeItemLinkStyle in createGanttbar,
+                    ' so this order must match that enum: SS 0, SF 1, FS 2, FF 3.
+                    If CType(ass.[get](i), net.sf.mpxj.Relation).getType Is net.sf.mpxj.RelationType.START_START Then
+                        obj.LinkTypes.Add(0)
+                    End If
+                    If CType(ass.[get](i), net.sf.mpxj.Relation).getType Is net.sf.mpxj.RelationType.START_FINISH Then
+                        obj.LinkTypes.Add(1)
+                    End If
+                    If CType(ass.[get](i), net.sf.mpxj.Relation).getType Is net.sf.mpxj.RelationType.FINISH_START Then
+                        obj.LinkTypes.Add(2)
+                    End If
+                    If CType(ass.[get](i), net.sf.mpxj.Relation).getType Is net.sf.mpxj.RelationType.FINISH_FINISH Then
+                        obj.LinkTypes.Add(3)
+                    End If
+                End If
+            Next
+        End If
+        If Not aa.getBaselineDuration Is Nothing Then
+            ' Takes the last character of the duration's text as its unit.
+            Dim houzhui As String = Mid(aa.getBaselineDuration().toString(), aa.getBaselineDuration().toString().Length, 1)
+            If houzhui = "d" Then
+                ' Baseline durations are stored in hours. With 480 minutes per day, 3 d becomes 3
+                ' × 8 = 24 h, and 450 minutes per day gives 7.5 h per day.
+                obj.BaselineDurations.Add(CSng(aa.getBaselineDuration().getDuration() * (mpxjfile.getProjectProperties().getMinutesPerDay().intValue / 60)))
+            ElseIf houzhui = "h" Then
+                obj.BaselineDurations.Add(CSng(aa.getBaselineDuration().getDuration()))
+            ElseIf houzhui = "m" Then
+                obj.BaselineDurations.Add(CSng(aa.getBaselineDuration().getDuration() / 60))
+            Else
+                obj.BaselineDurations.Add(1)
+            End If
+        End If
+        newTimeItem.UserReference = obj
+        Return newTimeItem
+    End Function
+    ''' <summary>
+    ''' Turns the predecessor IDs stored on each row into TimeItemRelation links. Every row must
+    ''' carry a TaskLinkData, as rows from creatgantttimeitem do.
+    ''' </summary>
+    Private Sub createGanttbar()
+        Dim i, j, n As Integer
+        Dim objTimeItem As TimeItem
+        Dim objBaseTimeItem As TimeItem
+        Dim linkStyle As TimeItemLinkStyle
+        Dim constobj As TaskLinkData
+        For i = 0 To planOwner.ExcelGanttRows.Count - 1
+            constobj = CType(planOwner.ExcelGanttRows(i).UserReference, TaskLinkData)
+            If constobj.Predecessors.Count > 0 Then
+                objBaseTimeItem = planOwner.ExcelGanttRows(i)
+                constobj = CType(objBaseTimeItem.UserReference, TaskLinkData)
+                For j = 0 To constobj.Predecessors.Count - 1
+                    linkStyle = CType(CType(objBaseTimeItem.UserReference, TaskLinkData).LinkTypes(j), TimeItemLinkStyle)
+                    For n = 0 To planOwner.ExcelGanttRows.Count - 1
+                        ' The predecessor is found by unique ID. Only the first matching row is
+                        ' linked, and an ID with no row gives no link.
+                        If CType(objBaseTimeItem.UserReference, TaskLinkData).Predecessors(j) = CType(planOwner.ExcelGanttRows(n).UserReference, TaskLinkData).UniqueId Then
+                            objTimeItem = planOwner.ExcelGanttRows(n)
+                            ' objTimeItem is the predecessor row and objBaseTimeItem is the row
+                            ' that depends on it.
+                            Dim timeItemLink As New TimeItemRelation(planOwner.ExcelGanttRows.TimeItemLinks, objTimeItem, objBaseTimeItem)
+                            timeItemLink.TimeItemLinkStyle = linkStyle
+                            ' The lag stays in ticks in Tag.
+                            timeItemLink.Tag = CLng(CType(objBaseTimeItem.UserReference, TaskLinkData).LagValues(j))
+                            ' Negative lags are reset to 0 for SS, SF and FF. Only finish-to-start
+                            ' links keep a negative lag.
+                            If (timeItemLink.TimeItemLinkStyle = TimeItemLinkStyle.StartToStart Or timeItemLink.TimeItemLinkStyle = TimeItemLinkStyle.StartToStop Or timeItemLink.TimeItemLinkStyle = TimeItemLinkStyle.StopToStop) And timeItemLink.Tag < 0 Then
+                                timeItemLink.Tag = 0
+                            End If
+                            timeItemLink.TagType = 1
+                            planOwner.ExcelGanttRows.TimeItemLinks.AddLink(timeItemLink)
+                            Exit For
+                        End If
+                    Next
+                Next
+            End If
+        Next
+    End Sub
+    Private Sub addlinkitem()
+    End Sub
+    ''' <summary>
+    ''' The first loop must finish before the second, because relation text refers to the keys of
+    ''' rows further down.
+    ''' </summary>
+    Private Sub finishpercentical()
+        Dim i, j As Integer
+        Dim link As TimeItemRelation
+        Dim links As ArrayList
+        For i = 0 To planOwner.ExcelGanttRows.Count - 1
+            ' Row numbers start three below startganttrownum. For example, with startganttrownum
+            ' 5, the first item goes to row 8.
+            planOwner.ExcelGanttRows(i).TimeItemRowNum = i + planOwner.startganttrownum + 3
+            planOwner.ExcelGanttRows(i).TimeItemKey = "T" & i.ToString()
+        Next
+        For i = 0 To planOwner.ExcelGanttRows.Count - 1
+            links = planOwner.ExcelGanttRows.TimeItemLinks.GetLinksFromStart(planOwner.ExcelGanttRows(i))
+            For j = 0 To links.Count - 1
+                link = CType(links(j), TimeItemRelation)
+                ' Builds text such as "T4:FS0,T7:SS36000000000", with the lag in ticks. It appends
+                ' to whatever TimeItemRelation already holds.
+                planOwner.ExcelGanttRows(i).TimeItemRelation = planOwner.ExcelGanttRows(i).TimeItemRelation & link.Target.TimeItemKey & ":"
+                Select Case link.TimeItemLinkStyle
+                    Case TimeItemLinkStyle.StartToStart
+                        planOwner.ExcelGanttRows(i).TimeItemRelation = planOwner.ExcelGanttRows(i).TimeItemRelation & "SS"
+                    Case TimeItemLinkStyle.StartToStop
+                        planOwner.ExcelGanttRows(i).TimeItemRelation = planOwner.ExcelGanttRows(i).TimeItemRelation & "SF"
+                    Case TimeItemLinkStyle.StopToStart
+                        planOwner.ExcelGanttRows(i).TimeItemRelation = planOwner.ExcelGanttRows(i).TimeItemRelation & "FS"
+                    Case TimeItemLinkStyle.StopToStop
+                        planOwner.ExcelGanttRows(i).TimeItemRelation = planOwner.ExcelGanttRows(i).TimeItemRelation & "FF"
+                End Select
+                planOwner.ExcelGanttRows(i).TimeItemRelation = planOwner.ExcelGanttRows(i).TimeItemRelation & link.Tag.ToString()
+                If j < links.Count - 1 Then
+                    planOwner.ExcelGanttRows(i).TimeItemRelation = planOwner.ExcelGanttRows(i).TimeItemRelation & ","
+                End If
+            Next
+        Next
+    End Sub
+    ''' <summary>
+    ''' Only day resolution changes anything. Start moves to 00:00:00 and finish to 23:59:59, so a
+    ''' one-day task spans 86,399 seconds.
+    ''' </summary>
+    Private Sub settimereslution(totu As TimeItem, aaaa As TimeResolution)
+        Select Case aaaa
+            Case TimeResolution.days
+                totu.TimeItemEStarTime = New Date(totu.TimeItemEStarTime.Year, totu.TimeItemEStarTime.Month, totu.TimeItemEStarTime.Day, 0, 0, 0)
+                totu.TimeItemEEndTime = New Date(totu.TimeItemEEndTime.Year, totu.TimeItemEEndTime.Month, totu.TimeItemEEndTime.Day, 23, 59, 59)
+            Case Else
+        End Select
+    End Sub
+    Private Function datetimce4ms(aa As java.util.Date) As Date
+        Try
+            Dim javadate As New Date(1970, 1, 1)
+            ' getTimezoneOffset is in minutes, local minus UTC. For example, at UTC+8 it is −480,
+            ' which adds 8 h, so the Date holds local wall-clock time. Any failure returns the
+            ' current time.
+            datetimce4ms = javadate.AddMilliseconds(aa.getTime() - (aa.getTimezoneOffset()) * 60 * 1000)
+        Catch ex As Exception
+            datetimce4ms = Date.Now
+        End Try
+
+
+    End Function
+    Private Function datetimce4ms(aa As Date) As java.util.Date
+        ' java.util.Date counts years from 1900 and months from 0. Milliseconds are dropped.
+        datetimce4ms = New java.util.Date(aa.Year - 1900, aa.Month - 1, aa.Day, aa.Hour, aa.Minute, aa.Second)
+    End Function
+    ''' <summary>
+    ''' Each export builds a new ProjectFile from the Gantt rows and writes it to _filename.
+    ''' </summary>
+    Public Sub WriteMPXProject()
+        MXPwriter = New net.sf.mpxj.mpx.MPXWriter
+        mppReader = New net.sf.mpxj.mpp.MPPReader
+        mpxjfile = New net.sf.mpxj.ProjectFile
+        pepairproject()
+        MXPwriter.setUseLocaleDefaults(True)
+        MXPwriter.write(mpxjfile, _filename)
+    End Sub
+    Public Sub WriteXMLProject()
+        MSPDIwriter = New net.sf.mpxj.mspdi.MSPDIWriter
+        mppReader = New net.sf.mpxj.mpp.MPPReader
+        mpxjfile = New net.sf.mpxj.ProjectFile
+        ' The save version must be set before write.
+        MSPDIwriter.setSaveVersion(net.sf.mpxj.mspdi.SaveVersion.Project2003)
+        pepairproject()
+        MSPDIwriter.write(mpxjfile, _filename)
+    End Sub
+    Public Sub WritePrimaveraPM()
+        PrimaveraPMwriter = New net.sf.mpxj.primavera.PrimaveraPMFileWriter
+        mpxjfile = New net.sf.mpxj.ProjectFile
+        pepairproject()
+        PrimaveraPMwriter.write(mpxjfile, _filename)
+    End Sub
+    Public Sub WritePlanner()
+        PlannerWriter = New net.sf.mpxj.planner.PlannerWriter
+        mpxjfile = New net.sf.mpxj.ProjectFile
+        pepairproject()
+        PlannerWriter.write(mpxjfile, _filename)
+    End Sub
+    Public Sub WriteSDEFProject()
+        SDEFwriter = New net.sf.mpxj.sdef.SDEFWriter
+        mpxjfile = New net.sf.mpxj.ProjectFile
+        mppReader = New net.sf.mpxj.mpp.MPPReader
+        pepairproject()
+        Dim devnull As java.io.OutputStream = New java.io.FileOutputStream(_filename)
+        SDEFwriter.write(mpxjfile, devnull)
+    End Sub
+    ''' <summary>
+    ''' Rebuilds the MPXJ task tree from each row's TimeItemJibie. Slot k of mpxjtask holds the most
+    ''' recent task at level k. Rows at MaxClass become top-level tasks, and other rows become
+    ''' children of the latest task one level up. Rows must arrive parent before children, which is
+    ''' the order do_outlinelevl produces.
+    ''' </summary>
+    Private Sub pepairproject()
+        Dim i, e As Integer
+        Dim layeritemctrl As Integer = 1
+        mpxjfile.getProjectConfig().setAutoWBS(True)
+        mpxjfile.getProjectConfig().setAutoTaskID(True)
+
+        mpxjfile.getProjectProperties().setStartDate(datetimce4ms(planOwner.ExcelGanttRows.ProjectStartTime))
+        mpxjfile.getProjectProperties().setFinishDate(datetimce4ms(planOwner.ExcelGanttRows.ProjectEndTime))
+        mpxjfile.getProjectProperties().setDaysPerMonth(java.lang.Integer.valueOf(30))
+        ' This minutes-per-day value is written into the project properties of every export.
+        mpxjfile.getProjectProperties().setMinutesPerDay(java.lang.Integer.valueOf(10080))
+        mpxjfile.getProjectProperties().setWeekStartDay(PlanerDayOfWeek(planOwner.DateScaler.StartOfWeek))
+        mpxjfile.getProjectProperties().setName("")
+        chukoukanekeyhou(planOwner.DateScaler.BackGroundScale)
+        ' The calendar must exist before any task, because settaskvalue looks it up by the
+        ' defaultcalender name.
+        createdalender()
+        ' A VB array bound is the upper index, so this gives MaxClass + 1 slots, levels 0 to
+        ' MaxClass.
+        Dim mpxjtask(planOwner.ExcelGanttRows.MaxClass) As net.sf.mpxj.Task
+        For i = 0 To planOwner.ExcelGanttRows.Count - 1
+            If planOwner.ExcelGanttRows(i).TimeItemJibie = 0 Then
+                If i > 0 Then
+                    If planOwner.ExcelGanttRows(i - 1).TimeItemJibie > 0 Then
+                        ' When a leaf follows a higher-level row, the empty slots below that row
+                        ' are filled with its task, so the leaf is added under it. For example,
+                        ' after a level-3 row, slots 2 and 1 both point at that task.
+                        For e = planOwner.ExcelGanttRows(i - 1).TimeItemJibie - 1 To 1 Step -1
+                            mpxjtask(e) = mpxjtask(e + 1)
+                        Next
+                        mpxjtask(0) = mpxjtask(1).addTask
+                    Else
+                        ' A leaf after another leaf becomes its sibling. It goes under the same
+                        ' parent, or to the top level if the previous leaf had none.
+                        If mpxjtask(0).getParentTask Is Nothing Then
+                            mpxjtask(0) = mpxjfile.addTask()
+                        Else
+                            mpxjtask(0) = mpxjtask(0).getParentTask.addTask()
+                        End If
+                    End If
+                Else
+                    mpxjtask(0) = mpxjfile.addTask()
+                End If
+                ' Only leaf rows get dates, durations, constraints and a UserReference from
+                ' settaskvalue. Summary rows get only code, WBS and name.
+                settaskvalue(planOwner.ExcelGanttRows(i), mpxjtask(0))
+            Else
+                If planOwner.ExcelGanttRows(i).TimeItemJibie = planOwner.ExcelGanttRows.MaxClass Then
+                    mpxjtask(planOwner.ExcelGanttRows(i).TimeItemJibie) = mpxjfile.addTask()
+                Else
+                    mpxjtask(planOwner.ExcelGanttRows(i).TimeItemJibie) = mpxjtask(planOwner.ExcelGanttRows(i).TimeItemJibie + 1).addTask
+                End If
+                mpxjtask(planOwner.ExcelGanttRows(i).TimeItemJibie).setWBS(planOwner.ExcelGanttRows(i).TimeItemCode)
+                mpxjtask(planOwner.ExcelGanttRows(i).TimeItemJibie).setText(1, planOwner.ExcelGanttRows(i).TimeItemCode)
+                mpxjtask(planOwner.ExcelGanttRows(i).TimeItemJibie).setWBSLevel(planOwner.ExcelGanttRows(i).TimeItemCode)
+                mpxjtask(planOwner.ExcelGanttRows(i).TimeItemJibie).setName(planOwner.ExcelGanttRows(i).TimeItemName)
+            End If
+        Next
+        ' Links are added last because both ends are looked up by unique ID among tasks that must
+        ' already exist.
+        addwritelinkitem()
+    End Sub
+    ''' <summary>
+    ''' Maps the plan's background scale to default work units. Quarters, half-years and the mixed
+    ''' scales also map to YEARS, and other values leave the default.
+    ''' </summary>
+    Private Sub chukoukanekeyhou(anfang As TimeResolution)
+        Select Case anfang
+            Case TimeResolution.minutes, TimeResolution.mintue15, TimeResolution.mintue30, TimeResolution.mintue45
+                mpxjfile.getProjectProperties().setDefaultWorkUnits(net.sf.mpxj.TimeUnit.MINUTES)
+            Case TimeResolution.hours, TimeResolution.hours2, TimeResolution.hours4
+                mpxjfile.getProjectProperties().setDefaultWorkUnits(net.sf.mpxj.TimeUnit.HOURS)
+            Case TimeResolution.days
+                mpxjfile.getProjectProperties().setDefaultWorkUnits(net.sf.mpxj.TimeUnit.DAYS)
+            Case TimeResolution.weeks
+                mpxjfile.getProjectProperties().setDefaultWorkUnits(net.sf.mpxj.TimeUnit.WEEKS)
+            Case TimeResolution.months
+                mpxjfile.getProjectProperties().setDefaultWorkUnits(net.sf.mpxj.TimeUnit.MONTHS)
+            Case TimeResolution.years
+                mpxjfile.getProjectProperties().setDefaultWorkUnits(net.sf.mpxj.TimeUnit.YEARS)
+            Case TimeResolution.quarters, TimeResolution.halfyears, TimeResolution.monthsByWeek, TimeResolution.monthsByDay, TimeResolution.daysbyHours
+                mpxjfile.getProjectProperties().setDefaultWorkUnits(net.sf.mpxj.TimeUnit.YEARS)
+            Case Else
+        End Select
+    End Sub
+    Private Sub collectvalueset(objGanttTreeControl As GanttRows, subx As Integer)
+
+    End Sub
+    Private Sub settaskvalue(targeitem As TimeItem, ByRef targetask As net.sf.mpxj.Task)
+        targetask.setWBS(targeitem.TimeItemCode)
+        targetask.setName(targeitem.TimeItemName)
+        ' Ticks to hours: 10^7 ticks per second × 3600. For example, 864,000,000,000 ticks gives
+        ' 24 h.
+        Dim begge As Single = targeitem.TimeItemPeriod / (10 ^ 7 * 60 * 60)
+        Dim durr As net.sf.mpxj.Duration = net.sf.mpxj.Duration.getInstance(begge, net.sf.mpxj.TimeUnit.HOURS)
+        targetask.setDuration(durr)
+        targetask.setCalendar(mpxjfile.getCalendarByName(defaultcalender))
+        ' Actual, variance and baseline durations are all set to the planned length, and total
+        ' slack to zero.
+        targetask.setActualDuration(net.sf.mpxj.Duration.getInstance(begge, net.sf.mpxj.TimeUnit.HOURS))
+        targetask.setDurationVariance(net.sf.mpxj.Duration.getInstance(begge, net.sf.mpxj.TimeUnit.HOURS))
+        targetask.setBaselineDuration(net.sf.mpxj.Duration.getInstance(begge, net.sf.mpxj.TimeUnit.HOURS))
+        targetask.setTotalSlack(net.sf.mpxj.Duration.getInstance(0, net.sf.mpxj.TimeUnit.HOURS))
+        targetask.setStart(datetimce4ms(targeitem.TimeItemEStarTime))
+        targetask.setFinish(datetimce4ms(targeitem.TimeItemEEndTime))
+        targetask.setEarlyStart(datetimce4ms(targeitem.TimeItemEStarTime))
+        targetask.setEarlyFinish(datetimce4ms(targeitem.TimeItemEEndTime))
+        targetask.setLateStart(datetimce4ms(targeitem.TimeItemLStarTime))
+        targetask.setLateFinish(datetimce4ms(targeitem.TimeItemLEndTime))
+        targetask.setPercentageComplete(java.lang.Double.valueOf(targeitem.FinishPercentage * 100))
+        Select Case targeitem.TimeItemType
+            Case TimeItem.Timeitemtype.milemarker, TimeItem.Timeitemtype.jumpmilemarker
+                targetask.setMilestone(True)
+            Case Else
+
+        End Select
+        ' From here on UserReference holds the MPXJ unique ID as an Integer, not a TaskLinkData.
+        ' addwritelinkitem matches tasks by this value.
+        targeitem.UserReference = targetask.getUniqueID.intValue
+        If targeitem.TimeItemLimitType = TimeItem.TimeLimitEnum.Early Then
+            targetask.setConstraintType(net.sf.mpxj.ConstraintType.AS_SOON_AS_POSSIBLE)
+        End If
+        If targeitem.TimeItemLimitType = TimeItem.TimeLimitEnum.Late Then
+            targetask.setConstraintType(net.sf.mpxj.ConstraintType.AS_LATE_AS_POSSIBLE)
+        End If
+        If targeitem.TimeItemLimitType = TimeItem.TimeLimitEnum.NotEarlyFinished Then
+            targetask.setConstraintType(net.sf.mpxj.ConstraintType.FINISH_NO_EARLIER_THAN)
+        End If
+        If targeitem.TimeItemLimitType = TimeItem.TimeLimitEnum.MustFinishedBefore Then
+            targetask.setConstraintType(net.sf.mpxj.ConstraintType.FINISH_NO_LATER_THAN)
+        End If
+        If targeitem.TimeItemLimitType = TimeItem.TimeLimitEnum.MustFinishedAt Then
+            targetask.setConstraintType(net.sf.mpxj.ConstraintType.MUST_FINISH_ON)
+        End If
+        If targeitem.TimeItemLimitType = TimeItem.TimeLimitEnum.MustStartAt Then
+            targetask.setConstraintType(net.sf.mpxj.ConstraintType.MUST_START_ON)
+        End If
+        If targeitem.TimeItemLimitType = TimeItem.TimeLimitEnum.NotEarlyStart Then
+            targetask.setConstraintType(net.sf.mpxj.ConstraintType.START_NO_EARLIER_THAN)
+        End If
+        If targeitem.TimeItemLimitType = TimeItem.TimeLimitEnum.MustStartBefore Then
+            targetask.setConstraintType(net.sf.mpxj.ConstraintType.START_NO_LATER_THAN)
+        End If
+        ' None clears any constraint type on the task.
+        If targeitem.TimeItemLimitType = TimeItem.TimeLimitEnum.None Then
+            targetask.setConstraintType(Nothing)
+        End If
+    End Sub
+    ''' <summary>
+    ''' For each link, this finds the MPXJ task whose unique ID equals the dependent row's
+    ''' UserReference, then adds the predecessor found by the other row's ID. The cost is links ×
+    ''' tasks.
+    ''' </summary>
+    Private Sub addwritelinkitem()
+        Dim i, j As Integer
+
+        Dim mpxjrezou As net.sf.mpxj.Relation
+        Dim pararei As net.sf.mpxj.RelationType
+        Dim receivetask As net.sf.mpxj.Task
+        Dim Duration As net.sf.mpxj.Duration
+
+        For i = 0 To planOwner.ExcelGanttRows.TimeItemLinks.Count - 1
+            For j = 0 To mpxjfile.getAllTasks().size - 1
+                If CInt(planOwner.ExcelGanttRows.TimeItemLinks(i).Target.UserReference.ToString()) = CInt(mpxjfile.getAllTasks().get(j).getUniqueID().ToString()) Then
+                    receivetask = mpxjfile.getTaskByUniqueID(java.lang.Integer.valueOf(planOwner.ExcelGanttRows.TimeItemLinks(i).Start.UserReference))
+                    Select Case planOwner.ExcelGanttRows.TimeItemLinks(i).TimeItemLinkStyle
+                        Case TimeItemLinkStyle.StartToStart
+                            pararei = net.sf.mpxj.RelationType.START_START
+                        Case TimeItemLinkStyle.StartToStop
+                            pararei = net.sf.mpxj.RelationType.START_FINISH
+                        Case TimeItemLinkStyle.StopToStart
+                            pararei = net.sf.mpxj.RelationType.FINISH_START
+                        Case TimeItemLinkStyle.StopToStop
+                            pararei = net.sf.mpxj.RelationType.FINISH_FINISH
+                        Case Else
+                            ' Any other style is written as finish-to-start.
+                            pararei = net.sf.mpxj.RelationType.FINISH_START
+                    End Select
+                    ' Tag ticks back to minutes: 36,000,000,000 ticks / 600,000,000 = 60 minutes.
+                    Duration = net.sf.mpxj.Duration.getInstance(planOwner.ExcelGanttRows.TimeItemLinks(i).Tag / (6 * 10 ^ 8), net.sf.mpxj.TimeUnit.MINUTES)
+                    mpxjrezou = CType(mpxjfile.getAllTasks().get(j), net.sf.mpxj.Task).addPredecessor(receivetask, pararei, Duration)
+                    Exit For
+                End If
+            Next
+        Next
+    End Sub
+    ''' <summary>
+    ''' Builds the calendar named by defaultcalender with all seven days working.
+    ''' </summary>
+    Private Sub createdalender()
+        Dim calendar As net.sf.mpxj.ProjectCalendar = New net.sf.mpxj.ProjectCalendar(mpxjfile)
+        mpxjfile.getCalendars().add(calendar)
+        CType(calendar, net.sf.mpxj.ProjectCalendarWeek).setName(defaultcalender)
+        CType(calendar, net.sf.mpxj.ProjectCalendarWeek).setWorkingDay(net.sf.mpxj.Day.MONDAY, True)
+        CType(calendar, net.sf.mpxj.ProjectCalendarWeek).setWorkingDay(net.sf.mpxj.Day.TUESDAY, True)
+        CType(calendar, net.sf.mpxj.ProjectCalendarWeek).setWorkingDay(net.sf.mpxj.Day.WEDNESDAY, True)
+        CType(calendar, net.sf.mpxj.ProjectCalendarWeek).setWorkingDay(net.sf.mpxj.Day.THURSDAY, True)
+        CType(calendar, net.sf.mpxj.ProjectCalendarWeek).setWorkingDay(net.sf.mpxj.Day.FRIDAY, True)
+        CType(calendar, net.sf.mpxj.ProjectCalendarWeek).setWorkingDay(net.sf.mpxj.Day.SATURDAY, True)
+        CType(calendar, net.sf.mpxj.ProjectCalendarWeek).setWorkingDay(net.sf.mpxj.Day.SUNDAY, True)
+        CType(calendar, net.sf.mpxj.ProjectCalendarWeek).setDateRange(New net.sf.mpxj.DateRange(New java.util.Date(0L), New java.util.Date(9999, 1, 1)))
+        For Each Day As net.sf.mpxj.Day In net.sf.mpxj.Day.values
+            Dim hours As net.sf.mpxj.ProjectCalendarHours = calendar.addCalendarHours(Day)
+            Dim dat1 As New java.util.Date(0L)
+            ' Subtracting the local hour moves the time to local midnight. For example, at UTC+8
+            ' getHours is 8 and the time becomes −8 h.
+            dat1.setTime((0 - dat1.getHours()) * 60 * 60 * 1000)
+            Dim dat2 As New java.util.Date(24L * 60 * 60 * 1000)
+            dat2.setTime((0 - dat2.getHours()) * 60 * 60 * 1000)
+            hours.addRange(New net.sf.mpxj.DateRange(dat1, dat2))
+        Next
+    End Sub
+    ''' <summary>
+    ''' Returns the first calendar with this name, or Nothing if none matches.
+    ''' </summary>
+    Private Function getprojectcalendar(title As String) As net.sf.mpxj.ProjectCalendar
+        For i As Integer = 0 To mpxjfile.getCalendars().size - 1
+            Dim calendar As net.sf.mpxj.ProjectCalendar = CType(mpxjfile.getCalendars().[get](i), net.sf.mpxj.ProjectCalendar)
+            If CType(calendar, net.sf.mpxj.ProjectCalendarWeek).getName() = title Then
+                Return calendar
+            End If
+        Next
+        Return Nothing
+    End Function
+    ''' <summary>
+    ''' Maps System.DayOfWeek to the MPXJ Day. Any other value gives Sunday.
+    ''' </summary>
+    Private Function PlanerDayOfWeek(aa As System.DayOfWeek) As net.sf.mpxj.Day
+        Select Case aa
+            Case DayOfWeek.Sunday
+                Return net.sf.mpxj.Day.SUNDAY
+            Case DayOfWeek.Monday
+                Return net.sf.mpxj.Day.MONDAY
+            Case DayOfWeek.Tuesday
+                Return net.sf.mpxj.Day.TUESDAY
+            Case DayOfWeek.Thursday
+                Return net.sf.mpxj.Day.THURSDAY
+            Case DayOfWeek.Wednesday
+                Return net.sf.mpxj.Day.WEDNESDAY
+            Case DayOfWeek.Friday
+                Return net.sf.mpxj.Day.FRIDAY
+            Case DayOfWeek.Saturday
+                Return net.sf.mpxj.Day.SATURDAY
+            Case Else
+                Return net.sf.mpxj.Day.SUNDAY
+        End Select
+    End Function
+
+    Public Property ProjectType() As EnumProjectType
+        Get
+            Return _projectType
+        End Get
+        Set(ByVal value As EnumProjectType)
+            _projectType = value
+        End Set
+    End Property
+    Public Property DataServerType() As EnumDataServerType
+        Get
+            Return _dataServerType
+        End Get
+        Set(ByVal value As EnumDataServerType)
+            _dataServerType = value
+        End Set
+    End Property
+    Public Property PrimaveraServer() As String
+        Get
+            Return _primaveraServer
+        End Get
+        Set(ByVal value As String)
+            _primaveraServer = value
+        End Set
+    End Property
+    Public Property PrimaveraUser() As String
+        Get
+            Return _primaveraUser
+        End Get
+        Set(ByVal value As String)
+            _primaveraUser = value
+        End Set
+    End Property
+    Public Property PrimaveraPass() As String
+        Get
+            Return _primaveraPass
+        End Get
+        Set(ByVal value As String)
+            _primaveraPass = value
+        End Set
+    End Property
+    Public Property PrimaverDataBaseName() As String
+        Get
+            Return _primaverDataBaseName
+        End Get
+        Set(ByVal value As String)
+            _primaverDataBaseName = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Carried in TimeItem.UserReference between reading and createGanttbar. As a structure it is
+    ''' copied when stored, but the ArrayLists inside are shared references. Lag values are ticks,
+    ''' and baseline durations are hours.
+    ''' </summary>
+    Friend Structure TaskLinkData
+        Public UniqueId As Integer
+        Public Predecessors As ArrayList
+        Public LinkTypes As ArrayList
+        Public LagValues As ArrayList
+        Public SpareValues As ArrayList
+        Public ReservedValues As ArrayList
+        Public BaselineDurations As ArrayList
+    End Structure
+End Class
