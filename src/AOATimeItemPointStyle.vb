@@ -22,7 +22,7 @@ Public Class AOATimeItemPointStyle
     ''' </summary>
     Private m_Region As Point
 
-    Private m_Shape As AOAPointShape
+    Private m_Shape As ShapeComboBox.AOAPointShape
 
     ''' <summary>
     ''' 背景颜色
@@ -124,11 +124,11 @@ Public Class AOATimeItemPointStyle
     ''' <summary>
     ''' 形状
     ''' </summary>
-    Public Property Shape() As AOAPointShape
+    Public Property Shape() As ShapeComboBox.AOAPointShape
         Get
             Return m_Shape
         End Get
-        Set(ByVal value As AOAPointShape)
+        Set(ByVal value As ShapeComboBox.AOAPointShape)
             m_Shape = value
             IsChanged = True
         End Set

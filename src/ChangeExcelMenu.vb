@@ -8,6 +8,24 @@ Public Module ChangeExcelMenu
     Public newCellMenu As Microsoft.Office.Core.CommandBarPopup
     Public newCellMenu_TimeItem As Microsoft.Office.Core.CommandBarButton
     Public DelSheetMenu As Microsoft.Office.Core.CommandBarControl
+    ' Macro that the built-in delete-sheet control is routed to while the plan sheet is active.
+    Public Const KeyActionCatchDelSheet As String = "MyDelSht"
+    ' Code name of the plan's data sheet (the sheet ThisAddIn watches as "Sheet2").
+    Public Const dataWorkSheetName As String = "Sheet2"
+    Public Const DisableDeleteSPsDailog As String = "The plan sheet cannot be deleted."
+
+    ''' <summary>
+    ''' Adds the add-in's popup to Excel's cell context menu, with one button that opens the
+    ''' selected task's settings (MyAddDateItem). Temporary, so Excel drops it when it closes.
+    ''' </summary>
+    Public Sub CreatCellMenu()
+        Dim cellBar As Microsoft.Office.Core.CommandBar = AddInAccessor.ThisAddIn.Application.CommandBars("Cell")
+        newCellMenu = CType(cellBar.Controls.Add(Type:=MsoControlType.msoControlPopup, Temporary:=True), CommandBarPopup)
+        newCellMenu.Caption = "ExcelPlan"
+        newCellMenu_TimeItem = CType(newCellMenu.Controls.Add(Type:=MsoControlType.msoControlButton, Temporary:=True), CommandBarButton)
+        newCellMenu_TimeItem.Caption = "Task settings..."
+        AddHandler newCellMenu_TimeItem.Click, AddressOf MyAddDateItem
+    End Sub
     Private Sub MyAddDateItem(ByVal Cancel As CommandBarButton, ByRef Handled As Boolean)
         Dim XDraw As ExcelPlanDraw = GetActiveExcelPlanDraw()
         Dim box As New TimeItemSet(XDraw.SelectedTimeItem, 0)

@@ -501,11 +501,11 @@ Public Class DateScaler
     Public ReadOnly Property TimeSpanPerUnit() As Long
         Get
             Select Case m_lDateResolution
-                Case TimeResolution.millenniums
+                Case TimeResolution.years1000
                     Return 315360000000000000L
-                Case TimeResolution.centuries
+                Case TimeResolution.years100
                     Return 31536000000000000L
-                Case TimeResolution.decades
+                Case TimeResolution.years10
                     Return 3153600000000000L
                 Case TimeResolution.years
                     Return 315360000000000L
@@ -517,21 +517,21 @@ Public Class DateScaler
                     Return 6048000000000L
                 Case TimeResolution.days
                     Return 864000000000L
-                Case TimeResolution.sixHours
+                Case TimeResolution.hours6
                     Return 216000000000L
-                Case TimeResolution.threeHours
+                Case TimeResolution.hours3
                     Return 108000000000L
                 Case TimeResolution.hours
                     Return 36000000000L
-                Case TimeResolution.tenMinutes
+                Case TimeResolution.minutes10
                     Return 6000000000L
                 Case TimeResolution.minutes
                     Return 600000000L
-                Case TimeResolution.tenSeconds
+                Case TimeResolution.seconds10
                     Return 100000000L
                 Case TimeResolution.seconds
                     Return 10000000L
-                Case TimeResolution.tenthSeconds
+                Case TimeResolution.secondsBy10
                     Return 1000000L
                 Case Else
                     Return 0

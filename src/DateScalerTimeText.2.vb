@@ -50,34 +50,34 @@ Partial Class DateScalerTimeText
 
         '格式化单位长度等方面的内容
         If _planDraw.TimeUnit = TimeResolution.years Then
-            TimeUnitCB.SelectedItem = ("年")
+            TimeUnitCB.SelectedItem = My.Resources.DateMetric_years
         End If
         If _planDraw.TimeUnit = TimeResolution.quarters Then
-            TimeUnitCB.SelectedItem = ("季度")
+            TimeUnitCB.SelectedItem = My.Resources.DateMetric_quarters
         End If
         If _planDraw.TimeUnit = TimeResolution.months Then
-            TimeUnitCB.SelectedItem = ("月")
+            TimeUnitCB.SelectedItem = My.Resources.DateMetric_months
         End If
         If _planDraw.TimeUnit = TimeResolution.weeks Then
-            TimeUnitCB.SelectedItem = ("周")
+            TimeUnitCB.SelectedItem = My.Resources.DateMetric_weeks
         End If
         If _planDraw.TimeUnit = TimeResolution.days Then
-            TimeUnitCB.SelectedItem = ("天")
+            TimeUnitCB.SelectedItem = My.Resources.DateMetric_days
         End If
         If _planDraw.TimeUnit = TimeResolution.hours6 Then
-            TimeUnitCB.SelectedItem = ("6小时")
+            TimeUnitCB.SelectedItem = My.Resources.DateMetric_6hours
         End If
         If _planDraw.TimeUnit = TimeResolution.hours3 Then
-            TimeUnitCB.SelectedItem = ("3小时")
+            TimeUnitCB.SelectedItem = My.Resources.DateMetric_3hours
         End If
         If _planDraw.TimeUnit = TimeResolution.hours Then
-            TimeUnitCB.SelectedItem = ("小时")
+            TimeUnitCB.SelectedItem = My.Resources.DateMetric_hours
         End If
         If _planDraw.TimeUnit = TimeResolution.minutes10 Then
-            TimeUnitCB.SelectedItem = ("10分钟")
+            TimeUnitCB.SelectedItem = My.Resources.DateMetric_10minutes
         End If
         If _planDraw.TimeUnit = TimeResolution.minutes Then
-            TimeUnitCB.SelectedItem = ("分钟")
+            TimeUnitCB.SelectedItem = My.Resources.DateMetric_minutes
         End If
 
         WeekStartday.SelectedIndex = _scaler.StartOfWeek

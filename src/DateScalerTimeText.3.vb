@@ -38,15 +38,15 @@ Partial Public Class DateScalerTimeText
         Dim ConfirmedShowHours() As Integer
         ' set header color
         If _planDraw IsNot Nothing Then
-            ' Index i of IsHide and Scalerdaycolor is taken from CheckBoxColor i and DayColorCP i.
+            ' Index i of the day flag (_planDraw(i)) and Scalerdaycolor is taken from CheckBoxColor i and DayColorCP i.
             ' Renumbering the controls shifts which slot each setting goes to.
-            _planDraw.IsHide(0) = CheckBoxColor0.Checked
-            _planDraw.IsHide(1) = CheckBoxColor1.Checked
-            _planDraw.IsHide(2) = CheckBoxColor2.Checked
-            _planDraw.IsHide(3) = CheckBoxColor3.Checked
-            _planDraw.IsHide(4) = CheckBoxColor4.Checked
-            _planDraw.IsHide(5) = CheckBoxColor5.Checked
-            _planDraw.IsHide(6) = CheckBoxColor6.Checked
+            _planDraw(0) = CheckBoxColor0.Checked
+            _planDraw(1) = CheckBoxColor1.Checked
+            _planDraw(2) = CheckBoxColor2.Checked
+            _planDraw(3) = CheckBoxColor3.Checked
+            _planDraw(4) = CheckBoxColor4.Checked
+            _planDraw(5) = CheckBoxColor5.Checked
+            _planDraw(6) = CheckBoxColor6.Checked
             _planDraw.Scalerdaycolor(0) = DayColorCP0.SelectedColor
             _planDraw.Scalerdaycolor(1) = DayColorCP1.SelectedColor
             _planDraw.Scalerdaycolor(2) = DayColorCP2.SelectedColor
@@ -597,7 +597,7 @@ Partial Public Class DateScalerTimeText
     ''' _planDraw must be fetched before LoadSettingsToControls runs, because the controls are
     ''' loaded after it and the draw button later works on this same object.
     ''' </summary>
-    Private Sub OnFormLoad(ByVal Sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnFormLoad(ByVal Sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         _planDraw = GetActiveExcelPlanDraw()
         LoadSettingsToControls()
     End Sub

@@ -537,7 +537,7 @@ Partial Class DateScalerTimeText
         '
         Me.TimeUnitCB.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.TimeUnitCB.FormattingEnabled = True
-        Me.TimeUnitCB.Items.AddRange(New Object() {"Jaar", "Kwartaal", "Maand", "Week", "Dag", "Uur", "Minuut", "Seconde", "Millisecond", "Microsecond"})
+        Me.TimeUnitCB.Items.AddRange(New Object() {My.Resources.DateMetric_years, My.Resources.DateMetric_quarters, My.Resources.DateMetric_months, My.Resources.DateMetric_weeks, My.Resources.DateMetric_days, My.Resources.DateMetric_6hours, My.Resources.DateMetric_3hours, My.Resources.DateMetric_hours, My.Resources.DateMetric_10minutes, My.Resources.DateMetric_minutes})
         Me.TimeUnitCB.Location = New System.Drawing.Point(60, 12)
         Me.TimeUnitCB.Name = "TimeUnitCB"
         Me.TimeUnitCB.Size = New System.Drawing.Size(68, 20)
@@ -951,7 +951,7 @@ Partial Class DateScalerTimeText
         '
         Me.WeekStartday.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.WeekStartday.FormattingEnabled = True
-        Me.WeekStartday.Items.AddRange(New Object() {"Zater", "Zond", "Maan", "Diens", "Woen", "Don", "Vrij"})
+        Me.WeekStartday.Items.AddRange(New Object() {"Zond", "Maan", "Diens", "Woen", "Don", "Vrij", "Zater"})
         Me.WeekStartday.Location = New System.Drawing.Point(60, 51)
         Me.WeekStartday.Name = "WeekStartday"
         Me.WeekStartday.Size = New System.Drawing.Size(68, 20)

@@ -16,7 +16,7 @@ Partial Public Class DxfFileReadWrite
     Private Sub DrawTimeScale()
         Dim BlackLayer As New Layer("Black")
         ' Every divider and border below uses this layer; text goes to CalendarLayer instead.
-        BlackLayer.Lineweight = New Lineweight(GetLineWeightFromIndex(_lineThickness))
+        BlackLayer.Lineweight = New Lineweight(GetLineWeightFromIndex(_borderLineWidth))
         BlackLayer.Color = New AciColor(_lineColor)
 
         ' Y grows upward, so the header splits downward from _originY into three equal rows.
@@ -69,7 +69,7 @@ Partial Public Class DxfFileReadWrite
         Select Case _resolution2
             ' One column per decade. The middle row groups decades into centuries, whatever
             ' the coarser setting is.
-            Case TimeResolution.years20, TimeResolution.years50, TimeResolution.years100
+            Case TimeResolution.years20, TimeResolution.years10, TimeResolution.years100
                 While RunDate < _endDate
                     Txt = GetDateTimeLable(RunDate, TimeResolution.years10, _planDrawer.DateScaler)
                     Call DrawAlignedText(PlanLeft + N * _classSpacing * _scale, TimeUnitHeightCalendar2, PlanLeft + (N + 1) * _classSpacing * _scale, VerticalLineLength, StringAlignment.Center, StringAlignment.Center, Txt, _planDrawer.DateScaler.MarkerTextFont, _planDrawer.DateScaler.MarkerTextColor, CalendarLayer)
@@ -93,7 +93,7 @@ Partial Public Class DxfFileReadWrite
                 End While
 
             ' One column per year. The middle row groups years into decades.
-            Case TimeResolution.years10
+            Case TimeResolution.years
                 While RunDate < _endDate
                     Txt = GetDateTimeLable(RunDate, _resolution2, _planDrawer.DateScaler)
                     Call DrawAlignedText(PlanLeft + N * _classSpacing * _scale, TimeUnitHeightCalendar2, PlanLeft + (N + 1) * _classSpacing * _scale, VerticalLineLength, StringAlignment.Center, StringAlignment.Center, Txt, _planDrawer.DateScaler.MarkerTextFont, _planDrawer.DateScaler.MarkerTextColor, CalendarLayer)
@@ -116,7 +116,7 @@ Partial Public Class DxfFileReadWrite
 
             ' One column per quarter. The middle row shows years and the top row a coarser
             ' unit.
-            Case TimeResolution.months3
+            Case TimeResolution.quarters
                 While RunDate < _endDate
                     Txt = GetDateTimeLable(RunDate, _resolution2, _planDrawer.DateScaler)
                     Call DrawAlignedText(PlanLeft + N * _classSpacing * _scale, TimeUnitHeightCalendar2, PlanLeft + (N + 1) * _classSpacing * _scale, VerticalLineLength, StringAlignment.Center, StringAlignment.Center, Txt, _planDrawer.DateScaler.MarkerTextFont, _planDrawer.DateScaler.MarkerTextColor, CalendarLayer)
@@ -141,7 +141,7 @@ Partial Public Class DxfFileReadWrite
                 End While
 
             ' One column per month. The middle row shows quarters and the top row years.
-            Case TimeResolution.months1
+            Case TimeResolution.months
                 While RunDate < _endDate
                     Txt = GetDateTimeLable(RunDate, _resolution2, _planDrawer.DateScaler)
                     Call DrawAlignedText(PlanLeft + N * _classSpacing * _scale, TimeUnitHeightCalendar2, PlanLeft + (N + 1) * _classSpacing * _scale, VerticalLineLength, StringAlignment.Center, StringAlignment.Center, Txt, _planDrawer.DateScaler.MarkerTextFont, _planDrawer.DateScaler.MarkerTextColor, CalendarLayer)
@@ -168,7 +168,7 @@ Partial Public Class DxfFileReadWrite
             ' One step per day, with each day 1/7 of a column wide, so a full week fills one
             ' _classSpacing. The bottom row shows week cells, the middle row months and the
             ' top row quarters.
-            Case TimeResolution.day1
+            Case TimeResolution.weeks
                 Dim RunDate1 As Date
                 While RunDate < _endDate
                     RunDate1 = RunDate.AddDays(1)
@@ -207,7 +207,7 @@ Partial Public Class DxfFileReadWrite
                 End While
             ' One column per visible weekday. Days not in VisibleDays take no width, because N
             ' advances only for visible days.
-            Case TimeResolution.workdays
+            Case TimeResolution.days
                 While RunDate < _endDate
                     ' Hidden days still run through the boundary checks below, so a week or
                     ' month can close on a hidden day.
@@ -241,7 +241,7 @@ Partial Public Class DxfFileReadWrite
                 End While
             ' Steps are 6 hours, one column each, on visible days only. The middle row shows
             ' days and the top row weeks.
-            Case TimeResolution.hours12
+            Case TimeResolution.hours6
                 While RunDate < _endDate
                     If _planDrawer.DateScaler.VisibleDays.Contains(RunDate.DayOfWeek) Then
                         Txt = GetDateTimeLable(RunDate, _resolution2, _planDrawer.DateScaler)
@@ -275,7 +275,7 @@ Partial Public Class DxfFileReadWrite
                 End While
             ' Steps are 3 hours, one column each, on visible days only. The middle row shows
             ' days and the top row weeks.
-            Case TimeResolution.hours6
+            Case TimeResolution.hours3
                 While RunDate < _endDate
                     If _planDrawer.DateScaler.VisibleDays.Contains(RunDate.DayOfWeek) Then
                         Txt = GetDateTimeLable(RunDate, _resolution2, _planDrawer.DateScaler)
@@ -305,7 +305,7 @@ Partial Public Class DxfFileReadWrite
                 End While
             ' Steps are 1 hour. A column is drawn only when both the day and the hour are
             ' visible, so hidden hours and days take no width.
-            Case TimeResolution.hours3
+            Case TimeResolution.hours
                 While RunDate < _endDate
                     If _planDrawer.DateScaler.VisibleDays.Contains(RunDate.DayOfWeek) And _planDrawer.DateScaler.VisibleHours.Contains(RunDate.Hour) Then
                         Txt = GetDateTimeLable(RunDate, _resolution2, _planDrawer.DateScaler)
@@ -369,7 +369,7 @@ Partial Public Class DxfFileReadWrite
                 End While
 
             ' Steps are 1 minute. Columns appear only for visible days and hours.
-            Case TimeResolution.minutes05
+            Case TimeResolution.minutes
                 While RunDate < _endDate
                     If _planDrawer.DateScaler.VisibleDays.Contains(RunDate.DayOfWeek) And _planDrawer.DateScaler.VisibleHours.Contains(RunDate.Hour) Then
                         Txt = GetDateTimeLable(RunDate, _resolution2, _planDrawer.DateScaler)

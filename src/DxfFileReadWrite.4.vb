@@ -59,7 +59,7 @@ Partial Public Class DxfFileReadWrite
                     GoTo NextjCol
                 End If
                 Dim strs As System.Drawing.SizeF = Me.Canvas.MeasureString(rngcell.Text.ToString, ExcelPlanModule.ExcelFont2Font(rngcell.Font))
-                strs = New System.Drawing.SizeF((strs.Width * Me._textWidthScale), (strs.Height * Me._textHeightScale))
+                strs = New System.Drawing.SizeF((strs.Width * Me._textWidthRatio), (strs.Height * Me._textHeightRatio))
                 Dim style As New netDxf.Tables.TextStyle("当前实体", rngcell.Text.ToString)
                 Select Case rngcell.HorizontalAlignment
                     Case Microsoft.Office.Interop.Excel.XlHAlign.xlHAlignLeft, Microsoft.Office.Interop.Excel.XlHAlign.xlHAlignGeneral, Microsoft.Office.Interop.Excel.XlHAlign.xlHAlignJustify
@@ -147,7 +147,7 @@ NextjCol:
             layout3 = Me._planDrawer.TimeItemLayouts.GetFromName(alist(nCount).TimeItemLayoutName)
             ' Normal items with TimeItemTFloat of 0 take the layout named by StringValue21 instead
             ' of their own.
-            If (((alist(nCount).TimeItemType = ExcelPlanModule.TimeItemTypes.TIT_Normal) And (alist(nCount).TimeItemTFloat = 0)) = True) Then
+            If (((alist(nCount).TimeItemType = ExcelPlanModule.TimeItemTypeEnum.NormalTimeItem) And (alist(nCount).TimeItemTFloat = 0)) = True) Then
                 layout3 = Me._planDrawer.TimeItemLayouts.GetFromName(Global.ResourceStrings2.StringResources.StringValue21)
             End If
             barSize = (Me._rowStep * Me._scale)
@@ -169,12 +169,12 @@ NextjCol:
             ' Despite its name this is the bar's horizontal length, from start date to end date.
             height = (Me.DateToX(alist(nCount).TimeItemEEndTime) - startX)
             ' These two types get a square of barSize instead of spanning their dates.
-            If ((alist(nCount).TimeItemType = ExcelPlanModule.TimeItemTypes.TIT_KaiShi) Or (alist(nCount).TimeItemType = ExcelPlanModule.TimeItemTypes.TIT_JieShu)) Then
+            If ((alist(nCount).TimeItemType = ExcelPlanModule.TimeItemTypeEnum.Milestone_Start) Or (alist(nCount).TimeItemType = ExcelPlanModule.TimeItemTypeEnum.Milestone_End)) Then
                 height = barSize
             End If
             Try
                 If Not Me._planDrawer.DrawActualBar Then
-                    Me.DrawBar(layout3, startX, topY, height, barSize)
+                    Me.DrawTimeItemLayout(layout3, startX, topY, height, barSize)
                 Else
                     ' With actual bars the size is split 45/10/45. For barSize 20, the planned bar
                     ' gets 9, a gap of 2 follows, and the actual bar takes the next 9 below it.
@@ -182,16 +182,16 @@ NextjCol:
                     If (halfSize < 1) Then
                         halfSize = 1
                     End If
-                    Me.DrawBar(layout3, startX, topY, height, halfSize)
+                    Me.DrawTimeItemLayout(layout3, startX, topY, height, halfSize)
                     If (alist(nCount).TimeItemActualStarttime < alist(nCount).TimeItemActualEndtime) Then
                         Dim actualX As Single
                         actualX = Me.DateToX(alist(nCount).TimeItemActualStarttime)
                         Dim actualY As Single = (topY - (halfSize + (barSize / 10)))
                         flate = (Me.DateToX(alist(nCount).TimeItemActualEndtime) - actualX)
-                        If ((alist(nCount).TimeItemType = ExcelPlanModule.TimeItemTypes.TIT_KaiShi) Or (alist(nCount).TimeItemType = ExcelPlanModule.TimeItemTypes.TIT_JieShu)) Then
+                        If ((alist(nCount).TimeItemType = ExcelPlanModule.TimeItemTypeEnum.Milestone_Start) Or (alist(nCount).TimeItemType = ExcelPlanModule.TimeItemTypeEnum.Milestone_End)) Then
                             flate = halfSize
                         End If
-                        Me.DrawBar(item, actualX, actualY, flate, halfSize)
+                        Me.DrawTimeItemLayout(item, actualX, actualY, flate, halfSize)
                         ' barSize narrows only when an actual bar was drawn. Otherwise the
                         ' progress point, percent strip and texts below still use the full size.
                         barSize = halfSize
@@ -306,7 +306,7 @@ NextjCol:
             Dim layout3 As TimeItemTextLayout = Me._planDrawer.TimeItemTextLayouts.GetFromName(textls(nCount).TimeItemTextLayoutName)
             Dim textstr As String = ExcelPlanModule.GetTrueTimeItemString(textls(nCount).Text, textls.timeItem, ExcelPlanModule.TimeResolution.days, 2)
             Dim strs As System.Drawing.SizeF = Me.Canvas.MeasureString(textstr, layout3.Font)
-            strs = New System.Drawing.SizeF((strs.Width * Me._scale * Me._textWidthScale), (strs.Height * Me._scale * Me._textHeightScale))
+            strs = New System.Drawing.SizeF((strs.Width * Me._scale * Me._textWidthRatio), (strs.Height * Me._scale * Me._textHeightRatio))
             Dim item As System.Drawing.RectangleF
             ' BaseY is the bar's top edge and h its thickness. Outside texts sit beyond the bar:
             ' Far goes below or to the right, Near above or to the left. Inside texts stay within
@@ -381,18 +381,18 @@ NextjCol:
                     ep.Y = (ep.Y - ((Me._rowStep * Me._scale) / 4.0F))
                 End If
                 ' The first part of the style picks the source date and the second the target's:
-                ' BF uses the start date, DF the end date.
+                ' Start uses the start date, Stop the end date.
                 Select Case rel.TimeItemLinkStyle
-                    Case ExcelPlanModule.TimeItemLinkStyle.TILS_BF_BF
+                    Case ExcelPlanModule.TimeItemLinkStyle.StartToStart
                         sp.X = Me.DateToX(alist(nCount).TimeItemEStarTime)
                         ep.X = Me.DateToX(rel.Target.TimeItemEStarTime)
-                    Case ExcelPlanModule.TimeItemLinkStyle.TILS_BF_DF
+                    Case ExcelPlanModule.TimeItemLinkStyle.StartToStop
                         sp.X = Me.DateToX(alist(nCount).TimeItemEStarTime)
                         ep.X = Me.DateToX(rel.Target.TimeItemEEndTime)
-                    Case ExcelPlanModule.TimeItemLinkStyle.TILS_DF_BF
+                    Case ExcelPlanModule.TimeItemLinkStyle.StopToStart
                         sp.X = Me.DateToX(alist(nCount).TimeItemEEndTime)
                         ep.X = Me.DateToX(rel.Target.TimeItemEStarTime)
-                    Case ExcelPlanModule.TimeItemLinkStyle.TILS_DF_DF
+                    Case ExcelPlanModule.TimeItemLinkStyle.StopToStop
                         sp.X = Me.DateToX(alist(nCount).TimeItemEEndTime)
                         ep.X = Me.DateToX(rel.Target.TimeItemEEndTime)
                 End Select

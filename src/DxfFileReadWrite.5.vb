@@ -147,13 +147,13 @@ Partial Public Class DxfFileReadWrite
                                 ' The sample starts 4 * _scale into its slot, a quarter row below
                                 ' the row top, with a height of half the row capped at 20 *
                                 ' _scale.
-                                Call DrawItemLayout(_planDrawer.TimeItemLayouts(lineitem), _originX + 4 * _scale + (timeChart / listcount) * (xline - 1), _gridTopY - ytotal - _classWidths(i - 1) * 1 / 4, width1, Math.Min(_classWidths(i - 1) * 1 / 2, 20 * _scale))
+                                Call DrawTimeItemLayout(_planDrawer.TimeItemLayouts(lineitem), _originX + 4 * _scale + (timeChart / listcount) * (xline - 1), _gridTopY - ytotal - _classWidths(i - 1) * 1 / 4, width1, Math.Min(_classWidths(i - 1) * 1 / 2, 20 * _scale))
 
                                 Dim SizeF1 As SizeF
                                 SizeF1 = Canvas.MeasureString(_planDrawer.TimeItemLayouts(lineitem)._name, itemFont)
                                 ' MeasureString gives canvas units; the text scale factors and
                                 ' _scale turn them into drawing units.
-                                SizeF1 = New SizeF(SizeF1.Width * _textScaleX * _scale, SizeF1.Height * _textScaleY * _scale)
+                                SizeF1 = New SizeF(SizeF1.Width * _textWidthRatio * _scale, SizeF1.Height * _textHeightRatio * _scale)
                                 ' The label is right-aligned to the slot's right edge and centred
                                 ' in the row. If it is wider than the slot, it moves to the slot
                                 ' start and is clipped to the slot width.
@@ -180,7 +180,7 @@ Partial Public Class DxfFileReadWrite
                                 DrawWeightedLine(_originX + 4 * _scale + (timeChart / listcount) * (xline - 1), _gridTopY - ytotal - _classWidths(i - 1) / 2, _originX + 4 * _scale + (timeChart / listcount) * (xline - 1 + 0.33), _gridTopY - ytotal - _classWidths(i - 1) / 2, _planDrawer.AOAPlan.AOATimeItemStyles(lineitem).LineColor, _planDrawer.AOAPlan.AOATimeItemStyles(lineitem).LineWidth, _planDrawer.AOAPlan.AOATimeItemStyles(lineitem).LineStyle, _dependencyLayer)
                                 Dim SizeF1 As SizeF
                                 SizeF1 = Canvas.MeasureString(_planDrawer.AOAPlan.AOATimeItemStyles(lineitem).Name, itemFont)
-                                SizeF1 = New SizeF(SizeF1.Width * _textScaleX * _scale, SizeF1.Height * _textScaleY * _scale)
+                                SizeF1 = New SizeF(SizeF1.Width * _textWidthRatio * _scale, SizeF1.Height * _textHeightRatio * _scale)
                                 Dim rectf = New RectangleF(_originX + (timeChart / listcount) * xline - SizeF1.Width, _gridTopY - ytotal - (_classWidths(i - 1) - SizeF1.Height) / 2, SizeF1.Width, SizeF1.Height)
                                 If rectf.Width > (timeChart / listcount) Then
                                     rectf.X = _originX + (timeChart / listcount) * (xline - 1)
@@ -214,7 +214,7 @@ Partial Public Class DxfFileReadWrite
                 If _classWidths(i - 1) > 0 Then
                     Dim sizef1 As SizeF
                     sizef1 = Canvas.MeasureString(_planDrawer.LegendText(0, i - 1), startFont, xwidth)
-                    sizef1 = New SizeF(sizef1.Width * _textScaleX * _scale, sizef1.Height * _textScaleY * _scale)
+                    sizef1 = New SizeF(sizef1.Width * _textWidthRatio * _scale, sizef1.Height * _textHeightRatio * _scale)
                     ' Y is the row middle plus half the text height, so the box is centred on the
                     ' row.
                     Dim rectf = New RectangleF(_originX + timeChart, _gridTopY - ytotal - _classWidths(i - 1) / 2 + sizef1.Height / 2, xwidth, sizef1.Height)
@@ -234,7 +234,7 @@ Partial Public Class DxfFileReadWrite
                 ' The height is measured once from the column 1 text and reused for the boxes of
                 ' all four right columns.
                 sizef1 = Canvas.MeasureString(_planDrawer.LegendText(1, i - 1), finishFont, necessitateChart)
-                sizef1 = New SizeF(sizef1.Width * _textScaleX * _scale, sizef1.Height * _textScaleY * _scale)
+                sizef1 = New SizeF(sizef1.Width * _textWidthRatio * _scale, sizef1.Height * _textHeightRatio * _scale)
                 If necessitateChart > 0 Then
                     Dim rectf = New RectangleF(_borderRightX - necessitateChart - paperChart - zzChart - gmChart, _gridTopY - ytotal - _classWidths(i - 1) / 2 + sizef1.Height / 2, necessitateChart, sizef1.Height)
                     DrawAlignedText(rectf.X, rectf.Y, rectf.X + rectf.Width, rectf.Y - rectf.Height, StringAlignment.Near, StringAlignment.Center, _planDrawer.LegendText(1, i - 1), finishFont, System.Drawing.Color.Black, _textLayer)

@@ -18,13 +18,13 @@ Partial Public Class DxfFileReadWrite
         Dim Result As Single            ' 0 = first day visible
         Result = 0
         Select Case _resolution2
-            Case TimeResolution.Milleniums
+            Case TimeResolution.years1000
                 Result = (Pr_Date.Year - _ganttStartDate.Year) / 1000
                 If Result < 0 Then Result = 0
-            Case TimeResolution.Centuries
+            Case TimeResolution.years100
                 Result = (Pr_Date.Year - _ganttStartDate.Year) / 100
                 If Result < 0 Then Result = 0
-            Case TimeResolution.Decades
+            Case TimeResolution.years10
                 ' Whole years / 10 plus the month difference / 120; the month term may be
                 ' negative. Example: Nov 2000 to Feb 2011 gives 11/10 + (2 - 11)/120 = 1.025.
                 Result = (Pr_Date.Year - _ganttStartDate.Year) / 10 + (Pr_Date.Month - _ganttStartDate.Month) / (12 * 10)
@@ -34,7 +34,7 @@ Partial Public Class DxfFileReadWrite
                 ' as 30 days. Example: 10 Jan to 25 Mar gives 2 + 15/30 = 2.5.
                 Result = Pr_Date.Year - _ganttStartDate.Year + (Pr_Date.Month - _ganttStartDate.Month) / 12
                 If Result < 0 Then Result = 0
-            Case TimeResolution.Trimesters
+            Case TimeResolution.quarters
                 ' A year counts 4 and the month difference is divided by 3, so Jan to Jul of one
                 ' year gives 2.
                 Result = (Pr_Date.Year - _ganttStartDate.Year) * 4 + (Pr_Date.Month - _ganttStartDate.Month) / 3
@@ -63,7 +63,7 @@ Partial Public Class DxfFileReadWrite
                 Next
                 If _planDrawer.DateScaler.VisibleDays.Contains(Pr_Date.DayOfWeek) = True Then Result += Pr_Date.Hour / 24
                 If Result < 0 Then Result = 0
-            Case TimeResolution.FourHours
+            Case TimeResolution.hours6
                 ' The span is split into the rest of the start day, the whole days in between, and
                 ' the hours of the date's own day. A date on the start day is handled alone and
                 ' leaves the Select early. Here an hour is 1/6 of a unit and a visible day adds 4.
@@ -85,7 +85,7 @@ Partial Public Class DxfFileReadWrite
                 Next
                 If _planDrawer.DateScaler.VisibleDays.Contains(Pr_Date.DayOfWeek) = True Then Result += Pr_Date.Hour / 6
                 If Result < 0 Then Result = 0
-            Case TimeResolution.EightHours
+            Case TimeResolution.hours3
                 Dim Days As Integer
 
                 ' Same layout as the previous case, with an hour worth 1/3 of a unit and a visible
@@ -138,7 +138,7 @@ Partial Public Class DxfFileReadWrite
                     If _planDrawer.DateScaler.VisibleHours.Contains(Pr_Date.Hour) Then Result += Pr_Date.Minute / 60
                 End If
                 If Result < 0 Then Result = 0
-            Case TimeResolution.HalfHours
+            Case TimeResolution.minutes10
                 If _planDrawer.DateScaler.VisibleDays.Contains(_ganttStartDate.DayOfWeek) = True Then
                     If _ganttStartDate.Year = Pr_Date.Year And _ganttStartDate.Month = Pr_Date.Month And _ganttStartDate.Day = Pr_Date.Day Then
                         ' Here a unit is ten minutes, six per hour. Within one hour only the
@@ -217,9 +217,9 @@ Partial Public Class DxfFileReadWrite
     Private Sub DrawAlignedText(ByVal Left As Single, Top As Single, Right As Single, Bottom As Single, Hr As StringAlignment, Vr As StringAlignment, S As String, F As Drawing.Font, FC As Drawing.Color, CurrentLayer As netDxf.Tables.Layer)
         Dim FSize As SizeF
         FSize = Canvas.MeasureString(S, F)
-        ' Canvas sizes are multiplied by dpi and _scale to get drawing units. The measured line
-        ' height becomes the text height.
-        FSize = New SizeF(FSize.Width * _dpiX * _scale, FSize.Height * _dpiY * _scale)
+        ' Canvas sizes are multiplied by the text ratios and _scale to get drawing units. The
+        ' measured line height becomes the text height.
+        FSize = New SizeF(FSize.Width * _textWidthRatio * _scale, FSize.Height * _textHeightRatio * _scale)
         Dim Style As netDxf.Tables.TextStyle
         Style = New netDxf.Tables.TextStyle(ResourceStrings3.StringTable.Get(34040), F.Name.ToString)
 
@@ -275,7 +275,7 @@ Partial Public Class DxfFileReadWrite
         Dim LetterTableSize As SizeF
         Do
             LetterTableSize = Canvas.MeasureString(S, F) ' letter table size
-            LetterTableSize = New SizeF(LetterTableSize.Width * _scale * _dpiX, LetterTableSize.Height * _scale * _dpiY)
+            LetterTableSize = New SizeF(LetterTableSize.Width * _scale * _textWidthRatio, LetterTableSize.Height * _scale * _textHeightRatio)
 
             ' If all letters fit in one column, one column is used. Otherwise columns =
             ' ceiling(needed height / box height) and rows = ceiling(letters / columns), each

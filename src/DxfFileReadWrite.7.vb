@@ -70,7 +70,7 @@ Partial Public Class DxfFileReadWrite
         ' With bottom-left alignment, taking off half the text height centres the text
         ' vertically in the header band of _lineSlots units.
         Dim taoen As Integer = CInt(_originY2 - (_lineSlots + Shei.Height) * Me._scale / 2)
-        Dim ttt1 As New netDxf.Entities.Text(Global.ResourceStrings2.StringResources.StringValue28, New netDxf.Vector3(taost, taoen, 0), Shei.Height * Me._textHeightFactor * Me._scale, astyle)
+        Dim ttt1 As New netDxf.Entities.Text(Global.ResourceStrings2.StringResources.StringValue28, New netDxf.Vector3(taost, taoen, 0), Shei.Height * Me._textHeightRatio * Me._scale, astyle)
         ttt1.Layer = New netDxf.Tables.Layer(Global.ResourceStrings3.StringTable.Get(34110))
         ttt1.Layer.Color = New netDxf.AciColor(_planDrawer.AOAClassref(0).Color.R, _planDrawer.AOAClassref(0).Color.G, _planDrawer.AOAClassref(0).Color.B)
         ttt1.Alignment = netDxf.Entities.TextAlignment.BottomLeft
@@ -143,9 +143,9 @@ Partial Public Class DxfFileReadWrite
                     End If
                 Next
                 If allhave Then
-                    DrawWrappedText(lastx, lastrow, newx, newy, StringAlignment.Center, StringAlignment.Center, aoa(i).TimeItem.TimeItemName, Me._planDrawer.AOAClassref(ci + 1).Font, Me._planDrawer.AOAClassref(ci + 1).Color, _classTextLayer)
+                    DrawWrappedText(lastx, lastrow, newx, newy, StringAlignment.Center, StringAlignment.Center, aoa(i).TimeItem.TimeItemName, Me._planDrawer.AOAClassref(ci + 1).Font, Me._planDrawer.AOAClassref(ci + 1).Color, _noteLayer)
                 Else
-                    DrawWrappedText(lastx, lastrow, lastx + _maxTextWidth / Math.Max(_planDrawer.AOAPlan.AOAItems.MaxLayer, 1) * Me._scale, newy, StringAlignment.Center, StringAlignment.Center, aoa(i).TimeItem.TimeItemName, Me._planDrawer.AOAClassref(ci + 1).Font, Me._planDrawer.AOAClassref(ci + 1).Color, _classTextLayer)
+                    DrawWrappedText(lastx, lastrow, lastx + _maxTextWidth / Math.Max(_planDrawer.AOAPlan.AOAItems.MaxLayer, 1) * Me._scale, newy, StringAlignment.Center, StringAlignment.Center, aoa(i).TimeItem.TimeItemName, Me._planDrawer.AOAClassref(ci + 1).Font, Me._planDrawer.AOAClassref(ci + 1).Color, _noteLayer)
                 End If
                 DrawAoaLevel(aoa(i).SubAOAs, layer + 1)
             Else
@@ -208,11 +208,11 @@ Partial Public Class DxfFileReadWrite
                         If aoa(a).AOATimeItems(i).HeadPoint.AOATimeItem.AOATimeItems Is aoa(a).AOATimeItems(i).AOATimeItems Then
                             DrawAoaPointShape(aoa(a).AOATimeItems(i), Me._planDrawer.AOAPlan.ItemPointStyle.Shape, the9, aoaEndY, GetSerielStringfromNum(aoa(a).AOATimeItems(i).HeadPoint.PointNum, Me._planDrawer.AOAPlan.ItemPointStyle.CodingStyle))
                             Select Case Me._planDrawer.AOAPlan.ItemPointStyle.Shape
-                                Case AOAPointShape.Circle
+                                Case ShapeComboBox.AOAPointShape.Circle
                                     the9 += Me._planDrawer.AOAPlan.ItemPointStyle.Region.X / 2 * Me._scale
-                                Case AOAPointShape.Rect
+                                Case ShapeComboBox.AOAPointShape.Square
                                     the9 += Me._planDrawer.AOAPlan.ItemPointStyle.Region.X / 2 * Me._scale
-                                Case AOAPointShape.Triangle, AOAPointShape.Rhombus
+                                Case ShapeComboBox.AOAPointShape.PUBImage
                                     the9 += Me._planDrawer.AOAPlan.ItemPointStyle.Region.X / 2 * Me._scale
                             End Select
                         Else
@@ -222,11 +222,11 @@ Partial Public Class DxfFileReadWrite
                         If aoa(a).AOATimeItems(i).EndPoint.AOATimeItem.AOATimeItems Is aoa(a).AOATimeItems(i).AOATimeItems Then
                             DrawAoaPointShape(aoa(a).AOATimeItems(i), Me._planDrawer.AOAPlan.ItemPointStyle.Shape, thea1, aoaEndY, GetSerielStringfromNum(aoa(a).AOATimeItems(i).EndPoint.PointNum, Me._planDrawer.AOAPlan.ItemPointStyle.CodingStyle))
                             Select Case Me._planDrawer.AOAPlan.ItemPointStyle.Shape
-                                Case AOAPointShape.Circle
+                                Case ShapeComboBox.AOAPointShape.Circle
                                     thea1 -= Me._planDrawer.AOAPlan.ItemPointStyle.Region.X / 2 * Me._scale
-                                Case AOAPointShape.Rect
+                                Case ShapeComboBox.AOAPointShape.Square
                                     thea1 -= Me._planDrawer.AOAPlan.ItemPointStyle.Region.X / 2 * Me._scale
-                                Case AOAPointShape.Triangle, AOAPointShape.Rhombus
+                                Case ShapeComboBox.AOAPointShape.PUBImage
                                     thea1 -= Me._planDrawer.AOAPlan.ItemPointStyle.Region.X / 2 * Me._scale
                             End Select
                         Else
@@ -373,12 +373,12 @@ Partial Public Class DxfFileReadWrite
                         stof = the9 - (_planDrawer.AOAPlan.ItemPointStyle.TextFont.Size + 4) * Me._scale / 2
                         stosf = aoaEndY + _planDrawer.AOAPlan.ItemPointStyle.TextFont.Size * Me._scale / 2
                         Dim size As SizeF = Canvas.MeasureString(asd, _planDrawer.AOAPlan.ItemPointStyle.TextFont)
-                        size = New SizeF(size.Width * Me._scale * Me._textWidthFactor, size.Height * Me._scale * Me._textHeightFactor)
+                        size = New SizeF(size.Width * Me._scale * Me._textWidthRatio, size.Height * Me._scale * Me._textHeightRatio)
                         DrawAlignedText(stof, stosf, stof + size.Width, stosf - size.Height, StringAlignment.Center, StringAlignment.Center, asd, pointStyle.TextFont, pointStyle.TextFontColor, Me._textLayer)
                         If _planDrawer.AOAPlan.ALineWriteName Then
                             asd = aoa(a).AOATimeItems(i).TimeItem.TimeItemName
                             size = Canvas.MeasureString(asd, pointStyle.TextFont)
-                            size = New SizeF(size.Width * Me._scale * Me._textWidthFactor, size.Height * Me._scale * Me._textHeightFactor)
+                            size = New SizeF(size.Width * Me._scale * Me._textWidthRatio, size.Height * Me._scale * Me._textHeightRatio)
                             stof = the9 + _planDrawer.AOAPlan.ItemPointStyle.Region.X * Me._scale / 2
                             stosf = aoaEndY + pointStyle.TextFont.Size / 2 * Me._scale
                             DrawAlignedText(stof, stosf, stof + size.Width, stosf - size.Height, StringAlignment.Near, StringAlignment.Center, asd, pointStyle.TextFont, pointStyle.TextFontColor, Me._textLayer)

@@ -48,30 +48,30 @@ Partial Public Class DxfFileReadWrite
 	''' </summary>
 	Public Property DxfVersion() As Integer
 		Get
-			Return _dxfVer
+			Return _dxfVersion
 		End Get
 		Set(ByVal value As Integer)
 			' Values outside 0 to 3 match no case and leave the previously chosen version in
 			' place.
 			Select Case value
 				Case 0
-					_dxfVer = netDxf.Header.DxfVersion.AutoCad2004
+					_dxfVersion = netDxf.Header.DxfVersion.AutoCad2004
 				Case 1
-					_dxfVer = netDxf.Header.DxfVersion.AutoCad2007
+					_dxfVersion = netDxf.Header.DxfVersion.AutoCad2007
 				Case 2
-					_dxfVer = netDxf.Header.DxfVersion.AutoCad2010
+					_dxfVersion = netDxf.Header.DxfVersion.AutoCad2010
 				Case 3
-					_dxfVer = netDxf.Header.DxfVersion.AutoCad2013
+					_dxfVersion = netDxf.Header.DxfVersion.AutoCad2013
 			End Select
 		End Set
 	End Property
 
 	Public Property GanttOut() As Boolean
 		Get
-			Return bGanttOut
+			Return _ganttOutEnabled
 		End Get
 		Set(ByVal value As Boolean)
-			bGanttOut = value
+			_ganttOutEnabled = value
 		End Set
 	End Property
 
@@ -146,10 +146,10 @@ Partial Public Class DxfFileReadWrite
 
 	Public Property TableLineWidth() As Integer
 		Get
-			Return iTableLineWidth
+			Return _borderLineWidth
 		End Get
 		Set(ByVal value As Integer)
-			iTableLineWidth = value
+			_borderLineWidth = value
 		End Set
 	End Property
 
@@ -167,7 +167,7 @@ Partial Public Class DxfFileReadWrite
 	''' by _scale. A shape other than the ones listed draws nothing.
 	''' </summary>
 	Private Sub DrawAoaPointShape(ByVal totalitem As AOATimeItem, _
-	   ByVal inpcht As AOAPointShape, _
+	   ByVal inpcht As ShapeComboBox.AOAPointShape, _
 		ByVal pcx As Single, ByVal pcy As Single, ByVal pltext As String)
 		Dim bIsColorExist As Boolean
 
@@ -175,7 +175,7 @@ Partial Public Class DxfFileReadWrite
 		Dim DrawSquare As Face3d
 
 		Select Case inpcht
-			Case AOAPointShape.AOACircle
+			Case ShapeComboBox.AOAPointShape.Circle
 				DrawPoint = New Vector3(pcx, pcy, 0.0)
 				' Radius is half of Region.X scaled, for example Region.X 20 and _scale 0.5 give
 				' radius 5. Region.Y is not used for circles.
@@ -208,8 +208,8 @@ Partial Public Class DxfFileReadWrite
 				' centred on the node.
 				DrawAlignedText(pcx - _planDrawer.AOAPlan.ItemPointStyle.Region.X / 2 * _scale, pcy + _planDrawer.AOAPlan.ItemPointStyle.Region.X / 2 * _scale, pcx + _planDrawer.AOAPlan.ItemPointStyle.Region.X / 2 * _scale, pcy - _planDrawer.AOAPlan.ItemPointStyle.Region.X / 2 * _scale, StringAlignment.Center, StringAlignment.Center, pltext, _
 				   _planDrawer.AOAPlan.ItemPointStyle.TextFont, _planDrawer.AOAPlan.ItemPointStyle.TextColor, _itemTextLayer)
-			' Square, rhombus and triangle are all drawn as the same axis-aligned rectangle.
-			Case AOAPointShape.AOASquare, AOAPointShape.AOARomb, AOAPointShape.AOATriangle
+			' A square is drawn as an axis-aligned rectangle.
+			Case ShapeComboBox.AOAPointShape.Square
 				' The corners run top-left, top-right, bottom-right, bottom-left so the Face3d
 				' edges form a closed outline. Y grows upward, so pcy plus half the height is the
 				' top.

@@ -324,11 +324,9 @@ Partial Public Class DxfFileReadWrite
         ' The point size is set before nodes and links are drawn. Shapes not listed keep the
         ' previous value.
         Select Case _planDrawer.AOAPlan.ItemPointStyle.Shape
-            Case AOAPointShape.SAquare
+            Case ShapeComboBox.AOAPointShape.Square
                 _pointRadius = 2.4
-            Case AOAPointShape.Circle
-                _pointRadius = 2
-            Case AOAPointShape.UpCircle, AOAPointShape.DownCircle
+            Case ShapeComboBox.AOAPointShape.Circle
                 _pointRadius = 2
         End Select
 

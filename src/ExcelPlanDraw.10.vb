@@ -29,13 +29,13 @@ Partial Public Class ExcelPlanDraw
                 Case ExcelPlanModule.TimeItemLinkStyle.StartToStart
                     RectStart.X = GetColumnX(_ganttRows.TimeItemLinks.Item(j).Start.TimeItemEStarTime, startganttcolnum)
                     RectTarget.X = GetColumnX(_ganttRows.TimeItemLinks.Item(j).Target.TimeItemEStarTime, startganttcolnum)
-                Case ExcelPlanModule.TimeItemLinkStyle.StartToFinish
+                Case ExcelPlanModule.TimeItemLinkStyle.StartToStop
                     RectStart.X = GetColumnX(_ganttRows.TimeItemLinks.Item(j).Start.TimeItemEStarTime, startganttcolnum)
                     RectTarget.X = GetColumnX(_ganttRows.TimeItemLinks.Item(j).Target.TimeItemEEndTime, startganttcolnum)
-                Case ExcelPlanModule.TimeItemLinkStyle.FinishToStart
+                Case ExcelPlanModule.TimeItemLinkStyle.StopToStart
                     RectStart.X = GetColumnX(_ganttRows.TimeItemLinks.Item(j).Start.TimeItemEEndTime, startganttcolnum)
                     RectTarget.X = GetColumnX(_ganttRows.TimeItemLinks.Item(j).Target.TimeItemEStarTime, startganttcolnum)
-                Case ExcelPlanModule.TimeItemLinkStyle.FinishToFinish
+                Case ExcelPlanModule.TimeItemLinkStyle.StopToStop
                     RectStart.X = GetColumnX(_ganttRows.TimeItemLinks.Item(j).Start.TimeItemEEndTime, startganttcolnum)
                     RectTarget.X = GetColumnX(_ganttRows.TimeItemLinks.Item(j).Target.TimeItemEEndTime, startganttcolnum)
             End Select

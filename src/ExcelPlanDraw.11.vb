@@ -30,45 +30,45 @@ Partial Public Class ExcelPlanDraw
         Select Case _timeResolution
             ' The result is a fraction of a thousand years based on year numbers only; month and
             ' day are ignored. For example, dates 250 years apart give 0.25.
-            Case TimeResolution.TY
+            Case TimeResolution.years1000
                 'Thousand years
                 CalculateScaledPosition = (ByCheckDate.Year - intStartDate.Year) / 1000
 
                 ' This floors the result at zero. The same guard closes every branch except the
                 ' paths that leave through Exit Select.
                 If CalculateScaledPosition < 0 Then CalculateScaledPosition = 0
-            Case TimeResolution.HU
+            Case TimeResolution.years100
                 'Hundred years
                 CalculateScaledPosition = (ByCheckDate.Year - intStartDate.Year) / 100
 
                 If CalculateScaledPosition < 0 Then CalculateScaledPosition = 0
             ' One unit is a decade. The month term may be negative, but the year term outweighs
             ' it. For example, Mar 2000 to Jan 2013 gives 13/10 - 2/120 ≈ 1.283.
-            Case TimeResolution.DE
+            Case TimeResolution.years10
                 'Decades
                 CalculateScaledPosition = (ByCheckDate.Year - intStartDate.Year) / 10 + (ByCheckDate.Month - intStartDate.Month) / 120
 
                 If CalculateScaledPosition < 0 Then CalculateScaledPosition = 0
-            Case TimeResolution.YE
+            Case TimeResolution.years
                 'Years
                 CalculateScaledPosition = ByCheckDate.Year - intStartDate.Year + (ByCheckDate.Month - intStartDate.Month) / 12
 
                 If CalculateScaledPosition < 0 Then CalculateScaledPosition = 0
             ' One unit is three months here, so a year counts as 4 units and each month as a
             ' third. For example, 1 year 2 months after the start gives 4 + 2/3 ≈ 4.67.
-            Case TimeResolution.MO
+            Case TimeResolution.quarters
                 'Months
                 CalculateScaledPosition = (ByCheckDate.Year - intStartDate.Year) * 4 + (ByCheckDate.Month - intStartDate.Month) / 3
 
                 If CalculateScaledPosition < 0 Then CalculateScaledPosition = 0
             ' One unit is a calendar month, with each day taken as 1/30 whatever the month's
             ' length. For example, 10 Jan to 25 Mar gives 2 + 15/30 = 2.5.
-            Case TimeResolution.DA
+            Case TimeResolution.months
                 'Days
                 CalculateScaledPosition = (ByCheckDate.Year - intStartDate.Year) * 12 + (ByCheckDate.Month - intStartDate.Month) + (ByCheckDate.Day - intStartDate.Day) / 30
 
                 If CalculateScaledPosition < 0 Then CalculateScaledPosition = 0
-            Case TimeResolution.DS
+            Case TimeResolution.weeks
                 'Day segments
                 Dim tmpTimeSpan As TimeSpan = ByCheckDate.Subtract(intStartDate)
 
@@ -78,7 +78,7 @@ Partial Public Class ExcelPlanDraw
                 If _dateScaler.UnitDrawStyle = DrawStyle.Draw_Style_Scale Then CalculateScaledPosition = CalculateScaledPosition / 7
 
                 If CalculateScaledPosition < 0 Then CalculateScaledPosition = 0
-            Case TimeResolution.DI
+            Case TimeResolution.days
                 'Day intervals
                 Dim i As Integer
                 If _dateScaler.UnitDrawStyle = DrawStyle.Draw_Style_Scale Then
@@ -112,7 +112,7 @@ Partial Public Class ExcelPlanDraw
                     If CalculateScaledPosition < 0 Then CalculateScaledPosition = 0
                 End If
 
-            Case TimeResolution.D6
+            Case TimeResolution.hours6
                 'Six hours
                 If _dateScaler.UnitDrawStyle = DrawStyle.Draw_Style_Scale Then
                     ' Scale style ignores VisibleDays and measures elapsed time directly. For
@@ -154,7 +154,7 @@ Partial Public Class ExcelPlanDraw
 
                     If CalculateScaledPosition < 0 Then CalculateScaledPosition = 0
                 End If
-            Case TimeResolution.T3
+            Case TimeResolution.hours3
                 'Three hours
                 If _dateScaler.UnitDrawStyle = DrawStyle.Draw_Style_Scale Then
                     calcSpan = ByCheckDate.Subtract(intStartDate)
@@ -190,7 +190,7 @@ Partial Public Class ExcelPlanDraw
 
                     If CalculateScaledPosition < 0 Then CalculateScaledPosition = 0
                 End If
-            Case TimeResolution.HH
+            Case TimeResolution.hours
                 'Hours
                 If _dateScaler.UnitDrawStyle = DrawStyle.Draw_Style_Scale Then
                     calcSpan = ByCheckDate.Subtract(intStartDate)
@@ -245,7 +245,7 @@ Partial Public Class ExcelPlanDraw
                 End If
             ' Scale style divides elapsed minutes by 10. For example, 2 hours 5 minutes gives
             ' 12.5.
-            Case TimeResolution.M1 '10 minutes calculation for date scale
+            Case TimeResolution.minutes10 '10 minutes calculation for date scale
                 If _dateScaler.UnitDrawStyle = DrawStyle.Draw_Style_Scale Then
                     'Convert to 10 minutes
                     calcSpan = ByCheckDate.Subtract(intStartDate)
@@ -305,7 +305,7 @@ Partial Public Class ExcelPlanDraw
 
                     If CalculateScaledPosition < 0 Then CalculateScaledPosition = 0
                 End If
-            Case TimeResolution.MI
+            Case TimeResolution.minutes
                 'Minutes
                 If _dateScaler.UnitDrawStyle = DrawStyle.Draw_Style_Scale Then
                     calcSpan = ByCheckDate.Subtract(intStartDate)

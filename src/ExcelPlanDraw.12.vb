@@ -15,28 +15,28 @@ Partial Public Class ExcelPlanDraw
     Private Function DrawTimeItem(ByRef oSheet As Microsoft.Office.Tools.Excel.Worksheet, layout As TimeItemLayout, dX As Integer, dY As Single, dW As Single, dH As Single) As Excel.Shape
         Dim shp As Excel.Shape
         Select Case layout._timeItemStyle
-            Case TimeItemStyle.Rectang
+            Case TimeItemStyle.Square
                 shp = oSheet.Shapes.AddShape(Microsoft.Office.Core.MsoAutoShapeType.msoShapeRoundedRectangle, dX, dY, dW, dH)
                 shp.Fill.ForeColor.RGB = RGB(layout._color.R, layout._color.G, layout._color.B)
                 Select Case layout._brushKind
                     Case BrushKind.Solid
-                    Case BrushKind.GradientH
-                        ' GradientH is paired with msoGradientVertical, and GradientV with
+                    Case BrushKind.GradientHorizontal
+                        ' GradientHorizontal is paired with msoGradientVertical, and GradientVertical with
                         ' msoGradientHorizontal. Every style below repeats this pairing, so a
                         ' change here must be made in all of them. Variant 1 picks the first
                         ' variant of the gradient style.
                         shp.Fill.TwoColorGradient(Microsoft.Office.Core.MsoGradientStyle.msoGradientVertical, 1)
                         shp.Fill.BackColor.RGB = RGB(layout._gradientColor.R, layout._gradientColor.G, layout._gradientColor.B)
-                    Case BrushKind.GradientV
+                    Case BrushKind.GradientVertical
                         shp.Fill.TwoColorGradient(Microsoft.Office.Core.MsoGradientStyle.msoGradientHorizontal, 1)
                         shp.Fill.BackColor.RGB = RGB(layout._gradientColor.R, layout._gradientColor.G, layout._gradientColor.B)
-                    Case BrushKind.GradientD
+                    Case BrushKind.GradientDiagonal
                         shp.Fill.TwoColorGradient(Microsoft.Office.Core.MsoGradientStyle.msoGradientDiagonalUp, 1)
                         shp.Fill.BackColor.RGB = RGB(layout._gradientColor.R, layout._gradientColor.G, layout._gradientColor.B)
                     ' For hatching, the layout color becomes the background and the pattern lines
                     ' are drawn black. This overwrites the ForeColor set above, so this case must
                     ' stay after that assignment.
-                    Case BrushKind.Hatch
+                    Case BrushKind.HatchBrush
                         shp.Fill.Patterned(ToofficePanttern(layout._hatchStyle))
                         shp.Fill.BackColor.RGB = RGB(layout._color.R, layout._color.G, layout._color.B)
                         shp.Fill.ForeColor.RGB = RGB(0, 0, 0)
@@ -56,7 +56,7 @@ Partial Public Class ExcelPlanDraw
                 End If
                 shp.Name = ResourceStrings3.StringTable.Get(1992)
                 Return shp
-            Case TimeItemStyle.Pentagon
+            Case TimeItemStyle.Span
                 ' Assigning to Integer rounds to the nearest whole number, with ties going to
                 ' even. Each Point rounds its coordinates the same way, so the outline sits on
                 ' whole points.
@@ -82,16 +82,16 @@ Partial Public Class ExcelPlanDraw
                 shp.Line.ForeColor.RGB = RGB(layout._frameColor.R, layout._frameColor.G, layout._frameColor.B)
                 Select Case layout._brushKind
                     Case BrushKind.Solid
-                    Case BrushKind.GradientH
+                    Case BrushKind.GradientHorizontal
                         shp.Fill.TwoColorGradient(Microsoft.Office.Core.MsoGradientStyle.msoGradientVertical, 1)
                         shp.Fill.BackColor.RGB = RGB(layout._gradientColor.R, layout._gradientColor.G, layout._gradientColor.B)
-                    Case BrushKind.GradientV
+                    Case BrushKind.GradientVertical
                         shp.Fill.TwoColorGradient(Microsoft.Office.Core.MsoGradientStyle.msoGradientHorizontal, 1)
                         shp.Fill.BackColor.RGB = RGB(layout._gradientColor.R, layout._gradientColor.G, layout._gradientColor.B)
-                    Case BrushKind.GradientD
+                    Case BrushKind.GradientDiagonal
                         shp.Fill.TwoColorGradient(Microsoft.Office.Core.MsoGradientStyle.msoGradientDiagonalUp, 1)
                         shp.Fill.BackColor.RGB = RGB(layout._gradientColor.R, layout._gradientColor.G, layout._gradientColor.B)
-                    Case BrushKind.Hatch
+                    Case BrushKind.HatchBrush
                         shp.Fill.Patterned(ToofficePanttern(layout._hatchStyle))
                         shp.Fill.BackColor.RGB = RGB(layout._color.R, layout._color.G, layout._color.B)
                         shp.Fill.ForeColor.RGB = RGB(0, 0, 0)
@@ -103,7 +103,7 @@ Partial Public Class ExcelPlanDraw
                 shp.Placement = 1
                 shp.Name = ResourceStrings3.StringTable.Get(1992)
                 Return shp
-            Case TimeItemStyle.Hexagon
+            Case TimeItemStyle.SpanWithTimeInPoint
                 Dim t As Integer = dH / 2
                 Dim s As Integer = Math.Min(2 * t / 3, dW / 4)
                 ' Widening by s on each side after s is computed puts the outer tips at the
@@ -123,16 +123,16 @@ Partial Public Class ExcelPlanDraw
                 shp.Line.ForeColor.RGB = RGB(layout._frameColor.R, layout._frameColor.G, layout._frameColor.B)
                 Select Case layout._brushKind
                     Case BrushKind.Solid
-                    Case BrushKind.GradientH
+                    Case BrushKind.GradientHorizontal
                         shp.Fill.TwoColorGradient(Microsoft.Office.Core.MsoGradientStyle.msoGradientVertical, 1)
                         shp.Fill.BackColor.RGB = RGB(layout._gradientColor.R, layout._gradientColor.G, layout._gradientColor.B)
-                    Case BrushKind.GradientV
+                    Case BrushKind.GradientVertical
                         shp.Fill.TwoColorGradient(Microsoft.Office.Core.MsoGradientStyle.msoGradientHorizontal, 1)
                         shp.Fill.BackColor.RGB = RGB(layout._gradientColor.R, layout._gradientColor.G, layout._gradientColor.B)
-                    Case BrushKind.GradientD
+                    Case BrushKind.GradientDiagonal
                         shp.Fill.TwoColorGradient(Microsoft.Office.Core.MsoGradientStyle.msoGradientDiagonalUp, 1)
                         shp.Fill.BackColor.RGB = RGB(layout._gradientColor.R, layout._gradientColor.G, layout._gradientColor.B)
-                    Case BrushKind.Hatch
+                    Case BrushKind.HatchBrush
                         shp.Fill.Patterned(ToofficePanttern(layout._hatchStyle))
                         shp.Fill.BackColor.RGB = RGB(layout._color.R, layout._color.G, layout._color.B)
                         shp.Fill.ForeColor.RGB = RGB(0, 0, 0)
@@ -144,7 +144,7 @@ Partial Public Class ExcelPlanDraw
                 shp.Placement = 1
                 shp.Name = ResourceStrings3.StringTable.Get(1992)
                 Return shp
-            Case TimeItemStyle.Concor
+            Case TimeItemStyle.TriangleSquare
                 Dim r As Integer = dH
                 ' The band is dH / 1.75 high and its top is dH / 4 above the middle of the box.
                 ' With dH = 20 it runs from dY + 5 to about dY + 16.4.
@@ -154,16 +154,16 @@ Partial Public Class ExcelPlanDraw
                 shp1.Line.ForeColor.RGB = RGB(layout._frameColor.R, layout._frameColor.G, layout._frameColor.B)
                 Select Case layout._brushKind
                     Case BrushKind.Solid
-                    Case BrushKind.GradientH
+                    Case BrushKind.GradientHorizontal
                         shp1.Fill.TwoColorGradient(Microsoft.Office.Core.MsoGradientStyle.msoGradientVertical, 1)
                         shp1.Fill.BackColor.RGB = RGB(layout._gradientColor.R, layout._gradientColor.G, layout._gradientColor.B)
-                    Case BrushKind.GradientV
+                    Case BrushKind.GradientVertical
                         shp1.Fill.TwoColorGradient(Microsoft.Office.Core.MsoGradientStyle.msoGradientHorizontal, 1)
                         shp1.Fill.BackColor.RGB = RGB(layout._gradientColor.R, layout._gradientColor.G, layout._gradientColor.B)
-                    Case BrushKind.GradientD
+                    Case BrushKind.GradientDiagonal
                         shp1.Fill.TwoColorGradient(Microsoft.Office.Core.MsoGradientStyle.msoGradientDiagonalUp, 1)
                         shp1.Fill.BackColor.RGB = RGB(layout._gradientColor.R, layout._gradientColor.G, layout._gradientColor.B)
-                    Case BrushKind.Hatch
+                    Case BrushKind.HatchBrush
                         shp1.Fill.Patterned(ToofficePanttern(layout._hatchStyle))
                         shp1.Fill.BackColor.RGB = RGB(layout._color.R, layout._color.G, layout._color.B)
                         shp1.Fill.ForeColor.RGB = RGB(0, 0, 0)
@@ -183,16 +183,16 @@ Partial Public Class ExcelPlanDraw
                 shp2.Line.ForeColor.RGB = RGB(layout._frameColor.R, layout._frameColor.G, layout._frameColor.B)
                 Select Case layout._brushKind
                     Case BrushKind.Solid
-                    Case BrushKind.GradientH
+                    Case BrushKind.GradientHorizontal
                         shp2.Fill.TwoColorGradient(Microsoft.Office.Core.MsoGradientStyle.msoGradientVertical, 1)
                         shp2.Fill.BackColor.RGB = RGB(layout._gradientColor.R, layout._gradientColor.G, layout._gradientColor.B)
-                    Case BrushKind.GradientV
+                    Case BrushKind.GradientVertical
                         shp2.Fill.TwoColorGradient(Microsoft.Office.Core.MsoGradientStyle.msoGradientHorizontal, 1)
                         shp2.Fill.BackColor.RGB = RGB(layout._gradientColor.R, layout._gradientColor.G, layout._gradientColor.B)
-                    Case BrushKind.GradientD
+                    Case BrushKind.GradientDiagonal
                         shp2.Fill.TwoColorGradient(Microsoft.Office.Core.MsoGradientStyle.msoGradientDiagonalUp, 1)
                         shp2.Fill.BackColor.RGB = RGB(layout._gradientColor.R, layout._gradientColor.G, layout._gradientColor.B)
-                    Case BrushKind.Hatch
+                    Case BrushKind.HatchBrush
                         shp2.Fill.Patterned(ToofficePanttern(layout._hatchStyle))
                         shp2.Fill.BackColor.RGB = RGB(layout._color.R, layout._color.G, layout._color.B)
                         shp2.Fill.ForeColor.RGB = RGB(0, 0, 0)
@@ -212,16 +212,16 @@ Partial Public Class ExcelPlanDraw
                 shp2.Placement = 1
                 Select Case layout._brushKind
                     Case BrushKind.Solid
-                    Case BrushKind.GradientH
+                    Case BrushKind.GradientHorizontal
                         shp2.Fill.TwoColorGradient(Microsoft.Office.Core.MsoGradientStyle.msoGradientVertical, 1)
                         shp2.Fill.BackColor.RGB = RGB(layout._gradientColor.R, layout._gradientColor.G, layout._gradientColor.B)
-                    Case BrushKind.GradientV
+                    Case BrushKind.GradientVertical
                         shp2.Fill.TwoColorGradient(Microsoft.Office.Core.MsoGradientStyle.msoGradientHorizontal, 1)
                         shp2.Fill.BackColor.RGB = RGB(layout._gradientColor.R, layout._gradientColor.G, layout._gradientColor.B)
-                    Case BrushKind.GradientD
+                    Case BrushKind.GradientDiagonal
                         shp2.Fill.TwoColorGradient(Microsoft.Office.Core.MsoGradientStyle.msoGradientDiagonalUp, 1)
                         shp2.Fill.BackColor.RGB = RGB(layout._gradientColor.R, layout._gradientColor.G, layout._gradientColor.B)
-                    Case BrushKind.Hatch
+                    Case BrushKind.HatchBrush
                         shp2.Fill.Patterned(ToofficePanttern(layout._hatchStyle))
                         shp2.Fill.BackColor.RGB = RGB(layout._color.R, layout._color.G, layout._color.B)
                         shp2.Fill.ForeColor.RGB = RGB(0, 0, 0)
@@ -235,7 +235,7 @@ Partial Public Class ExcelPlanDraw
                 ' ungrouped shapes under the same name, so anything done to the returned shape
                 ' alone does not reach them.
                 Return shp1
-            Case TimeItemStyle.Flag
+            Case TimeItemStyle.LineWEnd
                 Dim s As Integer = dH / 3
                 ' Posts 5 points wide at both ends run the full height and are joined by a bar
                 ' over the middle third. With dH = 21, s = 7 and the bar spans dY + 7 to dY + 14.
@@ -252,16 +252,16 @@ Partial Public Class ExcelPlanDraw
                 shp.Placement = 1
                 Select Case layout._brushKind
                     Case BrushKind.Solid
-                    Case BrushKind.GradientH
+                    Case BrushKind.GradientHorizontal
                         shp.Fill.TwoColorGradient(Microsoft.Office.Core.MsoGradientStyle.msoGradientVertical, 1)
                         shp.Fill.BackColor.RGB = RGB(layout._gradientColor.R, layout._gradientColor.G, layout._gradientColor.B)
-                    Case BrushKind.GradientV
+                    Case BrushKind.GradientVertical
                         shp.Fill.TwoColorGradient(Microsoft.Office.Core.MsoGradientStyle.msoGradientHorizontal, 1)
                         shp.Fill.BackColor.RGB = RGB(layout._gradientColor.R, layout._gradientColor.G, layout._gradientColor.B)
-                    Case BrushKind.GradientD
+                    Case BrushKind.GradientDiagonal
                         shp.Fill.TwoColorGradient(Microsoft.Office.Core.MsoGradientStyle.msoGradientDiagonalUp, 1)
                         shp.Fill.BackColor.RGB = RGB(layout._gradientColor.R, layout._gradientColor.G, layout._gradientColor.B)
-                    Case BrushKind.Hatch
+                    Case BrushKind.HatchBrush
                         shp.Fill.Patterned(ToofficePanttern(layout._hatchStyle))
                         shp.Fill.BackColor.RGB = RGB(layout._color.R, layout._color.G, layout._color.B)
                         shp.Fill.ForeColor.RGB = RGB(0, 0, 0)
@@ -272,7 +272,7 @@ Partial Public Class ExcelPlanDraw
                 End If
                 shp.Name = ResourceStrings3.StringTable.Get(1992)
                 Return shp
-            Case TimeItemStyle.Triangl
+            Case TimeItemStyle.Romb
                 Dim t As Integer = dH / 2
                 Dim s As Integer = dW / 2
                 ' The four edge midpoints give a diamond that fills the dW by dH box, and the
@@ -289,16 +289,16 @@ Partial Public Class ExcelPlanDraw
                 shp.Placement = 1
                 Select Case layout._brushKind
                     Case BrushKind.Solid
-                    Case BrushKind.GradientH
+                    Case BrushKind.GradientHorizontal
                         shp.Fill.TwoColorGradient(Microsoft.Office.Core.MsoGradientStyle.msoGradientVertical, 1)
                         shp.Fill.BackColor.RGB = RGB(layout._gradientColor.R, layout._gradientColor.G, layout._gradientColor.B)
-                    Case BrushKind.GradientV
+                    Case BrushKind.GradientVertical
                         shp.Fill.TwoColorGradient(Microsoft.Office.Core.MsoGradientStyle.msoGradientHorizontal, 1)
                         shp.Fill.BackColor.RGB = RGB(layout._gradientColor.R, layout._gradientColor.G, layout._gradientColor.B)
-                    Case BrushKind.GradientD
+                    Case BrushKind.GradientDiagonal
                         shp.Fill.TwoColorGradient(Microsoft.Office.Core.MsoGradientStyle.msoGradientDiagonalUp, 1)
                         shp.Fill.BackColor.RGB = RGB(layout._gradientColor.R, layout._gradientColor.G, layout._gradientColor.B)
-                    Case BrushKind.Hatch
+                    Case BrushKind.HatchBrush
                         shp.Fill.Patterned(ToofficePanttern(layout._hatchStyle))
                         shp.Fill.BackColor.RGB = RGB(layout._color.R, layout._color.G, layout._color.B)
                         shp.Fill.ForeColor.RGB = RGB(0, 0, 0)
@@ -347,7 +347,7 @@ Partial Public Class ExcelPlanDraw
                     Return shp
                 Else
                 End If
-            Case TimeItemStyle.ExcelDrawing
+            Case TimeItemStyle.User
                 ' The copy takes the shared bar name, replacing whatever name it arrived with.
                 shp = CopyShapeToSheet(oSheet, layout.ExcelDrawingName, dX, dY, dW, dH)
                 shp.Name = ResourceStrings3.StringTable.Get(1992)

@@ -338,7 +338,7 @@ Partial Public Class ExcelPlanDraw
             ' DataRowStart moves from the header row to the first data row, and drawing starts in
             ' the first time column.
             Me.DataRowStart = Me.startaoarownum + 3
-            Me.DataColumnStart = Me.EndAoaColumn
+            Me._ganttStartColumn = Me.EndAoaColumn
             Me.DrawAoaNetwork(_aoaCode.AOAItems)
             Me.DrawAoaLines()
             Me.DataRowStart = Me.startaoarownum + 3

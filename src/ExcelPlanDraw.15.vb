@@ -80,9 +80,7 @@ Partial Public Class ExcelPlanDraw
                         ' Region.X = 20 that is 10 or 5.
                         If .Item(i).AOATimeItems.Item(i0).HeadPoint.AOATimeItem.AOATimeItems Is .Item(i).AOATimeItems.Item(i0).AOATimeItems Then
                             Select Case _aoaCode.ItemPointStyle.Shape
-                                Case AOAPointShape.Circle, AOAPointShape.Image, AOAPointShape.Rectangle
-                                    rigstarttime += _aoaCode.ItemPointStyle.Region.X / 2
-                                Case AOAPointShape.String
+                                Case ShapeComboBox.AOAPointShape.Circle, ShapeComboBox.AOAPointShape.PUBImage, ShapeComboBox.AOAPointShape.Square
                                     rigstarttime += _aoaCode.ItemPointStyle.Region.X / 2
                             End Select
                         Else
@@ -111,9 +109,7 @@ Partial Public Class ExcelPlanDraw
                         ' This is the same trim at the end node, taken off the total end.
                         If .Item(i).AOATimeItems.Item(i0).EndPoint.AOATimeItem.AOATimeItems Is .Item(i).AOATimeItems.Item(i0).AOATimeItems Then
                             Select Case _aoaCode.ItemPointStyle.Shape
-                                Case AOAPointShape.Circle, AOAPointShape.Image, AOAPointShape.Rectangle
-                                    rigtotaltime -= _aoaCode.ItemPointStyle.Region.X / 2
-                                Case AOAPointShape.String
+                                Case ShapeComboBox.AOAPointShape.Circle, ShapeComboBox.AOAPointShape.PUBImage, ShapeComboBox.AOAPointShape.Square
                                     rigtotaltime -= _aoaCode.ItemPointStyle.Region.X / 2
                             End Select
                         Else

@@ -142,10 +142,10 @@ Partial Public Class ExcelPlanDraw
     ''' Places a labelled node centred on (tx, ty) and sized by ItemPointStyle.Region. Any failure
     ''' is appended to _errorLog, so drawing can go on with the next item.
     ''' </summary>
-    Private Sub DrawPointItem(ByVal agrand As AOATimeItem, ByVal noderegion As AOAPointShape, ByVal tx As Integer, ByVal ty As Integer, ByVal name As String)
+    Private Sub DrawPointItem(ByVal agrand As AOATimeItem, ByVal noderegion As ShapeComboBox.AOAPointShape, ByVal tx As Integer, ByVal ty As Integer, ByVal name As String)
         Try
             Select Case noderegion
-                Case AOAPointShape.Diamond
+                Case ShapeComboBox.AOAPointShape.Circle
                     Dim s As Microsoft.Office.Interop.Excel.Shape = AOAworkSheet.Shapes.AddShape(Microsoft.Office.Core.MsoAutoShapeType.msoShapeOval, tx - _aoaCode.ItemPointStyle.Region.X / 2, ty - _aoaCode.ItemPointStyle.Region.Y / 2, _aoaCode.ItemPointStyle.Region.X, _aoaCode.ItemPointStyle.Region.Y)
                     s.Name = "$Line"
                     ' Nothing for a Color is Color.Empty. An empty fill colour falls back to
@@ -172,7 +172,7 @@ Partial Public Class ExcelPlanDraw
                     s.TextFrame.Characters().Font.Strikethrough = _aoaCode.ItemPointStyle.TextFont.Strikeout
                     s.TextFrame.HorizontalAlignment = Microsoft.Office.Interop.Excel.XlHAlign.xlHAlignCenter
                     s.TextFrame.VerticalAlignment = Microsoft.Office.Interop.Excel.XlVAlign.xlVAlignCenter
-                Case AOAPointShape.Round
+                Case ShapeComboBox.AOAPointShape.Square
                     Dim s As Microsoft.Office.Interop.Excel.Shape = AOAworkSheet.Shapes.AddShape(Microsoft.Office.Core.MsoAutoShapeType.msoShapeRectangle, tx - _aoaCode.ItemPointStyle.Region.X / 2, ty - _aoaCode.ItemPointStyle.Region.Y / 2, _aoaCode.ItemPointStyle.Region.X, _aoaCode.ItemPointStyle.Region.Y)
                     s.Name = "$Line"
                     If Not _aoaCode.ItemPointStyle.FillColor = Nothing Then
@@ -196,7 +196,7 @@ Partial Public Class ExcelPlanDraw
                     s.TextFrame.Characters().Font.Strikethrough = _aoaCode.ItemPointStyle.TextFont.Strikeout
                     s.TextFrame.HorizontalAlignment = Microsoft.Office.Interop.Excel.XlHAlign.xlHAlignCenter
                     s.TextFrame.VerticalAlignment = Microsoft.Office.Interop.Excel.XlVAlign.xlVAlignCenter
-                Case AOAPointShape.Image, AOAPointShape.Circular
+                Case ShapeComboBox.AOAPointShape.PUBImage
                     Dim imagevalue As System.Drawing.Image
                     ' A value of 1 takes the item's own image. Any other value uses the style's
                     ' shared image.

@@ -11,7 +11,7 @@ Partial Public Class ExcelPlanDraw
     Private Sub BuildTimeBuckets()
         _periodCounts.Clear()
         Select Case _timeResolution
-            Case ExcelPlanModule.TimeResolution.Year
+            Case ExcelPlanModule.TimeResolution.years
                 '当遇到时标为年时，按照年来分
                 Dim i, num As Integer
 
@@ -19,7 +19,7 @@ Partial Public Class ExcelPlanDraw
                 For i = 0 To num
                     _periodCounts.Add(New Date(_projectStartTime.Year + i, 1, 1), 1)
                 Next
-            Case ExcelPlanModule.TimeResolution.Quarter
+            Case ExcelPlanModule.TimeResolution.quarters
                 '当遇到时标为季度时，按照月来分
                 '判断下最小日期的前一个日期，和最大日期的后一个日期，均能整除3
                 Dim i, n1, n2, num As Integer
@@ -38,7 +38,7 @@ Partial Public Class ExcelPlanDraw
                 For i = 0 To num
                     _periodCounts.Add(d1.AddMonths(i), 1)
                 Next
-            Case ExcelPlanModule.TimeResolution.Month
+            Case ExcelPlanModule.TimeResolution.months
                 Dim i, n1 As Integer
                 Dim d1 As Date
                 d1 = New Date(_projectStartTime.Year, _projectStartTime.Month, 1)
@@ -47,7 +47,7 @@ Partial Public Class ExcelPlanDraw
                 For i = 0 To n1
                     _periodCounts.Add(d1.AddMonths(i), 1)
                 Next
-            Case ExcelPlanModule.TimeResolution.Week
+            Case ExcelPlanModule.TimeResolution.weeks
                 Dim i, n As Integer
 
                 ' TotalDays is rounded into an Integer, and the loop bound is inclusive. A span of
@@ -58,7 +58,7 @@ Partial Public Class ExcelPlanDraw
                     ' its keys to midnight.
                     _periodCounts.Add(_projectStartTime.AddDays(i), 1)
                 Next
-            Case ExcelPlanModule.TimeResolution.Day
+            Case ExcelPlanModule.TimeResolution.days
                 Dim i, n As Integer
                 Dim d1 As Date
                 d1 = New Date(_projectStartTime.Year, _projectStartTime.Month, _projectStartTime.Day, 0, 0, 0)
@@ -98,7 +98,7 @@ Partial Public Class ExcelPlanDraw
         Dim maxscale As Integer
         Dim MsLength As Single
         Select Case _timeResolution
-            Case ExcelPlanModule.TimeResolution.Year
+            Case ExcelPlanModule.TimeResolution.years
 
                 ' This is a rough bar length. The task span in days is divided by the nominal days
                 ' per period (365, 90, 30, 7 or 1) and scaled by the column width.
@@ -125,7 +125,7 @@ Partial Public Class ExcelPlanDraw
 
                 End If
 
-            Case ExcelPlanModule.TimeResolution.Quarter
+            Case ExcelPlanModule.TimeResolution.quarters
 
                 MsLength = d.Subtract(p_TimeItem.TimeItemEStarTime).TotalDays / 90 * DefaultColumnWidth * ColumnUnitWidth
 
@@ -144,7 +144,7 @@ Partial Public Class ExcelPlanDraw
                     Next
                 End If
 
-            Case ExcelPlanModule.TimeResolution.Month
+            Case ExcelPlanModule.TimeResolution.months
 
                 MsLength = d.Subtract(p_TimeItem.TimeItemEStarTime).TotalDays / 30 * DefaultColumnWidth * ColumnUnitWidth
 
@@ -160,7 +160,7 @@ Partial Public Class ExcelPlanDraw
                     Next
                 End If
 
-            Case ExcelPlanModule.TimeResolution.Week
+            Case ExcelPlanModule.TimeResolution.weeks
 
                 MsLength = d.Subtract(p_TimeItem.TimeItemEStarTime).TotalDays / 7 * DefaultColumnWidth * ColumnUnitWidth
 
@@ -175,7 +175,7 @@ Partial Public Class ExcelPlanDraw
                     Next
                 End If
 
-            Case ExcelPlanModule.TimeResolution.Day
+            Case ExcelPlanModule.TimeResolution.days
 
                 MsLength = d.Subtract(p_TimeItem.TimeItemEStarTime).TotalDays * DefaultColumnWidth * ColumnUnitWidth
 
@@ -201,7 +201,7 @@ Partial Public Class ExcelPlanDraw
         Dim a As Integer
         Try
             Select Case _timeResolution
-                Case ExcelPlanModule.TimeResolution.Year
+                Case ExcelPlanModule.TimeResolution.years
                     a = 0
                     ' Columns are matched to entries by their enumeration position, counted from
                     ' EndAoaColumn. Entries must come out in the order BuildTimeBuckets added
@@ -215,7 +215,7 @@ Partial Public Class ExcelPlanDraw
                         End If
                         a = a + 1
                     Next
-                Case ExcelPlanModule.TimeResolution.Quarter
+                Case ExcelPlanModule.TimeResolution.quarters
                     a = 0
                     For Each itemdate As KeyValuePair(Of Date, Integer) In Me._periodCounts
                         If a Mod 3 = 0 Then
@@ -231,7 +231,7 @@ Partial Public Class ExcelPlanDraw
                         a = a + 1
 
                     Next
-                Case ExcelPlanModule.TimeResolution.Month
+                Case ExcelPlanModule.TimeResolution.months
                     a = 0
                     For Each itemdate As KeyValuePair(Of Date, Integer) In Me._periodCounts
 
@@ -241,7 +241,7 @@ Partial Public Class ExcelPlanDraw
                         End If
                         a = a + 1
                     Next
-                Case ExcelPlanModule.TimeResolution.Week
+                Case ExcelPlanModule.TimeResolution.weeks
                     a = 0
                     For Each itemdate As KeyValuePair(Of Date, Integer) In Me._periodCounts
 
@@ -253,7 +253,7 @@ Partial Public Class ExcelPlanDraw
                         End If
                         a = a + 1
                     Next
-                Case ExcelPlanModule.TimeResolution.Day
+                Case ExcelPlanModule.TimeResolution.days
 
                     a = 0
                     '保证甘特图中开始的一天是周一

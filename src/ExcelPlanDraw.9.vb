@@ -264,16 +264,16 @@ Partial Public Class ExcelPlanDraw
                 endpoint.Y = endpoint.Y + +Me.GanttworkSheet.Range(ResourceStrings3.StringTable.Get(1946) & timeitemindex.ToString).RowHeight / 2
                 endpoint.Y = endpoint.Y - Math.Round(Me.GanttworkSheet.Range(ResourceStrings3.StringTable.Get(1946) & timeitemindex.ToString).RowHeight / 2, colindex)
                 Select Case bb.TimeItemLinkStyle
-                    Case ExcelPlanModule.TimeItemLinkStyle.S_F ' 开始――>完成
+                    Case ExcelPlanModule.TimeItemLinkStyle.StartToStop ' 开始――>完成
                         startpoint.X = GetColumnX(bb.Start.TimeItemEStarTime, startganttcolnum)
                         endpoint.X = GetColumnX(bb.Target.TimeItemEEndTime, startganttcolnum)
-                    Case ExcelPlanModule.TimeItemLinkStyle.S_S '开始――>开始
+                    Case ExcelPlanModule.TimeItemLinkStyle.StartToStart '开始――>开始
                         startpoint.X = GetColumnX(bb.Start.TimeItemEStarTime, startganttcolnum)
                         endpoint.X = GetColumnX(bb.Target.TimeItemEStarTime, startganttcolnum)
-                    Case ExcelPlanModule.TimeItemLinkStyle.F_S '完成――>开始
+                    Case ExcelPlanModule.TimeItemLinkStyle.StopToStart '完成――>开始
                         startpoint.X = GetColumnX(bb.Start.TimeItemEEndTime, startganttcolnum)
                         endpoint.X = GetColumnX(bb.Target.TimeItemEStarTime, startganttcolnum)
-                    Case ExcelPlanModule.TimeItemLinkStyle.F_F '完成――>完成
+                    Case ExcelPlanModule.TimeItemLinkStyle.StopToStop '完成――>完成
                         startpoint.X = GetColumnX(bb.Start.TimeItemEEndTime, startganttcolnum)
                         endpoint.X = GetColumnX(bb.Target.TimeItemEEndTime, startganttcolnum)
                 End Select

@@ -177,13 +177,13 @@ Partial Public Class ExcelPlanFileWriter
             ' in columns 11 to 17.
             For i = 1 To 7
                 If (_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(startrow, i + 3)).Value).ToString = "连接时间" Then
-                    _planDraw.IsDraw(i - 1) = True
+                    _planDraw(i - 1) = True
                     Try
                         _planDraw.Scalerdaycolor(i - 1) = Color.FromName(CType(CType(_planDraw.InteropSheet.Cells(startrow, i + 3 + 7), Range).Value, String))
                     Catch ex As Exception
                     End Try
                 Else
-                    _planDraw.IsDraw(i - 1) = False
+                    _planDraw(i - 1) = False
 
                 End If
             Next

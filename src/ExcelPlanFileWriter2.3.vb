@@ -25,20 +25,20 @@ Partial Public Class ExcelPlanFileWriter2
             ' range. That position is used directly as the sheet row, so the title range must
             ' begin on row 1. When no title matches, Match raises an error and the rest of this
             ' Try is skipped.
-            sAOARowNum = _planDraw.excelapp.WorksheetFunction.Match(rwt.GetResString(rwt.SSN.TimeItem), _planDraw.sheetStatic.Range(rwt.GetResString(rwt.SSN.TitleCol)), 0)
+            sAOARowNum = _planDraw.excelapp.WorksheetFunction.Match(rwt.GetResString(rwt.SSN.TimeItem), _planDraw.InteropSheet.Range(rwt.GetResString(rwt.SSN.TitleCol)), 0)
 
-            _planDraw.AOAPlan.AOATimeItemStyles(0).LineType = CInt(_planDraw.sheetStatic.Range("B" & sAOARowNum.ToString).Value)
-            _planDraw.AOAPlan.AOATimeItemStyles(0).LineWidth = CSng(_planDraw.sheetStatic.Range("C" & sAOARowNum.ToString).Value)
-            _planDraw.AOAPlan.AOATimeItemStyles(0).LineStyle = CInt(_planDraw.sheetStatic.Range("D" & sAOARowNum.ToString).Value)
+            _planDraw.AOAPlan.AOATimeItemStyles(0).LineType = CInt(_planDraw.InteropSheet.Range("B" & sAOARowNum.ToString).Value)
+            _planDraw.AOAPlan.AOATimeItemStyles(0).LineWidth = CSng(_planDraw.InteropSheet.Range("C" & sAOARowNum.ToString).Value)
+            _planDraw.AOAPlan.AOATimeItemStyles(0).LineStyle = CInt(_planDraw.InteropSheet.Range("D" & sAOARowNum.ToString).Value)
             ' Color.FromName does not fail on a name that is not a known color. It returns a color
             ' whose ARGB value is 0.
-            _planDraw.AOAPlan.AOATimeItemStyles(0).LineColor = CType(Color.FromName(_planDraw.sheetStatic.Range("E" & sAOARowNum.ToString).Value), Color)
+            _planDraw.AOAPlan.AOATimeItemStyles(0).LineColor = CType(Color.FromName(_planDraw.InteropSheet.Range("E" & sAOARowNum.ToString).Value), Color)
 
-            _planDraw.AOAPlan.AOATimeItemStyles(0).ShapeName = CStr(_planDraw.sheetStatic.Range("F" & sAOARowNum.ToString).Value)
+            _planDraw.AOAPlan.AOATimeItemStyles(0).ShapeName = CStr(_planDraw.InteropSheet.Range("F" & sAOARowNum.ToString).Value)
 
-            tttname = _planDraw.sheetStatic.Range("G" & sAOARowNum.ToString).Value
-            ttfontsize = _planDraw.sheetStatic.Range("H" & sAOARowNum.ToString).Value
-            ttfontsize1 = CInt(_planDraw.sheetStatic.Range("J" & sAOARowNum.ToString).Value)
+            tttname = _planDraw.InteropSheet.Range("G" & sAOARowNum.ToString).Value
+            ttfontsize = _planDraw.InteropSheet.Range("H" & sAOARowNum.ToString).Value
+            ttfontsize1 = CInt(_planDraw.InteropSheet.Range("J" & sAOARowNum.ToString).Value)
             ' Only 0 to 4 are mapped, each to a single style. Any other number leaves ttfontsize11
             ' as it was, either the style of the previous block or Regular, which is 0. For
             ' example, J = 1 gives Bold.
@@ -54,17 +54,17 @@ Partial Public Class ExcelPlanFileWriter2
                 Case 4
                     ttfontsize11 = FontStyle.Strikeout
             End Select
-            _planDraw.AOAPlan.AOATimeItemStyles(0).TextFontColor = CType(Color.FromName(_planDraw.sheetStatic.Range("I" & sAOARowNum.ToString).Value), Color)
+            _planDraw.AOAPlan.AOATimeItemStyles(0).TextFontColor = CType(Color.FromName(_planDraw.InteropSheet.Range("I" & sAOARowNum.ToString).Value), Color)
             ' An empty or zero size in column H makes the Font constructor throw. That skips this
             ' font and also the plan flag and background fields below it. The text color set just
             ' before survives.
             _planDraw.AOAPlan.AOATimeItemStyles(0).TextFont = New Font(tttname, ttfontsize, ttfontsize11)
             ' Column K of styles 0, 2 and 3 sets a flag on the whole plan, not a field of the
             ' style. An empty cell does not equal 1 and so gives False.
-            _planDraw.AOAPlan.ALineWriteName = IIf(_planDraw.sheetStatic.Range("K" & sAOARowNum.ToString).Value = 1, True, False)
-            _planDraw.AOAPlan.AOATimeItemStyles(0).IsUseBackGrand = IIf(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 12, 0, 0)).Value = 1, True, False)
-            _planDraw.AOAPlan.AOATimeItemStyles(0).BackgrandStyle = CInt(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 13, 0, 0)).Value)
-            _planDraw.AOAPlan.AOATimeItemStyles(0).BackgrandHeight = CInt(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 14, 0, 0)).Value)
+            _planDraw.AOAPlan.ALineWriteName = IIf(_planDraw.InteropSheet.Range("K" & sAOARowNum.ToString).Value = 1, True, False)
+            _planDraw.AOAPlan.AOATimeItemStyles(0).IsUseBackGrand = IIf(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 12, 0, 0)).Value = 1, True, False)
+            _planDraw.AOAPlan.AOATimeItemStyles(0).BackgrandStyle = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 13, 0, 0)).Value)
+            _planDraw.AOAPlan.AOATimeItemStyles(0).BackgrandHeight = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 14, 0, 0)).Value)
         Catch ex As Exception
 
         End Try
@@ -72,7 +72,7 @@ Partial Public Class ExcelPlanFileWriter2
         Try
             ' sAOARowNum keeps its previous value when the Match above fails. The reads that
             ' follow this Try then use the row found for the previous style.
-            _planDraw.AOAPlan.AOATimeItemStyles(0).BackgrandColor = CType(Color.FromName(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 15, 0, 0)).Value), Color)
+            _planDraw.AOAPlan.AOATimeItemStyles(0).BackgrandColor = CType(Color.FromName(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 15, 0, 0)).Value), Color)
         Catch ex As Exception
 
         End Try
@@ -80,11 +80,11 @@ Partial Public Class ExcelPlanFileWriter2
 
         ' This read is not wrapped in a Try. A cell that cannot convert to an integer raises out
         ' of the method, and none of the later styles, node, grid or layout settings are read.
-        _planDraw.AOAPlan.AOATimeItemStyles(0).BackgrandHatch = CInt(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 16, 0, 0)).Value)
+        _planDraw.AOAPlan.AOATimeItemStyles(0).BackgrandHatch = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 16, 0, 0)).Value)
 
-        _planDraw.AOAPlan.AOATimeItemStyles(0).ImageLayout = CInt(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 17, 0, 0)).Value)
+        _planDraw.AOAPlan.AOATimeItemStyles(0).ImageLayout = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 17, 0, 0)).Value)
         Try
-            _planDraw.AOAPlan.AOATimeItemStyles(0).BackImage = ExcelPlanModule.FromBase64String(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 18, 0, 0)).Value)
+            _planDraw.AOAPlan.AOATimeItemStyles(0).BackImage = ExcelPlanModule.FromBase64String(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 18, 0, 0)).Value)
         Catch ex As Exception
 
         End Try
@@ -93,7 +93,7 @@ Partial Public Class ExcelPlanFileWriter2
         Dim tt1r() As String
         Dim timeitemtext As TimeItemText
         Try
-            tt1 = _planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 19, 0, 0)).Value
+            tt1 = _planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 19, 0, 0)).Value
             ' Entries are separated by ";" and fields by ",". The third field "是" marks column
             ' formatting. For example, "A,Start,是;B,End,否" yields two texts, and only the first
             ' uses column formatting.
@@ -121,43 +121,43 @@ Partial Public Class ExcelPlanFileWriter2
         Try
             ' Style 1 reads no font columns G to K, and the same holds for style 5. Their text
             ' font and color are left unchanged here.
-            sAOARowNum = _planDraw.excelapp.WorksheetFunction.Match(rwt.GetResString(rwt.SSN.DummyWorkItem), _planDraw.sheetStatic.Range(rwt.GetResString(rwt.SSN.TitleCol)), 0)
-            _planDraw.AOAPlan.AOATimeItemStyles(1).LineType = CInt(_planDraw.sheetStatic.Range("B" & sAOARowNum.ToString).Value)
-            _planDraw.AOAPlan.AOATimeItemStyles(1).LineWidth = CSng(_planDraw.sheetStatic.Range("C" & sAOARowNum.ToString).Value)
-            _planDraw.AOAPlan.AOATimeItemStyles(1).LineStyle = CInt(_planDraw.sheetStatic.Range("D" & sAOARowNum.ToString).Value)
-            _planDraw.AOAPlan.AOATimeItemStyles(1).LineColor = Color.FromName(_planDraw.sheetStatic.Range("E" & sAOARowNum.ToString).Value)
-            _planDraw.AOAPlan.AOATimeItemStyles(1).ShapeName = CStr(_planDraw.sheetStatic.Range("F" & sAOARowNum.ToString).Value)
-            _planDraw.AOAPlan.AOATimeItemStyles(1).IsUseBackGrand = IIf(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 12, 0, 0)).Value = 1, True, False)
-            _planDraw.AOAPlan.AOATimeItemStyles(1).BackgrandStyle = CInt(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 13, 0, 0)).Value)
-            _planDraw.AOAPlan.AOATimeItemStyles(1).BackgrandHeight = CInt(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 14, 0, 0)).Value)
+            sAOARowNum = _planDraw.excelapp.WorksheetFunction.Match(rwt.GetResString(rwt.SSN.DummyWorkItem), _planDraw.InteropSheet.Range(rwt.GetResString(rwt.SSN.TitleCol)), 0)
+            _planDraw.AOAPlan.AOATimeItemStyles(1).LineType = CInt(_planDraw.InteropSheet.Range("B" & sAOARowNum.ToString).Value)
+            _planDraw.AOAPlan.AOATimeItemStyles(1).LineWidth = CSng(_planDraw.InteropSheet.Range("C" & sAOARowNum.ToString).Value)
+            _planDraw.AOAPlan.AOATimeItemStyles(1).LineStyle = CInt(_planDraw.InteropSheet.Range("D" & sAOARowNum.ToString).Value)
+            _planDraw.AOAPlan.AOATimeItemStyles(1).LineColor = Color.FromName(_planDraw.InteropSheet.Range("E" & sAOARowNum.ToString).Value)
+            _planDraw.AOAPlan.AOATimeItemStyles(1).ShapeName = CStr(_planDraw.InteropSheet.Range("F" & sAOARowNum.ToString).Value)
+            _planDraw.AOAPlan.AOATimeItemStyles(1).IsUseBackGrand = IIf(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 12, 0, 0)).Value = 1, True, False)
+            _planDraw.AOAPlan.AOATimeItemStyles(1).BackgrandStyle = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 13, 0, 0)).Value)
+            _planDraw.AOAPlan.AOATimeItemStyles(1).BackgrandHeight = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 14, 0, 0)).Value)
         Catch ex As Exception
 
         End Try
 
         Try
-            _planDraw.AOAPlan.AOATimeItemStyles(1).BackgrandColor = Color.FromName(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 15, 0, 0)).Value)
+            _planDraw.AOAPlan.AOATimeItemStyles(1).BackgrandColor = Color.FromName(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 15, 0, 0)).Value)
         Catch ex As Exception
 
         End Try
-        _planDraw.AOAPlan.AOATimeItemStyles(1).BackgrandHatch = CInt(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 16, 0, 0)).Value)
-        _planDraw.AOAPlan.AOATimeItemStyles(1).ImageLayout = CInt(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 17, 0, 0)).Value)
+        _planDraw.AOAPlan.AOATimeItemStyles(1).BackgrandHatch = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 16, 0, 0)).Value)
+        _planDraw.AOAPlan.AOATimeItemStyles(1).ImageLayout = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 17, 0, 0)).Value)
         Try
-            _planDraw.AOAPlan.AOATimeItemStyles(1).BackImage = ExcelPlanModule.FromBase64String(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 18, 0, 0)).Value)
+            _planDraw.AOAPlan.AOATimeItemStyles(1).BackImage = ExcelPlanModule.FromBase64String(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 18, 0, 0)).Value)
         Catch ex As Exception
 
         End Try
 
         Try
-            sAOARowNum = _planDraw.excelapp.WorksheetFunction.Match(rwt.GetResString(rwt.SSN.VirtualWorkItem), _planDraw.sheetStatic.Range(rwt.GetResString(rwt.SSN.TitleCol)), 0)
-            _planDraw.AOAPlan.AOATimeItemStyles(2).LineType = CInt(_planDraw.sheetStatic.Range("B" & sAOARowNum.ToString).Value)
-            _planDraw.AOAPlan.AOATimeItemStyles(2).LineWidth = CSng(_planDraw.sheetStatic.Range("C" & sAOARowNum.ToString).Value)
-            _planDraw.AOAPlan.AOATimeItemStyles(2).LineStyle = CInt(_planDraw.sheetStatic.Range("D" & sAOARowNum.ToString).Value)
-            _planDraw.AOAPlan.AOATimeItemStyles(2).LineColor = Color.FromName(_planDraw.sheetStatic.Range("E" & sAOARowNum.ToString).Value)
-            _planDraw.AOAPlan.AOATimeItemStyles(2).ShapeName = CStr(_planDraw.sheetStatic.Range("F" & sAOARowNum.ToString).Value)
+            sAOARowNum = _planDraw.excelapp.WorksheetFunction.Match(rwt.GetResString(rwt.SSN.VirtualWorkItem), _planDraw.InteropSheet.Range(rwt.GetResString(rwt.SSN.TitleCol)), 0)
+            _planDraw.AOAPlan.AOATimeItemStyles(2).LineType = CInt(_planDraw.InteropSheet.Range("B" & sAOARowNum.ToString).Value)
+            _planDraw.AOAPlan.AOATimeItemStyles(2).LineWidth = CSng(_planDraw.InteropSheet.Range("C" & sAOARowNum.ToString).Value)
+            _planDraw.AOAPlan.AOATimeItemStyles(2).LineStyle = CInt(_planDraw.InteropSheet.Range("D" & sAOARowNum.ToString).Value)
+            _planDraw.AOAPlan.AOATimeItemStyles(2).LineColor = Color.FromName(_planDraw.InteropSheet.Range("E" & sAOARowNum.ToString).Value)
+            _planDraw.AOAPlan.AOATimeItemStyles(2).ShapeName = CStr(_planDraw.InteropSheet.Range("F" & sAOARowNum.ToString).Value)
 
-            tttname = _planDraw.sheetStatic.Range("G" & sAOARowNum.ToString).Value
-            ttfontsize = _planDraw.sheetStatic.Range("H" & sAOARowNum.ToString).Value
-            ttfontsize1 = CInt(_planDraw.sheetStatic.Range("J" & sAOARowNum.ToString).Value)
+            tttname = _planDraw.InteropSheet.Range("G" & sAOARowNum.ToString).Value
+            ttfontsize = _planDraw.InteropSheet.Range("H" & sAOARowNum.ToString).Value
+            ttfontsize1 = CInt(_planDraw.InteropSheet.Range("J" & sAOARowNum.ToString).Value)
             Select Case ttfontsize1
                 Case 0
                     ttfontsize11 = FontStyle.Regular
@@ -170,42 +170,42 @@ Partial Public Class ExcelPlanFileWriter2
                 Case 4
                     ttfontsize11 = FontStyle.Strikeout
             End Select
-            _planDraw.AOAPlan.AOATimeItemStyles(2).TextFontColor = Color.FromName(_planDraw.sheetStatic.Range("I" & sAOARowNum.ToString).Value)
+            _planDraw.AOAPlan.AOATimeItemStyles(2).TextFontColor = Color.FromName(_planDraw.InteropSheet.Range("I" & sAOARowNum.ToString).Value)
             _planDraw.AOAPlan.AOATimeItemStyles(2).TextFont = New Font(tttname, ttfontsize, ttfontsize11)
-            _planDraw.AOAPlan.TLineWriteName = IIf(_planDraw.sheetStatic.Range("K" & sAOARowNum.ToString).Value = 1, True, False)
-            _planDraw.AOAPlan.AOATimeItemStyles(2).IsUseBackGrand = IIf(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 12, 0, 0)).Value = 1, True, False)
-            _planDraw.AOAPlan.AOATimeItemStyles(2).BackgrandStyle = CInt(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 13, 0, 0)).Value)
-            _planDraw.AOAPlan.AOATimeItemStyles(2).BackgrandHeight = CInt(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 14, 0, 0)).Value)
+            _planDraw.AOAPlan.TLineWriteName = IIf(_planDraw.InteropSheet.Range("K" & sAOARowNum.ToString).Value = 1, True, False)
+            _planDraw.AOAPlan.AOATimeItemStyles(2).IsUseBackGrand = IIf(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 12, 0, 0)).Value = 1, True, False)
+            _planDraw.AOAPlan.AOATimeItemStyles(2).BackgrandStyle = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 13, 0, 0)).Value)
+            _planDraw.AOAPlan.AOATimeItemStyles(2).BackgrandHeight = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 14, 0, 0)).Value)
         Catch ex As Exception
 
         End Try
 
         Try
-            _planDraw.AOAPlan.AOATimeItemStyles(2).BackgrandColor = Color.FromName(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 15, 0, 0)).Value)
+            _planDraw.AOAPlan.AOATimeItemStyles(2).BackgrandColor = Color.FromName(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 15, 0, 0)).Value)
         Catch ex As Exception
 
         End Try
 
-        _planDraw.AOAPlan.AOATimeItemStyles(2).BackgrandHatch = CInt(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 16, 0, 0)).Value)
-        _planDraw.AOAPlan.AOATimeItemStyles(2).ImageLayout = CInt(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 17, 0, 0)).Value)
+        _planDraw.AOAPlan.AOATimeItemStyles(2).BackgrandHatch = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 16, 0, 0)).Value)
+        _planDraw.AOAPlan.AOATimeItemStyles(2).ImageLayout = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 17, 0, 0)).Value)
 
         Try
-            _planDraw.AOAPlan.AOATimeItemStyles(2).BackImage = ExcelPlanModule.FromBase64String(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 18, 0, 0)).Value)
+            _planDraw.AOAPlan.AOATimeItemStyles(2).BackImage = ExcelPlanModule.FromBase64String(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 18, 0, 0)).Value)
         Catch ex As Exception
 
         End Try
 
         Try
-            sAOARowNum = _planDraw.excelapp.WorksheetFunction.Match(rwt.GetResString(rwt.SSN.TheoryWorkItem), _planDraw.sheetStatic.Range(rwt.GetResString(rwt.SSN.TitleCol)), 0)
-            _planDraw.AOAPlan.AOATimeItemStyles(3).LineType = CInt(_planDraw.sheetStatic.Range("B" & sAOARowNum.ToString).Value)
-            _planDraw.AOAPlan.AOATimeItemStyles(3).LineWidth = CSng(_planDraw.sheetStatic.Range("C" & sAOARowNum.ToString).Value)
-            _planDraw.AOAPlan.AOATimeItemStyles(3).LineStyle = CInt(_planDraw.sheetStatic.Range("D" & sAOARowNum.ToString).Value)
-            _planDraw.AOAPlan.AOATimeItemStyles(3).LineColor = Color.FromName(_planDraw.sheetStatic.Range("E" & sAOARowNum.ToString).Value)
-            _planDraw.AOAPlan.AOATimeItemStyles(3).ShapeName = CStr(_planDraw.sheetStatic.Range("F" & sAOARowNum.ToString).Value)
+            sAOARowNum = _planDraw.excelapp.WorksheetFunction.Match(rwt.GetResString(rwt.SSN.TheoryWorkItem), _planDraw.InteropSheet.Range(rwt.GetResString(rwt.SSN.TitleCol)), 0)
+            _planDraw.AOAPlan.AOATimeItemStyles(3).LineType = CInt(_planDraw.InteropSheet.Range("B" & sAOARowNum.ToString).Value)
+            _planDraw.AOAPlan.AOATimeItemStyles(3).LineWidth = CSng(_planDraw.InteropSheet.Range("C" & sAOARowNum.ToString).Value)
+            _planDraw.AOAPlan.AOATimeItemStyles(3).LineStyle = CInt(_planDraw.InteropSheet.Range("D" & sAOARowNum.ToString).Value)
+            _planDraw.AOAPlan.AOATimeItemStyles(3).LineColor = Color.FromName(_planDraw.InteropSheet.Range("E" & sAOARowNum.ToString).Value)
+            _planDraw.AOAPlan.AOATimeItemStyles(3).ShapeName = CStr(_planDraw.InteropSheet.Range("F" & sAOARowNum.ToString).Value)
 
-            tttname = _planDraw.sheetStatic.Range("G" & sAOARowNum.ToString).Value
-            ttfontsize = _planDraw.sheetStatic.Range("H" & sAOARowNum.ToString).Value
-            ttfontsize1 = CInt(_planDraw.sheetStatic.Range("J" & sAOARowNum.ToString).Value)
+            tttname = _planDraw.InteropSheet.Range("G" & sAOARowNum.ToString).Value
+            ttfontsize = _planDraw.InteropSheet.Range("H" & sAOARowNum.ToString).Value
+            ttfontsize1 = CInt(_planDraw.InteropSheet.Range("J" & sAOARowNum.ToString).Value)
             Select Case ttfontsize1
                 Case 0
                     ttfontsize11 = FontStyle.Regular
@@ -219,26 +219,26 @@ Partial Public Class ExcelPlanFileWriter2
                     ttfontsize11 = FontStyle.Strikeout
             End Select
 
-            _planDraw.AOAPlan.AOATimeItemStyles(3).TextFontColor = Color.FromName(_planDraw.sheetStatic.Range("I" & sAOARowNum.ToString).Value)
+            _planDraw.AOAPlan.AOATimeItemStyles(3).TextFontColor = Color.FromName(_planDraw.InteropSheet.Range("I" & sAOARowNum.ToString).Value)
             _planDraw.AOAPlan.AOATimeItemStyles(3).TextFont = New Font(tttname, ttfontsize, ttfontsize11)
-            _planDraw.AOAPlan.KLineWriteName = IIf(_planDraw.sheetStatic.Range("K" & sAOARowNum.ToString).Value = 1, True, False)
-            _planDraw.AOAPlan.AOATimeItemStyles(3).IsUseBackGrand = IIf(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 12, 0, 0)).Value = 1, True, False)
-            _planDraw.AOAPlan.AOATimeItemStyles(3).BackgrandStyle = CInt(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 13, 0, 0)).Value)
-            _planDraw.AOAPlan.AOATimeItemStyles(3).BackgrandHeight = CInt(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 14, 0, 0)).Value)
+            _planDraw.AOAPlan.KLineWriteName = IIf(_planDraw.InteropSheet.Range("K" & sAOARowNum.ToString).Value = 1, True, False)
+            _planDraw.AOAPlan.AOATimeItemStyles(3).IsUseBackGrand = IIf(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 12, 0, 0)).Value = 1, True, False)
+            _planDraw.AOAPlan.AOATimeItemStyles(3).BackgrandStyle = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 13, 0, 0)).Value)
+            _planDraw.AOAPlan.AOATimeItemStyles(3).BackgrandHeight = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 14, 0, 0)).Value)
 
         Catch ex As Exception
 
         End Try
 
         Try
-            _planDraw.AOAPlan.AOATimeItemStyles(3).BackgrandColor = Color.FromName(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 15, 0, 0)).Value)
+            _planDraw.AOAPlan.AOATimeItemStyles(3).BackgrandColor = Color.FromName(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 15, 0, 0)).Value)
         Catch ex As Exception
 
         End Try
-        _planDraw.AOAPlan.AOATimeItemStyles(3).BackgrandHatch = CInt(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 16, 0, 0)).Value)
-        _planDraw.AOAPlan.AOATimeItemStyles(3).ImageLayout = CInt(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 17, 0, 0)).Value)
+        _planDraw.AOAPlan.AOATimeItemStyles(3).BackgrandHatch = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 16, 0, 0)).Value)
+        _planDraw.AOAPlan.AOATimeItemStyles(3).ImageLayout = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 17, 0, 0)).Value)
         Try
-            _planDraw.AOAPlan.AOATimeItemStyles(3).BackImage = ExcelPlanModule.FromBase64String(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 18, 0, 0)).Value)
+            _planDraw.AOAPlan.AOATimeItemStyles(3).BackImage = ExcelPlanModule.FromBase64String(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 18, 0, 0)).Value)
         Catch ex As Exception
 
         End Try
@@ -247,11 +247,11 @@ Partial Public Class ExcelPlanFileWriter2
 
             ' Style 4 takes only width, line style and color, from columns C to E addressed by
             ' number.
-            sAOARowNum = _planDraw.excelapp.WorksheetFunction.Match(rwt.GetResString(6006), _planDraw.sheetStatic.Range(rwt.GetResString(rwt.SSN.TitleCol)), 0)
+            sAOARowNum = _planDraw.excelapp.WorksheetFunction.Match(rwt.GetResString(6006), _planDraw.InteropSheet.Range(rwt.GetResString(rwt.SSN.TitleCol)), 0)
             ' Cells(row, 3) is the same cell as Range("C" & row) used by the other styles.
-            _planDraw.AOAPlan.AOATimeItemStyles(4).LineWidth = CSng(_planDraw.sheetStatic.Cells(sAOARowNum, 3).Value)
-            _planDraw.AOAPlan.AOATimeItemStyles(4).LineStyle = CInt(_planDraw.sheetStatic.Cells(sAOARowNum, 4).Value)
-            _planDraw.AOAPlan.AOATimeItemStyles(4).LineColor = Color.FromName(_planDraw.sheetStatic.Cells(sAOARowNum, 5).Value)
+            _planDraw.AOAPlan.AOATimeItemStyles(4).LineWidth = CSng(_planDraw.InteropSheet.Cells(sAOARowNum, 3).Value)
+            _planDraw.AOAPlan.AOATimeItemStyles(4).LineStyle = CInt(_planDraw.InteropSheet.Cells(sAOARowNum, 4).Value)
+            _planDraw.AOAPlan.AOATimeItemStyles(4).LineColor = Color.FromName(_planDraw.InteropSheet.Cells(sAOARowNum, 5).Value)
         Catch ex As Exception
             MsgBox("非关键工作线型读取失败", 0, Nothing)
         End Try
@@ -259,45 +259,45 @@ Partial Public Class ExcelPlanFileWriter2
 
         Try
 
-            sAOARowNum = _planDraw.excelapp.WorksheetFunction.Match(rwt.GetResString(1102), _planDraw.sheetStatic.Range(rwt.GetResString(rwt.SSN.TitleCol)), 0)
-            _planDraw.AOAPlan.AOATimeItemStyles(5).LineType = CInt(_planDraw.sheetStatic.Range("B" & sAOARowNum.ToString).Value)
-            _planDraw.AOAPlan.AOATimeItemStyles(5).LineWidth = CSng(_planDraw.sheetStatic.Range("C" & sAOARowNum.ToString).Value)
-            _planDraw.AOAPlan.AOATimeItemStyles(5).LineStyle = CInt(_planDraw.sheetStatic.Range("D" & sAOARowNum.ToString).Value)
-            _planDraw.AOAPlan.AOATimeItemStyles(5).LineColor = Color.FromName(_planDraw.sheetStatic.Range("E" & sAOARowNum.ToString).Value)
-            _planDraw.AOAPlan.AOATimeItemStyles(5).ShapeName = CStr(_planDraw.sheetStatic.Range("F" & sAOARowNum.ToString).Value)
-            _planDraw.AOAPlan.AOATimeItemStyles(5).IsUseBackGrand = IIf(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 12, 0, 0)).Value = 1, True, False)
-            _planDraw.AOAPlan.AOATimeItemStyles(5).BackgrandStyle = CInt(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 13, 0, 0)).Value)
-            _planDraw.AOAPlan.AOATimeItemStyles(5).BackgrandHeight = CInt(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 14, 0, 0)).Value)
+            sAOARowNum = _planDraw.excelapp.WorksheetFunction.Match(rwt.GetResString(1102), _planDraw.InteropSheet.Range(rwt.GetResString(rwt.SSN.TitleCol)), 0)
+            _planDraw.AOAPlan.AOATimeItemStyles(5).LineType = CInt(_planDraw.InteropSheet.Range("B" & sAOARowNum.ToString).Value)
+            _planDraw.AOAPlan.AOATimeItemStyles(5).LineWidth = CSng(_planDraw.InteropSheet.Range("C" & sAOARowNum.ToString).Value)
+            _planDraw.AOAPlan.AOATimeItemStyles(5).LineStyle = CInt(_planDraw.InteropSheet.Range("D" & sAOARowNum.ToString).Value)
+            _planDraw.AOAPlan.AOATimeItemStyles(5).LineColor = Color.FromName(_planDraw.InteropSheet.Range("E" & sAOARowNum.ToString).Value)
+            _planDraw.AOAPlan.AOATimeItemStyles(5).ShapeName = CStr(_planDraw.InteropSheet.Range("F" & sAOARowNum.ToString).Value)
+            _planDraw.AOAPlan.AOATimeItemStyles(5).IsUseBackGrand = IIf(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 12, 0, 0)).Value = 1, True, False)
+            _planDraw.AOAPlan.AOATimeItemStyles(5).BackgrandStyle = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 13, 0, 0)).Value)
+            _planDraw.AOAPlan.AOATimeItemStyles(5).BackgrandHeight = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 14, 0, 0)).Value)
         Catch ex As Exception
 
         End Try
 
         Try
-            _planDraw.AOAPlan.AOATimeItemStyles(5).BackgrandColor = Color.FromName(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 15, 0, 0)).Value)
+            _planDraw.AOAPlan.AOATimeItemStyles(5).BackgrandColor = Color.FromName(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 15, 0, 0)).Value)
         Catch ex As Exception
 
         End Try
-        _planDraw.AOAPlan.AOATimeItemStyles(5).BackgrandHatch = CInt(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 16, 0, 0)).Value)
-        _planDraw.AOAPlan.AOATimeItemStyles(5).ImageLayout = CInt(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 17, 0, 0)).Value)
+        _planDraw.AOAPlan.AOATimeItemStyles(5).BackgrandHatch = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 16, 0, 0)).Value)
+        _planDraw.AOAPlan.AOATimeItemStyles(5).ImageLayout = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 17, 0, 0)).Value)
         Try
-            _planDraw.AOAPlan.AOATimeItemStyles(5).BackImage = ExcelPlanModule.FromBase64String(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 18, 0, 0)).Value)
+            _planDraw.AOAPlan.AOATimeItemStyles(5).BackImage = ExcelPlanModule.FromBase64String(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 18, 0, 0)).Value)
         Catch ex As Exception
 
         End Try
 
 
         Try
-            sAOARowNum = _planDraw.excelapp.WorksheetFunction.Match(rwt.GetResString(7001), _planDraw.sheetStatic.Range(rwt.GetResString(rwt.SSN.TitleCol)), 0)
-            _planDraw.AOAPlan.ItemPointStyle.LineWidth = CSng(_planDraw.sheetStatic.Range("C" & sAOARowNum.ToString).Value)
-            _planDraw.AOAPlan.ItemPointStyle.LineStyle = CInt(_planDraw.sheetStatic.Range("D" & sAOARowNum.ToString).Value)
-            _planDraw.AOAPlan.ItemPointStyle.LineColor = CType(Color.FromName(_planDraw.sheetStatic.Range("E" & sAOARowNum.ToString).Value), Color)
-            _planDraw.AOAPlan.ItemPointStyle.Shape = CInt(_planDraw.sheetStatic.Range("F" & sAOARowNum.ToString).Value)
-            _planDraw.AOAPlan.ItemPointStyle.Region = New Point(CInt(_planDraw.sheetStatic.Range("F" & sAOARowNum.ToString).Value), CInt(_planDraw.sheetStatic.Range("F" & sAOARowNum.ToString).Value))
+            sAOARowNum = _planDraw.excelapp.WorksheetFunction.Match(rwt.GetResString(7001), _planDraw.InteropSheet.Range(rwt.GetResString(rwt.SSN.TitleCol)), 0)
+            _planDraw.AOAPlan.ItemPointStyle.LineWidth = CSng(_planDraw.InteropSheet.Range("C" & sAOARowNum.ToString).Value)
+            _planDraw.AOAPlan.ItemPointStyle.LineStyle = CInt(_planDraw.InteropSheet.Range("D" & sAOARowNum.ToString).Value)
+            _planDraw.AOAPlan.ItemPointStyle.LineColor = CType(Color.FromName(_planDraw.InteropSheet.Range("E" & sAOARowNum.ToString).Value), Color)
+            _planDraw.AOAPlan.ItemPointStyle.Shape = CInt(_planDraw.InteropSheet.Range("F" & sAOARowNum.ToString).Value)
+            _planDraw.AOAPlan.ItemPointStyle.Region = New Point(CInt(_planDraw.InteropSheet.Range("F" & sAOARowNum.ToString).Value), CInt(_planDraw.InteropSheet.Range("F" & sAOARowNum.ToString).Value))
 
-            _planDraw.AOAPlan.ItemPointStyle.TextColor = CType(Color.FromName(_planDraw.sheetStatic.Range("I" & sAOARowNum.ToString).Value), Color)
-            tttname = _planDraw.sheetStatic.Range("G" & sAOARowNum.ToString).Value
-            ttfontsize = _planDraw.sheetStatic.Range("H" & sAOARowNum.ToString).Value
-            ttfontsize1 = CInt(_planDraw.sheetStatic.Range("J" & sAOARowNum.ToString).Value)
+            _planDraw.AOAPlan.ItemPointStyle.TextColor = CType(Color.FromName(_planDraw.InteropSheet.Range("I" & sAOARowNum.ToString).Value), Color)
+            tttname = _planDraw.InteropSheet.Range("G" & sAOARowNum.ToString).Value
+            ttfontsize = _planDraw.InteropSheet.Range("H" & sAOARowNum.ToString).Value
+            ttfontsize1 = CInt(_planDraw.InteropSheet.Range("J" & sAOARowNum.ToString).Value)
             Select Case ttfontsize1
                 Case 0
                     ttfontsize11 = FontStyle.Regular
@@ -311,7 +311,7 @@ Partial Public Class ExcelPlanFileWriter2
                     ttfontsize11 = FontStyle.Strikeout
             End Select
             _planDraw.AOAPlan.ItemPointStyle.TextFont = New Font(tttname, ttfontsize, ttfontsize11)
-            _planDraw.AOAPlan.ItemPointStyle.CodingStyle = CInt(_planDraw.sheetStatic.Range("K" & sAOARowNum.ToString).Value)
+            _planDraw.AOAPlan.ItemPointStyle.CodingStyle = CInt(_planDraw.InteropSheet.Range("K" & sAOARowNum.ToString).Value)
         Catch ex As Exception
             MsgBox("节点样式读取失败", 0, Nothing)
         End Try
@@ -320,28 +320,28 @@ Partial Public Class ExcelPlanFileWriter2
 
             ' The node row keeps its image flag and image in columns 18 and 19, one column later
             ' than the work item rows. Only the value 1 turns the image on.
-            _planDraw.AOAPlan.ItemPointStyle.UseLayoutImage = CInt(IIf(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 18, 0, 0)).Value = 1, 1, 0))
-            _planDraw.AOAPlan.ItemPointStyle.Image = ExcelPlanModule.FromBase64String(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 19, 0, 0)).Value)
+            _planDraw.AOAPlan.ItemPointStyle.UseLayoutImage = CInt(IIf(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 18, 0, 0)).Value = 1, 1, 0))
+            _planDraw.AOAPlan.ItemPointStyle.Image = ExcelPlanModule.FromBase64String(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 19, 0, 0)).Value)
         Catch ex As Exception
 
         End Try
 
         Try
-            sAOARowNum = _planDraw.excelapp.WorksheetFunction.Match(rwt.GetResString(4007), _planDraw.sheetStatic.Range(rwt.GetResString(rwt.SSN.TitleCol)), 0)
+            sAOARowNum = _planDraw.excelapp.WorksheetFunction.Match(rwt.GetResString(4007), _planDraw.InteropSheet.Range(rwt.GetResString(rwt.SSN.TitleCol)), 0)
             ' Height and class width are held at 0 or more. Column width, start row and start
             ' column are held at 1 or more. For example, -5 becomes 0 for the height, and 0
             ' becomes 1 for the column width.
-            _planDraw.AOARowHeight = Math.Max(CInt(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 2, 0, 0)).Value), 0)
-            _planDraw.AOAClassWidth = Math.Max(CInt(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 3, 0, 0)).Value), 0)
-            _planDraw.AOAColWidth = Math.Max(CInt(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 4, 0, 0)).Value), 1)
-            _planDraw.startaoarownum = Math.Max(CInt(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 5, 0, 0)).Value), 1)
-            _planDraw.startaoacolnum = Math.Max(CInt(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 6, 0, 0)).Value), 1)
-            _planDraw.AOAPlan.GanttRowClassType = CInt(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 7, 0, 0)).Value)
-            _planDraw.ExcelGanttRows.FrontOpenItem = CInt(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 8, 0, 0)).Value) <> 0
-            _planDraw.ExcelGanttRows.EndOpenItem = CInt(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 8, 0, 0)).Value) <> 0
-            _planDraw.AOAPlan.AOAFormStyle = CInt(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 9, 0, 0)).Value)
-            _planDraw.AOAPlan.AllDummyWorkUseTime = CBool(IIf(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 10, 0, 0)).Value = 1, True, False))
-            _planDraw.AOAPlan.PointNumDot = CInt(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 11, 0, 0)).Value)
+            _planDraw.AOARowHeight = Math.Max(CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 2, 0, 0)).Value), 0)
+            _planDraw.AOAClassWidth = Math.Max(CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 3, 0, 0)).Value), 0)
+            _planDraw.AOAColWidth = Math.Max(CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 4, 0, 0)).Value), 1)
+            _planDraw.startaoarownum = Math.Max(CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 5, 0, 0)).Value), 1)
+            _planDraw.startaoacolnum = Math.Max(CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 6, 0, 0)).Value), 1)
+            _planDraw.AOAPlan.GanttRowClassType = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 7, 0, 0)).Value)
+            _planDraw.ExcelGanttRows.FrontOpenItem = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 8, 0, 0)).Value) <> 0
+            _planDraw.ExcelGanttRows.EndOpenItem = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 8, 0, 0)).Value) <> 0
+            _planDraw.AOAPlan.AOAFormStyle = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 9, 0, 0)).Value)
+            _planDraw.AOAPlan.AllDummyWorkUseTime = CBool(IIf(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 10, 0, 0)).Value = 1, True, False))
+            _planDraw.AOAPlan.PointNumDot = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 11, 0, 0)).Value)
         Catch ex As Exception
             MsgBox("雷达图格式设置读取出错!", 0, Nothing)
         End Try
@@ -356,20 +356,20 @@ Partial Public Class ExcelPlanFileWriter2
 
             For i = 0 To 7
                 ' The titles matched are "文本布局0" through "文本布局7", built from the loop index.
-                sAOARowNum = _planDraw.excelapp.WorksheetFunction.Match("文本布局" & i.ToString, _planDraw.sheetStatic.Range(rwt.GetResString(rwt.SSN.TitleCol)), 0)
-                tttname = CStr(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 2, 0, 0)).Value)
+                sAOARowNum = _planDraw.excelapp.WorksheetFunction.Match("文本布局" & i.ToString, _planDraw.InteropSheet.Range(rwt.GetResString(rwt.SSN.TitleCol)), 0)
+                tttname = CStr(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 2, 0, 0)).Value)
                 ' CInt rounds the size to a whole number using banker's rounding. For example,
                 ' 10.5 becomes 10 and 11.5 becomes 12.
-                ttfontsize = CInt(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 3, 0, 0)).Value)
+                ttfontsize = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 3, 0, 0)).Value)
                 ' Unlike column J above, this cell is cast straight to the FontStyle flags, so
                 ' values combine. For example, 3 gives Bold plus Italic, where column J maps 3 to
                 ' Underline.
-                ttfontsize11 = CInt(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 4, 0, 0)).Value)
+                ttfontsize11 = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 4, 0, 0)).Value)
                 _planDraw.AOAClassref(i).Font = New Font(tttname, ttfontsize, ttfontsize11)
-                _planDraw.AOAClassref(i).Color = Color.FromName(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 5, 0, 0)).Value)
-                _planDraw.AOAClassref(i).Backcolor = Color.FromName(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 6, 0, 0)).Value)
-                _planDraw.AOAClassref(i).HorzAlign = CInt(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 7, 0, 0)).Value)
-                _planDraw.AOAClassref(i).VertAlign = CInt(_planDraw.sheetStatic.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 8, 0, 0)).Value)
+                _planDraw.AOAClassref(i).Color = Color.FromName(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 5, 0, 0)).Value)
+                _planDraw.AOAClassref(i).Backcolor = Color.FromName(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 6, 0, 0)).Value)
+                _planDraw.AOAClassref(i).HorzAlign = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 7, 0, 0)).Value)
+                _planDraw.AOAClassref(i).VertAlign = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 8, 0, 0)).Value)
             Next
         Catch ex As Exception
             MsgBox("文本布局设置读取失败!", 0, Nothing)

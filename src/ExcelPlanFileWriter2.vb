@@ -155,7 +155,7 @@ Partial Public Class ExcelPlanFileWriter2
             End Try
             For i = 1 To 7
                 If _planDraw.InteropSheet.Range(RowColToExcelRange(startcol, i + 3)).Value.ToString = StringTable.Get(796) Then
-                    _planDraw.Scalerdate(i - 1) = True
+                    _planDraw(i - 1) = True
                     Try
                         ' Each colour sits 7 columns right of its flag. For i = 1 the flag is
                         ' in column 4 and the colour in column 11.
@@ -163,7 +163,7 @@ Partial Public Class ExcelPlanFileWriter2
                     Catch ex As Exception
                     End Try
                 Else
-                    _planDraw.Scalerdate(i - 1) = False
+                    _planDraw(i - 1) = False
                 End If
             Next
         Catch ex As Exception

@@ -199,7 +199,7 @@ Public Module ExcelPlanModule
         strTemp = ExcelAddinFullPath
         Dim ab() As String = strTemp.Split("/"c)
         strTemp = ab(ab.Count - 1)
-        ExcelAddinFullPath = Left(ExcelAddinFullPath, Len(ExcelAddinFullPath) - Len(strTemp) - 1)
+        ExcelAddinFullPath = Left(ExcelAddinFullPath, Len(ExcelAddinFullPath) - Len(strTemp))
         ExcelAddinFullPath = Replace(ExcelAddinFullPath, "file:/", "\")
         ExcelAddinPath = ExcelAddinFullPath
     End Sub

@@ -326,7 +326,7 @@
                 ' Linked normal targets restart from year 1, so the forward pass's maximum takes
                 ' the predecessor's date and not a stale one; the period is kept. A target with no
                 ' successors gets the end 9999-12-31, which ForwardCalculate treats as unset for
-                ' StopToStart and EndToEnd links.
+                ' StartToStop and StopToStop links.
                 Me.mTimeItemLinks(i).Target.TimeItemEStarTime = New Date(1, 1, 1)
                 Me.mTimeItemLinks(i).Target.TimeItemEEndTime = Me.mTimeItemLinks(i).Target.TimeItemEStarTime.AddTicks(Me.mTimeItemLinks(i).Target.TimeItemPeriod)
                 If Me.mTimeItemLinks.GetLinksFromStart(Me.mTimeItemLinks(i).Target).Count = 0 Then
@@ -409,12 +409,12 @@
                 ' outgoing links. Milestones keep the zero set during initialization.
                 If CType(allTimeItems(i), TimeItem).TimeItemType = ExcelPlanModule.TimeItemTypeEnum.NormalTimeItem Then
                     Select Case ltemp.TimeItemLinkStyle
-                        Case ExcelPlanModule.TimeItemLinkStyle.StopToStart
+                        Case ExcelPlanModule.TimeItemLinkStyle.StartToStop
                             CType(allTimeItems(i), TimeItem).TimeItemFFloat = IIf((aTarget.TimeItemEEndTime.Subtract(CType(allTimeItems(i), TimeItem).TimeItemEStarTime).Ticks - ltemp.Tag < CType(allTimeItems(i), TimeItem).TimeItemFFloat), aTarget.TimeItemEEndTime.Subtract(CType(allTimeItems(i), TimeItem).TimeItemEStarTime).Ticks - ltemp.Tag, CType(allTimeItems(i), TimeItem).TimeItemFFloat)
                         Case ExcelPlanModule.TimeItemLinkStyle.StartToStart
                             CType(allTimeItems(i), TimeItem).TimeItemFFloat = IIf((aTarget.TimeItemEStarTime.Subtract(CType(allTimeItems(i), TimeItem).TimeItemEStarTime).Ticks - ltemp.Tag < CType(allTimeItems(i), TimeItem).TimeItemFFloat), aTarget.TimeItemEStarTime.Subtract(CType(allTimeItems(i), TimeItem).TimeItemEStarTime).Ticks - ltemp.Tag, CType(allTimeItems(i), TimeItem).TimeItemFFloat)
-                        Case ExcelPlanModule.TimeItemLinkStyle.EndToStart
-                            ' EndToStart keeps one extra second (10,000,000 ticks) between the end
+                        Case ExcelPlanModule.TimeItemLinkStyle.StopToStart
+                            ' StopToStart keeps one extra second (10,000,000 ticks) between the end
                             ' and the successor's start, matching ForwardCalculate. A negative gap
                             ' moves the early end back by that amount through LimitEndTime, which
                             ' shortens the item.
@@ -422,7 +422,7 @@
                             If CType(allTimeItems(i), TimeItem).TimeItemFFloat < 0 Then
                                 Me.LimitEndTime(CType(allTimeItems(i), TimeItem), CType(allTimeItems(i), TimeItem).TimeItemEEndTime.AddTicks(CType(allTimeItems(i), TimeItem).TimeItemFFloat))
                             End If
-                        Case ExcelPlanModule.TimeItemLinkStyle.EndToEnd
+                        Case ExcelPlanModule.TimeItemLinkStyle.StopToStop
                             CType(allTimeItems(i), TimeItem).TimeItemFFloat = IIf((aTarget.TimeItemEEndTime.Subtract(CType(allTimeItems(i), TimeItem).TimeItemEEndTime).Ticks - ltemp.Tag < CType(allTimeItems(i), TimeItem).TimeItemFFloat), aTarget.TimeItemEEndTime.Subtract(CType(allTimeItems(i), TimeItem).TimeItemEEndTime).Ticks - ltemp.Tag, CType(allTimeItems(i), TimeItem).TimeItemFFloat)
                     End Select
                 End If
@@ -490,7 +490,7 @@
             Dim aTarget As TimeItem = ltemp.Target
             If aTarget.TimeItemType = ExcelPlanModule.TimeItemTypeEnum.NormalTimeItem Then
                 Select Case ltemp.TimeItemLinkStyle
-                    Case ExcelPlanModule.TimeItemLinkStyle.EndToStart
+                    Case ExcelPlanModule.TimeItemLinkStyle.StopToStart
                         ' A Milestone_Start predecessor adds neither the lag nor the extra second.
                         If sourceItem.TimeItemType = TimeItemTypeEnum.Milestone_Start Then
                             aTarget.TimeItemEStarTime = IIf(sourceItem.TimeItemEEndTime > aTarget.TimeItemEStarTime, sourceItem.TimeItemEEndTime, aTarget.TimeItemEStarTime)
@@ -501,7 +501,7 @@
                     Case ExcelPlanModule.TimeItemLinkStyle.StartToStart
                         aTarget.TimeItemEStarTime = IIf(sourceItem.TimeItemEStarTime.AddTicks(ltemp.Tag) > aTarget.TimeItemEStarTime, sourceItem.TimeItemEStarTime.AddTicks(ltemp.Tag), aTarget.TimeItemEStarTime)
                         aTarget.TimeItemEEndTime = aTarget.TimeItemEStarTime.AddTicks(aTarget.TimeItemPeriod)
-                    Case ExcelPlanModule.TimeItemLinkStyle.StopToStart
+                    Case ExcelPlanModule.TimeItemLinkStyle.StartToStop
                         ' Year 9999 marks an end that is still unset, so the link's date is taken
                         ' as it is rather than compared.
                         If aTarget.TimeItemEEndTime.Year = 9999 Then
@@ -510,7 +510,7 @@
                             aTarget.TimeItemEEndTime = IIf(sourceItem.TimeItemEStarTime.AddTicks(ltemp.Tag) > aTarget.TimeItemEEndTime, sourceItem.TimeItemEStarTime.AddTicks(ltemp.Tag), aTarget.TimeItemEEndTime)
                         End If
                         aTarget.TimeItemEStarTime = aTarget.TimeItemEEndTime.Subtract(New TimeSpan(aTarget.TimeItemPeriod))
-                    Case ExcelPlanModule.TimeItemLinkStyle.EndToEnd
+                    Case ExcelPlanModule.TimeItemLinkStyle.StopToStop
                         If aTarget.TimeItemEEndTime.Year = 9999 Then
                             aTarget.TimeItemEEndTime = sourceItem.TimeItemEEndTime.AddTicks(ltemp.Tag)
                         Else
@@ -538,7 +538,7 @@
             Dim aStart As TimeItem = ltemp.Start
             If aStart.TimeItemType = ExcelPlanModule.TimeItemTypeEnum.NormalTimeItem Then
                 Select Case ltemp.TimeItemLinkStyle
-                    Case ExcelPlanModule.TimeItemLinkStyle.EndToStart
+                    Case ExcelPlanModule.TimeItemLinkStyle.StopToStart
                         ' The same Milestone_Start exception as in the forward pass, applied here
                         ' to the successor.
                         If targetItem.TimeItemType = TimeItemTypeEnum.Milestone_Start Then
@@ -551,10 +551,10 @@
                     Case ExcelPlanModule.TimeItemLinkStyle.StartToStart
                         aStart.TimeItemLStarTime = IIf(targetItem.TimeItemLStarTime.AddTicks(-ltemp.Tag) < aStart.TimeItemLStarTime, targetItem.TimeItemLStarTime.AddTicks(-ltemp.Tag), aStart.TimeItemLStarTime)
                         aStart.TimeItemLEndTime = aStart.TimeItemLStarTime.AddTicks(aStart.TimeItemPeriod)
-                    Case ExcelPlanModule.TimeItemLinkStyle.StopToStart
+                    Case ExcelPlanModule.TimeItemLinkStyle.StartToStop
                         aStart.TimeItemLStarTime = IIf(targetItem.TimeItemLEndTime.AddTicks(-ltemp.Tag) < aStart.TimeItemLStarTime, targetItem.TimeItemLEndTime.AddTicks(-ltemp.Tag), aStart.TimeItemLStarTime)
                         aStart.TimeItemLEndTime = aStart.TimeItemLStarTime.AddTicks(aStart.TimeItemPeriod)
-                    Case ExcelPlanModule.TimeItemLinkStyle.EndToEnd
+                    Case ExcelPlanModule.TimeItemLinkStyle.StopToStop
                         aStart.TimeItemLEndTime = IIf(targetItem.TimeItemLEndTime.AddTicks(-ltemp.Tag) < aStart.TimeItemLEndTime, targetItem.TimeItemLEndTime.AddTicks(-ltemp.Tag), aStart.TimeItemLEndTime)
                         aStart.TimeItemLStarTime = aStart.TimeItemLEndTime.AddTicks(-aStart.TimeItemPeriod)
                 End Select
@@ -572,32 +572,32 @@
     ''' </summary>
     Private Sub ApplyLateTimeLimit(ByRef item As TimeItem)
         Select Case item.TimeItemLimitType
-            Case TimeItem.TimeLimitEnum.NoLimited
+            Case TimeItem.TimeLimitEnum.None
 
-            Case TimeItem.TimeLimitEnum.ForbiddenPreStartTime
-            Case TimeItem.TimeLimitEnum.ForbiddenPreEndTime
-            Case TimeItem.TimeLimitEnum.MustStartOnTime
+            Case TimeItem.TimeLimitEnum.Early
+            Case TimeItem.TimeLimitEnum.Late
+            Case TimeItem.TimeLimitEnum.MustStartAt
                 item.TimeItemLStarTime = item.LimitedTime.AddTicks(0)
                 item.TimeItemLEndTime = item.TimeItemLStarTime.AddTicks(item.TimeItemPeriod)
-            Case TimeItem.TimeLimitEnum.MustFinishOnTime
+            Case TimeItem.TimeLimitEnum.MustFinishedAt
                 item.TimeItemLEndTime = item.LimitedTime.AddTicks(0)
                 item.TimeItemLStarTime = item.TimeItemLEndTime.Subtract(New TimeSpan(item.TimeItemPeriod))
-            Case TimeItem.TimeLimitEnum.StartNoEarlierThan_ASAP
+            Case TimeItem.TimeLimitEnum.MustStartBefore
                 If item.TimeItemLStarTime > item.LimitedTime Then
                     item.TimeItemLStarTime = item.LimitedTime.AddTicks(0)
                     item.TimeItemLEndTime = item.TimeItemLStarTime.AddTicks(item.TimeItemPeriod)
                 End If
-            Case TimeItem.TimeLimitEnum.FinishNoEarlierThan_ASAP
+            Case TimeItem.TimeLimitEnum.MustFinishedBefore
                 If item.TimeItemLEndTime > item.LimitedTime Then
                     item.TimeItemLEndTime = item.LimitedTime.AddTicks(0)
                     item.TimeItemLStarTime = item.TimeItemLEndTime.Subtract(New TimeSpan(item.TimeItemPeriod))
                 End If
-            Case TimeItem.TimeLimitEnum.StartNoLaterThan_ALAP
+            Case TimeItem.TimeLimitEnum.NotEarlyStart
                 If item.TimeItemLStarTime < item.LimitedTime Then
                     item.TimeItemLStarTime = item.LimitedTime.AddTicks(0)
                     item.TimeItemLEndTime = item.TimeItemLStarTime.AddTicks(item.TimeItemPeriod)
                 End If
-            Case TimeItem.TimeLimitEnum.FinishNoLaterThan_ALAP
+            Case TimeItem.TimeLimitEnum.NotEarlyFinished
                 If item.TimeItemLEndTime < item.LimitedTime Then
                     item.TimeItemLEndTime = item.LimitedTime.AddTicks(0)
                     item.TimeItemLStarTime = item.TimeItemLEndTime.Subtract(New TimeSpan(item.TimeItemPeriod))
@@ -605,41 +605,41 @@
         End Select
     End Sub
     ''' <summary>
-    ''' Applies date constraints to the early dates. MustStartOnTime and MustFinishOnTime always pin
+    ''' Applies date constraints to the early dates. MustStartAt and MustFinishedAt always pin
     ''' the item to LimitedTime. The other four move it only when it lies on the stated side of
-    ''' LimitedTime. NoLimited and the Forbidden cases leave it alone. The period is kept in every
+    ''' LimitedTime. None, Early and Late leave it alone. The period is kept in every
     ''' case.
     ''' </summary>
     Private Sub ApplyEarlyTimeLimit(ByRef item As TimeItem)
         Select Case item.TimeItemLimitType
-            Case TimeItem.TimeLimitEnum.NoLimited
+            Case TimeItem.TimeLimitEnum.None
 
-            Case TimeItem.TimeLimitEnum.ForbiddenPreStartTime
-            Case TimeItem.TimeLimitEnum.ForbiddenPreEndTime
-            Case TimeItem.TimeLimitEnum.MustStartOnTime
+            Case TimeItem.TimeLimitEnum.Early
+            Case TimeItem.TimeLimitEnum.Late
+            Case TimeItem.TimeLimitEnum.MustStartAt
                 item.TimeItemEStarTime = item.LimitedTime.AddTicks(0)
                 item.TimeItemEEndTime = item.TimeItemEStarTime.AddTicks(item.TimeItemPeriod)
-            Case TimeItem.TimeLimitEnum.MustFinishOnTime
+            Case TimeItem.TimeLimitEnum.MustFinishedAt
                 item.TimeItemEEndTime = item.LimitedTime.AddTicks(0)
                 item.TimeItemEStarTime = item.TimeItemEEndTime.Subtract(New TimeSpan(item.TimeItemPeriod))
             ' Moves the start back to LimitedTime only when the start is later.
-            Case TimeItem.TimeLimitEnum.StartNoEarlierThan_ASAP
+            Case TimeItem.TimeLimitEnum.MustStartBefore
                 If item.TimeItemEStarTime > item.LimitedTime Then
                     item.TimeItemEStarTime = item.LimitedTime.AddTicks(0)
                     item.TimeItemEEndTime = item.TimeItemEStarTime.AddTicks(item.TimeItemPeriod)
                 End If
-            Case TimeItem.TimeLimitEnum.FinishNoEarlierThan_ASAP
+            Case TimeItem.TimeLimitEnum.MustFinishedBefore
                 If item.TimeItemEEndTime > item.LimitedTime Then
                     item.TimeItemEEndTime = item.LimitedTime.AddTicks(0)
                     item.TimeItemEStarTime = item.TimeItemEEndTime.Subtract(New TimeSpan(item.TimeItemPeriod))
                 End If
             ' Moves the start forward to LimitedTime only when the start is earlier.
-            Case TimeItem.TimeLimitEnum.StartNoLaterThan_ALAP
+            Case TimeItem.TimeLimitEnum.NotEarlyStart
                 If item.TimeItemEStarTime < item.LimitedTime Then
                     item.TimeItemEStarTime = item.LimitedTime.AddTicks(0)
                     item.TimeItemEEndTime = item.TimeItemEStarTime.AddTicks(item.TimeItemPeriod)
                 End If
-            Case TimeItem.TimeLimitEnum.FinishNoLaterThan_ALAP
+            Case TimeItem.TimeLimitEnum.NotEarlyFinished
                 If item.TimeItemEEndTime < item.LimitedTime Then
                     item.TimeItemEEndTime = item.LimitedTime.AddTicks(0)
                     item.TimeItemEStarTime = item.TimeItemEEndTime.Subtract(New TimeSpan(item.TimeItemPeriod))

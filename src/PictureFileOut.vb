@@ -177,7 +177,7 @@ Public Class PictureFileOut
 
             Dim pastedImg As System.Drawing.Imaging.Metafile
 
-            pastedImg = ClipboardMetafile.GetMetafile(hWnd)
+            pastedImg = ClipboardMetafile.GetEnhancedMetafile(hWnd)
 
             ' Nothing means no metafile came from the clipboard, and no file is written.
             If pastedImg IsNot Nothing Then pastedImg.Save(FileNameTextBox.Text, Wmf)

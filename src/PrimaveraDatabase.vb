@@ -164,7 +164,7 @@ Public Class PrimaveraDatabase
 
             ' Each key is read in its own Try, so a missing section or key falls back to its own
             ' default without affecting the others.
-            DatabaseADTB.Text = settingFile.FindSection("Primavera").FindKey("Database").Value()
+            DatabaseADTB.Text = settingFile.FindSection("Primavera").FindKey("Database").Value
         Catch
             DatabaseADTB.Text = "SERVER\PMDB"
         End Try
@@ -172,7 +172,7 @@ Public Class PrimaveraDatabase
 
             ' If the stored type is not one of the three items, SelectedItem stays Nothing and
             ' MSSQLServer is chosen. Changing the selection also switches the visible panel.
-            DataBaseTypeCB.SelectedItem = settingFile.FindSection("Primavera").FindKey("DatabaseType").Value()
+            DataBaseTypeCB.SelectedItem = settingFile.FindSection("Primavera").FindKey("DatabaseType").Value
             If (DataBaseTypeCB.SelectedItem Is Nothing) Then
                 DataBaseTypeCB.SelectedIndex = 0
             End If
@@ -181,13 +181,13 @@ Public Class PrimaveraDatabase
         End Try
         Try
 
-            DatabaseNameTB.Text = settingFile.FindSection("Primavera").FindKey("DBName").Value()
+            DatabaseNameTB.Text = settingFile.FindSection("Primavera").FindKey("DBName").Value
         Catch
             DatabaseNameTB.Text = "PMDB"
         End Try
         Try
 
-            UseNameTB.Text = settingFile.FindSection("Primavera").FindKey("User").Value()
+            UseNameTB.Text = settingFile.FindSection("Primavera").FindKey("User").Value
         Catch
             UseNameTB.Text = "sa"
         End Try
@@ -221,25 +221,25 @@ Public Class PrimaveraDatabase
 
         Try
 
-            settingFile.FindSection("Primavera").FindKey("Database").Value() = DatabaseADTB.Text
+            settingFile.FindSection("Primavera").FindKey("Database").Value = DatabaseADTB.Text
         Catch ex As Exception
             settingFile.FindSection("Primavera").Keys.Add(New ReadWriteINIFile.Key("Database", DatabaseADTB.Text))
         End Try
         Try
 
-            settingFile.FindSection("Primavera").FindKey("DatabaseType").Value() = CStr(DataBaseTypeCB.SelectedItem)
+            settingFile.FindSection("Primavera").FindKey("DatabaseType").Value = CStr(DataBaseTypeCB.SelectedItem)
         Catch ex As Exception
             settingFile.FindSection("Primavera").Keys.Add(New ReadWriteINIFile.Key("DatabaseType", CStr(DataBaseTypeCB.SelectedItem)))
         End Try
         Try
 
-            settingFile.FindSection("Primavera").FindKey("DBName").Value() = DatabaseNameTB.Text
+            settingFile.FindSection("Primavera").FindKey("DBName").Value = DatabaseNameTB.Text
         Catch ex As Exception
             settingFile.FindSection("Primavera").Keys.Add(New ReadWriteINIFile.Key("DBName", DatabaseNameTB.Text))
         End Try
         Try
 
-            settingFile.FindSection("Primavera").FindKey("User").Value() = UseNameTB.Text
+            settingFile.FindSection("Primavera").FindKey("User").Value = UseNameTB.Text
         Catch ex As Exception
             settingFile.FindSection("Primavera").Keys.Add(New ReadWriteINIFile.Key("User", UseNameTB.Text))
         End Try

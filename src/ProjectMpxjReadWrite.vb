@@ -16,6 +16,30 @@ Partial Public Class ProjectMpxjReadWrite
         SDEF
     End Enum
     ''' <summary>
+    ''' The file format read, finer than EnumProjectType: a product with one format shares its
+    ''' EnumProjectType value, and the other formats of MSProject, Primavera, PrimaveraNet and
+    ''' Powerproject follow SDEF.
+    ''' </summary>
+    Public Enum enstojibunaka
+        mpp = EnumProjectType.MSProject
+        PrimaveraXer = EnumProjectType.Primavera
+        primaveraNet = EnumProjectType.PrimaveraNet
+        ssrcADO = EnumProjectType.PrimaveraSqlite
+        Asta = EnumProjectType.Powerproject
+        PlannerXml = EnumProjectType.Planer
+        phoenix = EnumProjectType.Phoenix
+        fastrack = EnumProjectType.Fastrack
+        GanttProjectXml = EnumProjectType.GanttProject
+        TurboProject = EnumProjectType.TurboProject
+        SDEF = EnumProjectType.SDEF
+        XML
+        MPX
+        mpd
+        PrimaveraPMdb
+        primaveraNetOracle
+        AstaDataBase
+    End Enum
+    ''' <summary>
     ''' Used only for PrimaveraNet to choose the jTDS or the Oracle JDBC URL.
     ''' </summary>
     Public Enum EnumDataServerType
@@ -352,7 +376,7 @@ Partial Public Class ProjectMpxjReadWrite
                         ' 3, a level-1 summary gets 2, a level-2 summary gets 1, and every leaf
                         ' gets 0.
                         exproject.TimeItemJibie = maxtask - CType(aa.[get](i), net.sf.mpxj.Task).getOutlineLevel().intValue()
-                        exproject.TimeItemType = TimeItem.Timeitemtype.activity
+                        exproject.TimeItemType = ExcelPlanModule.TimeItemTypeEnum.NormalTimeItem
                         If planOwner.TimeItemLayouts.Count >= 3 Then
                             exproject.TimeItemLayoutName = planOwner.TimeItemLayouts(2)._name
                         End If
@@ -383,7 +407,7 @@ Partial Public Class ProjectMpxjReadWrite
                 exproject.TimeItemJibie = 0
             Else
                 exproject.TimeItemJibie = maxtask - CType(aa.[get](i), net.sf.mpxj.Task).getOutlineLevel().intValue()
-                exproject.TimeItemType = TimeItem.Timeitemtype.activity
+                exproject.TimeItemType = ExcelPlanModule.TimeItemTypeEnum.NormalTimeItem
                 If planOwner.TimeItemLayouts.Count >= 3 Then
                     exproject.TimeItemLayoutName = planOwner.TimeItemLayouts(2)._name
                 End If
@@ -452,7 +476,7 @@ Partial Public Class ProjectMpxjReadWrite
         ' ticks.
         newTimeItem.TimeItemPeriod = (newTimeItem.TimeItemEEndTime.Subtract(newTimeItem.TimeItemEStarTime)).Ticks
         If aa.getMilestone Then
-            newTimeItem.TimeItemType = TimeItem.Timeitemtype.milemarker
+            newTimeItem.TimeItemType = ExcelPlanModule.TimeItemTypeEnum.Milestone_Start
             newTimeItem.TimeItemLayoutName = planOwner.TimeItemLayouts(3)._name
         End If
         ' MPXJ constraint types are shared instances, so Is compares them. A type that matches
@@ -768,14 +792,14 @@ Partial Public Class ProjectMpxjReadWrite
         addwritelinkitem()
     End Sub
     ''' <summary>
-    ''' Maps the plan's background scale to default work units. Quarters, half-years and the mixed
-    ''' scales also map to YEARS, and other values leave the default.
+    ''' Maps the plan's background scale to default work units. Quarters also map to YEARS, and
+    ''' other values leave the default.
     ''' </summary>
     Private Sub chukoukanekeyhou(anfang As TimeResolution)
         Select Case anfang
-            Case TimeResolution.minutes, TimeResolution.mintue15, TimeResolution.mintue30, TimeResolution.mintue45
+            Case TimeResolution.minutes, TimeResolution.minutes10
                 mpxjfile.getProjectProperties().setDefaultWorkUnits(net.sf.mpxj.TimeUnit.MINUTES)
-            Case TimeResolution.hours, TimeResolution.hours2, TimeResolution.hours4
+            Case TimeResolution.hours, TimeResolution.hours3, TimeResolution.hours6
                 mpxjfile.getProjectProperties().setDefaultWorkUnits(net.sf.mpxj.TimeUnit.HOURS)
             Case TimeResolution.days
                 mpxjfile.getProjectProperties().setDefaultWorkUnits(net.sf.mpxj.TimeUnit.DAYS)
@@ -785,7 +809,7 @@ Partial Public Class ProjectMpxjReadWrite
                 mpxjfile.getProjectProperties().setDefaultWorkUnits(net.sf.mpxj.TimeUnit.MONTHS)
             Case TimeResolution.years
                 mpxjfile.getProjectProperties().setDefaultWorkUnits(net.sf.mpxj.TimeUnit.YEARS)
-            Case TimeResolution.quarters, TimeResolution.halfyears, TimeResolution.monthsByWeek, TimeResolution.monthsByDay, TimeResolution.daysbyHours
+            Case TimeResolution.quarters
                 mpxjfile.getProjectProperties().setDefaultWorkUnits(net.sf.mpxj.TimeUnit.YEARS)
             Case Else
         End Select
@@ -816,7 +840,7 @@ Partial Public Class ProjectMpxjReadWrite
         targetask.setLateFinish(datetimce4ms(targeitem.TimeItemLEndTime))
         targetask.setPercentageComplete(java.lang.Double.valueOf(targeitem.FinishPercentage * 100))
         Select Case targeitem.TimeItemType
-            Case TimeItem.Timeitemtype.milemarker, TimeItem.Timeitemtype.jumpmilemarker
+            Case ExcelPlanModule.TimeItemTypeEnum.Milestone_Start, ExcelPlanModule.TimeItemTypeEnum.Milestone_End
                 targetask.setMilestone(True)
             Case Else
 

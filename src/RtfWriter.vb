@@ -516,7 +516,7 @@ Public Class RtfWriter
         Dim r As Integer = 0
         Dim ganttline As Integer = 0
         Select Case Me.TimeResL
-            Case TimeResolution.years10, TimeResolution.years50, TimeResolution.years100
+            Case TimeResolution.years10, TimeResolution.years20, TimeResolution.years100
 
                 ' The opening upper-row label is written before the loop so the first cells
                 ' have a group label even when the range starts mid-group.
@@ -553,7 +553,7 @@ Public Class RtfWriter
                     ouinextyr = ouinextyr.AddYears(10)
                 Loop
 
-            Case TimeResolution.years1
+            Case TimeResolution.years
 
                 addrowtxt.cell(startgantt, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 1, TimeResolution), masspe.DateScaler)
 
@@ -594,7 +594,7 @@ Public Class RtfWriter
 
                 Loop
 
-            Case TimeResolution.months3
+            Case TimeResolution.quarters
 
 
                 addrowtxt.cell(startgantt, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 1, TimeResolution), masspe.DateScaler)
@@ -633,7 +633,7 @@ Public Class RtfWriter
                     ouinextyr = ouinextyr.AddMonths(3)
                 Loop
 
-            Case TimeResolution.months1
+            Case TimeResolution.months
 
 
                 addrowtxt.cell(startgantt, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 1, TimeResolution), masspe.DateScaler)
@@ -790,7 +790,7 @@ Public Class RtfWriter
                     ouinextyr = ouinextyr.AddHours(3)
                 Loop
 
-            Case TimeResolution.hours1
+            Case TimeResolution.hours
                 addrowtxt.cell(startgantt, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 3, TimeResolution), masspe.DateScaler)
 
                 addrowtxt.cell(startgantt, startgantt2 + r).Alignment = Align.Center
@@ -862,7 +862,7 @@ Public Class RtfWriter
                     ouinextyr = ouinextyr.AddMinutes(10)
                 Loop
 
-            Case TimeResolution.minutes1
+            Case TimeResolution.minutes
                 addrowtxt.cell(startgantt, startgantt2 + r).addParagraph().Text = ouinextyr.ToString("H:mm")
 
                 addrowtxt.cell(startgantt, startgantt2 + r).Alignment = Align.Center
@@ -968,13 +968,13 @@ Public Class RtfWriter
                     extimage.Margins(Direction.Left) = starteach * Me.columnwidth
                     extimage.Margins(Direction.Top) = (rowsheight1 * (1.0! - GanttBili)) / 2.0!
                     Select Case drawlayout._timeItemStyle
-                        Case TimeItemStyle.Arrow
+                        Case TimeItemStyle.SpanWithTimeInPoint
                             ' Arrow shapes are shifted left by the smaller of a third of the
                             ' height and a quarter of the width. For example, height 12 and
                             ' width 80 give 4.
                             Dim leftoffset As Integer = Math.Min(CInt(longganttbarlong / 3), CInt(ouirectw / 4))
                             extimage.Margins(Direction.Left) -= leftoffset
-                        Case TimeItemStyle.Diamond
+                        Case TimeItemStyle.Romb
                             ' Diamond shapes are shifted left by half the smaller of height
                             ' and width, divided by 0.866.
                             Dim x As Integer = CInt(Math.Min(longganttbarlong / 2, ouirectw / 2))
@@ -1001,10 +1001,10 @@ Public Class RtfWriter
                                 extimage.Margins(Direction.Left) = ouirectstart * Me.columnwidth
                                 extimage.Margins(Direction.Top) = (rowsheight1 * (1.0! - GanttBili)) / 2.0!
                                 Select Case useproject._timeItemStyle
-                                    Case TimeItemStyle.Arrow
+                                    Case TimeItemStyle.SpanWithTimeInPoint
                                         Dim leftoffset = Math.Min(longganttbarhigh / 3.0!, ganttw / 4.0!)
                                         extimage.Margins(Direction.Left) -= leftoffset
-                                    Case TimeItemStyle.Diamond
+                                    Case TimeItemStyle.Romb
                                         Dim x = Math.Min(longganttbarhigh / 2.0!, ganttw / 2.0!)
                                         x = CSng(x / 0.866)
                                         extimage.Margins(Direction.Left) -= x
