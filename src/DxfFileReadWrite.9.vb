@@ -248,6 +248,57 @@ Partial Public Class DxfFileReadWrite
 		End Select
 	End Sub
 
+	''' <summary>
+	''' Draws a bar layout into the rectangle whose top-left corner is (x, topY), growing right and
+	''' downward like DrawBackground: the outline in the frame colour and the fill in the layout
+	''' colour, hatched through ApplyHatchStyle when the brush is a hatch (a DXF solid has no
+	''' gradient, so gradients fill with the first colour). A Romb layout is drawn as a diamond,
+	''' every other style as the rectangle. Zero or negative sizes draw nothing.
+	''' </summary>
+	Private Sub DrawTimeItemLayout(ByVal tli As TimeItemLayout, ByVal x As Single, ByVal topY As Single, ByVal w As Single, ByVal h As Single)
+		If tli Is Nothing Or w <= 0 Or h <= 0 Then Exit Sub
+		' Corners in outline order.
+		Dim corners() As netDxf.Vector2
+		If tli._timeItemStyle = ExcelPlanModule.TimeItemStyle.Romb Then
+			corners = New netDxf.Vector2() {New netDxf.Vector2(x, topY - h / 2), New netDxf.Vector2(x + w / 2, topY), New netDxf.Vector2(x + w, topY - h / 2), New netDxf.Vector2(x + w / 2, topY - h)}
+		Else
+			corners = New netDxf.Vector2() {New netDxf.Vector2(x, topY), New netDxf.Vector2(x + w, topY), New netDxf.Vector2(x + w, topY - h), New netDxf.Vector2(x, topY - h)}
+		End If
+
+		Dim outline As New netDxf.Entities.LwPolyline
+		For Each c As netDxf.Vector2 In corners
+			outline.Vertexes.Add(New netDxf.Entities.LwPolylineVertex(c.X, c.Y))
+		Next
+		outline.IsClosed = True
+		outline.Color = New AciColor(tli._frameColor)
+		outline.Layer = _activityLayer
+
+		If tli._brushKind = ExcelPlanModule.BrushKind.HatchBrush Then
+			_document.AddEntity(outline)
+			Dim edges As New List(Of netDxf.Entities.EntityObject)
+			edges.Add(outline)
+			Dim paths As New List(Of netDxf.Entities.HatchBoundaryPath)
+			paths.Add(New netDxf.Entities.HatchBoundaryPath(edges))
+			Dim fillHatch As New netDxf.Entities.Hatch(netDxf.Entities.HatchPattern.Line, paths, False)
+			Me.ApplyHatchStyle(tli, fillHatch)
+			fillHatch.Layer = _activityLayer
+			_document.AddEntity(fillHatch)
+		Else
+			' A DXF SOLID fills its corners in the order 1, 2, 4, 3, so the third and fourth
+			' vertexes are the outline's fourth and third corners.
+			Dim fill As New netDxf.Entities.Solid
+			fill.FirstVertex = corners(0)
+			fill.SecondVertex = corners(1)
+			fill.ThirdVertex = corners(3)
+			fill.FourthVertex = corners(2)
+			fill.Color = New AciColor(tli._color)
+			fill.Layer = _activityLayer
+			_document.AddEntity(fill)
+			' The outline goes after the fill so that it stays visible.
+			_document.AddEntity(outline)
+		End If
+	End Sub
+
 	'Draw vector hatch
 	Private Sub ApplyHatchStyle(ByRef tli As TimeItemLayout, ByRef InHatch As Hatch)
 		' Angle and scale are set on the pattern chosen by the first Select, so that Select must

@@ -18,6 +18,31 @@ Imports Microsoft.VisualStudio.Tools.Applications.Runtime
 
 Partial Public Class ExcelPlanDraw
 
+    ' Where LoadTimeItems finds the bar layouts on the settings sheet, as
+    ' ExcelPlanFileWriter.2.LoadTimeItemLayouts reads them: the heading column searched, the
+    ' headings of the first and last rows, and one column per layout field.
+    Private ReadOnly HEAD_TIMEITEM_RC As String = Global.ResourceStrings3.StringTable.Get(826)
+    Private ReadOnly _LAYOUT_TIMEITEM As String = Global.ResourceStrings3.StringTable.Get(944)
+    Private ReadOnly _LAYOUT_TIMEITEM_IMG As String = Global.ResourceStrings3.StringTable.Get(974)
+    Private Const _LAYOUT_TIMEITEM_SIZE_C As Integer = 2
+    Private Const _LAYOUT_TIMEITEM_STYLE_C As Integer = 3
+    Private Const _LAYOUT_TIMEITEM_BRUSH_C As Integer = 4
+    Private Const _LAYOUT_TIMEITEM_COLOR_C As Integer = 6
+    Private Const _LAYOUT_TIMEITEM_FRAMECOLOR_C As Integer = 7
+    Private Const _LAYOUT_TIMEITEM_GRADIENT_C As Integer = 8
+    Private Const _LAYOUT_TIMEITEM_HATCHSTYLE_C As Integer = 9
+    Private Const _LAYOUT_TIMEITEM_SHADOW_C As Integer = 10
+    Private Const _LAYOUT_TIMEITEM_SHADOWCOLOR_C As Integer = 11
+    Private Const _LAYOUT_TIMEITEM_PERCENTCOLOR_C As Integer = 12
+    Private Const _LAYOUT_TIMEITEM_DRAWPERCENT_C As Integer = 13
+    Private Const _LAYOUT_TIMEITEM_PERCENTWIDTH_C As Integer = 14
+    Private Const _LAYOUT_TIMEITEM_HEIGHTIFF_C As Integer = 15
+    Private Const _LAYOUT_TIMEITEM_HEIGHT_C As Integer = 16
+    Private Const _LAYOUT_TIMEITEM_WIIMG_C As Integer = 17
+    Private Const _LAYOUT_TIMEITEM_IMGLAYOUT_C As Integer = 18
+    Private Const _LAYOUT_TIMEITEM_IMG_C As Integer = 19
+    Private Const _LAYOUT_TIMEITEM_STYLEDETAIL_C As Integer = 20
+
     ''' <summary>
     ''' Every value is looked up by the key in the first column of D:G. WorksheetFunction.VLookup
     ''' throws when no match is found, so one failed lookup skips all later assignments and shows

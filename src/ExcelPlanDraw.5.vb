@@ -8,6 +8,10 @@ Partial Public Class ExcelPlanDraw
 
 #End Region
 
+    ' The settings sheet's heading column: the section labels (字型设定, 起始列, 日历, ...) sit in
+    ' column 1, where WriteCalendarSettings also writes a missing one.
+    Private Const DefineColumnName As String = "A:A"
+
     Private Sub WriteItemRows()
         Dim eColFound As Integer, eRowFound As Integer
         Try

@@ -5,6 +5,10 @@ Imports ExcelPlanAddin.ExcelPlanModule
 
 Partial Public Class ExcelPlanFileWriter
 
+    ' Texts of the on/off flags on the settings sheet, as ExcelPlanFileWriter2.WriteInfo writes them.
+    Private Const _true As String = "True"
+    Private Const _false As String = "False"
+
     Public Sub WriteInfo()
 
 

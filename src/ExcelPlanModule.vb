@@ -195,7 +195,8 @@ Public Module ExcelPlanModule
         '首列是模板路径名
         Dim ExcelAddinFullPath As String = System.Reflection.Assembly.GetExecutingAssembly().CodeBase.ToString()
         Dim strTemp As String
-        ExcelAddinFullPath = Right(ExcelAddinFullPath, Len(ExcelAddinFullPath) - 8)
+        ' "file:///" goes; where paths start at "/", that slash stays.
+        ExcelAddinFullPath = Right(ExcelAddinFullPath, Len(ExcelAddinFullPath) - IIf(IO.Path.DirectorySeparatorChar = "/"c, 7, 8))
         strTemp = ExcelAddinFullPath
         Dim ab() As String = strTemp.Split("/"c)
         strTemp = ab(ab.Count - 1)

@@ -35,10 +35,5 @@ Friend Module ClipboardMetafile
 
         Return result
     End Function
-
-    ''' <summary>The enhanced metafile on the clipboard (GetEnhancedMetafile).</summary>
-    Public Function GetMetafile(ByVal hWnd As IntPtr) As Metafile
-        Return GetEnhancedMetafile(hWnd)
-    End Function
 End Module
 End Namespace

@@ -15,7 +15,7 @@ Namespace ExcelHost
         Private _addIn As ExcelPlanAddin.ThisAddIn
         Private ReadOnly _menu As New MenuStrip()
         Private ReadOnly _officeMenu As New ToolStripMenuItem("Office")
-        Private ReadOnly _ribbonTabs As New TabControl() With {.Dock = DockStyle.Top, .Height = 150}
+        Private ReadOnly _ribbonTabs As New TabControl() With {.Dock = DockStyle.Top, .Height = 136}
         Private ReadOnly _grid As New DataGridView() With {.Dock = DockStyle.Fill, .VirtualMode = True, .AllowUserToAddRows = False,
             .AllowUserToDeleteRows = False, .AllowUserToResizeRows = False, .RowHeadersWidth = 56}
         Private ReadOnly _sheetTabs As New ToolStrip() With {.Dock = DockStyle.Bottom, .GripStyle = ToolStripGripStyle.Hidden}
@@ -41,7 +41,7 @@ Namespace ExcelHost
             _menu.Items.Add(fileMenu)
             _menu.Items.Add(_officeMenu)
             For Each h In {"Name", "Kind", "Left", "Top", "Width", "Height", "Fill", "Line", "Text"}
-                _shapes.Columns.Add(h, If(h = "Name" OrElse h = "Text", 110, 60))
+                _shapes.Columns.Add(h, If(h = "Name" OrElse h = "Text" OrElse h = "Kind", 110, 56))
             Next
             Dim split As New SplitContainer() With {.Dock = DockStyle.Fill, .Orientation = Orientation.Vertical}
             split.Panel1.Controls.Add(_grid)
@@ -120,6 +120,10 @@ Namespace ExcelHost
 
         Private Sub RefreshAll()
             _refreshPosted = False
+            Dim focused As Control = ActiveControl
+            While TypeOf focused Is ContainerControl AndAlso DirectCast(focused, ContainerControl).ActiveControl IsNot Nothing
+                focused = DirectCast(focused, ContainerControl).ActiveControl
+            End While
             Try
                 BuildRibbon()
                 ShowSheet()
@@ -127,6 +131,7 @@ Namespace ExcelHost
             Catch ex As Exception
                 ShowError(ex)
             End Try
+            If focused IsNot Nothing AndAlso Not focused.IsDisposed AndAlso focused.CanFocus Then focused.Focus()
         End Sub
 
         ' ---- ribbon -------------------------------------------------------------------------------------
@@ -299,7 +304,7 @@ Namespace ExcelHost
                 If _grid.RowCount <> rows Then
                     _grid.RowCount = rows
                     For r As Integer = 0 To rows - 1
-                        _grid.Rows(r).HeaderCell.Value = (r + 1).ToString()
+                        _grid.Rows(r).HeaderCell.Value = "   " & (r + 1)
                     Next
                 End If
                 ' The grid shows the sheet's selection.
@@ -313,7 +318,7 @@ Namespace ExcelHost
                         Next
                     Next
                 End If
-                _status.Text = ws.Name & "!" & If(sel Is Nothing, "", sel.Address(False, False))
+                _status.Text = wb.FullName & "  -  " & ws.Name & "!" & If(sel Is Nothing, "", sel.Address(False, False))
                 _grid.Invalidate()
             Finally
                 _loading = False

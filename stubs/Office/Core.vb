@@ -174,6 +174,33 @@ Namespace Microsoft.Office.Core
         Public Sub New(id As Integer)
             MyBase.New(id)
         End Sub
+        Public Event Click(Ctrl As CommandBarButton, ByRef CancelDefault As Boolean)
+        ' What a click on the button does: raises Click.
+        Public Sub Execute()
+            Dim cancel As Boolean = False
+            RaiseEvent Click(Me, cancel)
+        End Sub
+    End Class
+
+    Public Enum MsoControlType
+        msoControlButton = 1
+        msoControlPopup = 10
+    End Enum
+
+    ' The controls of a command bar or popup; Add makes a button or a popup.
+    Public Class CommandBarControls
+        Inherits System.Collections.ObjectModel.Collection(Of CommandBarControl)
+        Public Overloads Function Add(Optional Type As Object = Nothing, Optional Id As Object = Nothing, Optional Parameter As Object = Nothing, Optional Before As Object = Nothing, Optional Temporary As Object = Nothing) As CommandBarControl
+            Dim newId As Integer = If(Id Is Nothing, 1, CInt(Id))
+            Dim c As CommandBarControl
+            If Type IsNot Nothing AndAlso CInt(Type) = MsoControlType.msoControlPopup Then
+                c = New CommandBarPopup(newId)
+            Else
+                c = New CommandBarButton(newId)
+            End If
+            MyBase.Add(c)
+            Return c
+        End Function
     End Class
 
     Public Class CommandBarPopup
@@ -181,11 +208,29 @@ Namespace Microsoft.Office.Core
         Public Sub New(id As Integer)
             MyBase.New(id)
         End Sub
+        Public ReadOnly Property Controls As New CommandBarControls
+    End Class
+
+    Public Class CommandBar
+        Public Sub New(name As String)
+            Me.Name = name
+        End Sub
+        Public ReadOnly Property Name As String
+        Public ReadOnly Property Controls As New CommandBarControls
     End Class
 
     ''' <summary>Excel's command bars: controls are found by Id, one object per Id, kept for the session.</summary>
     Public Class CommandBars
         Private ReadOnly _controls As New Dictionary(Of Integer, CommandBarControl)
+        Private ReadOnly _bars As New Dictionary(Of String, CommandBar)(StringComparer.OrdinalIgnoreCase)
+        ' A command bar by name ("Cell" is the cell context menu), one object per name.
+        Default Public ReadOnly Property Item(Index As Object) As CommandBar
+            Get
+                Dim name As String = CStr(Index)
+                If Not _bars.ContainsKey(name) Then _bars(name) = New CommandBar(name)
+                Return _bars(name)
+            End Get
+        End Property
         Public Function FindControl(Optional Type As Object = Nothing, Optional Id As Object = Nothing, Optional Tag As Object = Nothing, Optional Visible As Object = Nothing) As CommandBarControl
             If Id Is Nothing Then Return Nothing
             Dim key As Integer = CInt(Id)

@@ -1,0 +1,144 @@
+Imports System.IO
+Imports Microsoft.Office.Interop.Excel
+Imports Xunit
+Imports ExcelPlanAddin
+
+''' <summary>The add-in's start and its jobs without a plan, through its own handlers on the Excel stand-in.</summary>
+<Collection("AddIn")>
+Public Class AddInTests
+    Private ReadOnly fx As AddInFixture
+
+    Public Sub New(fixture As AddInFixture)
+        fx = fixture
+    End Sub
+
+    ''' <summary>Sets (or, with Nothing, deletes) a value under HKCU\Software\ExcelPlan; gives back the old one.</summary>
+    Friend Shared Function SwapRegistryValue(name As String, value As String) As String
+        Dim old As String = ExcelPlanModule.GetRegistValue(name)
+        If value Is Nothing Then
+            Using key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\ExcelPlan", True)
+                key.DeleteValue(name, False)
+            End Using
+        Else
+            ExcelPlanModule.SetRegistValue(name, value)
+        End If
+        Return old
+    End Function
+
+    <Fact>
+    Public Sub Start_LeavesTheAddInUnlicensedWithItsRibbonJoined()
+        Assert.Empty(fx.StartDialogs)
+        Assert.Equal(0, ExcelPlanModule.licright)
+        Assert.Same(fx.AddIn, ExcelPlanAddin.Access.AddInAccessor.ThisAddIn)
+        Dim ribbon As ExcelPlanRibbon = fx.Ribbon
+        Assert.NotNull(ribbon)
+        Assert.True(fx.AddIn.Ribbons.Any(Function(r) r Is ribbon))
+    End Sub
+
+    ''' <summary>
+    ''' NewPlanMenu makes a workbook from the shipped template; WorkbookOpen recognises it as a plan,
+    ''' and the ExcelPlanDraw constructor, which looks its sheets up by hidden code names, refuses it
+    ''' with its own message and closes it (design.md "Hidden strings").
+    ''' </summary>
+    <Fact>
+    Public Sub NewPlanMenu_MakesThePlanWorkbookThatTheDrawConstructorRefusesAndCloses()
+        Dim template As String = Path.Combine(Path.GetDirectoryName(GetType(ThisAddIn).Assembly.Location), "ExcelPlanTemp.xltx")
+        Assert.True(File.Exists(template), "the template ships beside the add-in: " & template)
+        Dim old As String = SwapRegistryValue("ExcelTemplatePath", template)
+        Dim opened As Workbook = Nothing
+        Dim onOpen As Microsoft.Office.Interop.Excel.Application.WorkbookOpenEventHandler = Sub(wb) opened = wb
+        AddHandler fx.App.WorkbookOpen, onOpen
+        Try
+            Dim books As Integer = fx.App.Workbooks.Count
+            Using d As New DialogCloser()
+                fx.Ribbon.NewPlanMenu.PerformClick()
+                Assert.NotNull(opened)
+                Assert.True(ExcelPlanModule.IsExcelPlan(opened))
+                Assert.Equal(ResourceStrings4.ResourceLookup.Get(440), d.Messages.FirstOrDefault())
+                Assert.Equal(ResourceStrings4.ResourceLookup.Get(454), d.Dialogs(0).Caption)
+            End Using
+            Assert.Equal(books, fx.App.Workbooks.Count)
+            Assert.Null(ExcelPlanModule.GetActiveExcelPlanDraw())
+        Finally
+            RemoveHandler fx.App.WorkbookOpen, onOpen
+            SwapRegistryValue("ExcelTemplatePath", old)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub RibbonButtonClick_ReachesItsHandler()
+        Using d As New DialogCloser()
+            fx.Ribbon.AbortButton.PerformClick()
+            Assert.Contains(d.Dialogs, Function(s) s.FormType = GetType(AboutBox).Name)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' SheetActivate: a sheet with code name Sheet2 shows the add-in's cell menu and routes the
+    ''' delete-sheet control (Id 847) to the add-in's macro; any other sheet undoes both. Without a
+    ''' plan, InsertBt leaves the Sheet2 rows as they are.
+    ''' </summary>
+    <Fact>
+    Public Sub SheetActivate_OnSheet2ShowsTheCellMenu_AndInsertNeedsAPlan()
+        Dim wb As Workbook = fx.App.Workbooks.Add()
+        Try
+            Dim first As Worksheet = CType(wb.ActiveSheet, Worksheet)
+            Dim planSheet As Worksheet = CType(wb.Worksheets.Add(), Worksheet)
+            Assert.Equal("Sheet2", planSheet.CodeName)
+            Assert.True(ChangeExcelMenu.newCellMenu.Visible)
+            Assert.Equal(ChangeExcelMenu.KeyActionCatchDelSheet, fx.App.CommandBars.FindControl(Id:=847).OnAction)
+            Assert.False(fx.Ribbon.PlanTab.Visible)
+
+            first.Activate()
+            Assert.False(ChangeExcelMenu.newCellMenu.Visible)
+            Assert.Equal("", fx.App.CommandBars.FindControl(Id:=847).OnAction)
+
+            planSheet.Activate()
+            planSheet.Range("A8").Value = "row 8"
+            fx.App.UserSelect(planSheet.Range("A8"))
+            Using d As New DialogCloser()
+                fx.Ribbon.InsertBt.PerformClick()
+                Assert.Empty(d.Dialogs)
+            End Using
+            Assert.Equal("row 8", planSheet.Range("A8").Value)
+        Finally
+            wb.Close(False)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The settings sheet's row lookup: Match on column A finds a label's row; a missing label is
+    ''' written below the last used row of the sheet (Find "*" backwards by rows) and that row given.
+    ''' </summary>
+    <Fact>
+    Public Sub RowFromMatchString_FindsOrAppendsTheLabel()
+        Dim wb As Workbook = fx.App.Workbooks.Add()
+        Try
+            Dim ws As Worksheet = CType(wb.ActiveSheet, Worksheet)
+            ws.Range("A1").Value = "<calendar>"
+            ws.Range("A3").Value = "<legend>"
+            ws.Range("C5").Value = 7
+            Assert.Equal(3, ExcelPlanModule.GetRowFromMatchString(ws, "<legend>"))
+            Assert.Equal(6, ExcelPlanModule.GetRowFromMatchString(ws, "<TimeItemTextLayout>"))
+            Assert.Equal("<TimeItemTextLayout>", ws.Range("A6").Value)
+        Finally
+            wb.Close(False)
+        End Try
+    End Sub
+
+    ''' <summary>The licence stays 0 with no key and with a wrong key, in both places the start reads it.</summary>
+    <Theory>
+    <InlineData("excelplanlicense", Nothing)>
+    <InlineData("excelplanlicense", "0123456789ABCDEF0123456789ABCDEF")>
+    <InlineData("Lic", Nothing)>
+    <InlineData("Lic", "0123456789ABCDEF0123456789ABCDEF")>
+    Public Sub Licence_NoKeyOrWrongKeyGivesZero(valueName As String, storedKey As String)
+        Dim old As String = SwapRegistryValue(valueName, storedKey)
+        Try
+            Dim level As Integer = If(valueName = "Lic", Registration.LicenseChecker.ReadReg(), ExcelPlanModule.getlicright())
+            Assert.Equal(0, level)
+        Finally
+            SwapRegistryValue(valueName, old)
+        End Try
+    End Sub
+End Class

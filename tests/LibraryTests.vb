@@ -1,0 +1,79 @@
+Imports System.IO
+Imports System.Reflection
+Imports Xunit
+Imports ExcelPlanAddin
+
+''' <summary>Library work through the add-in's own code, up to where that code shows the result.</summary>
+<Collection("AddIn")>
+Public Class LibraryTests
+
+    Private Shared Function TempFile(name As String) As String
+        Dim dir As String = Path.Combine(Path.GetTempPath(), "ExcelPlanAddin.Tests", Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(dir)
+        Return Path.Combine(dir, name)
+    End Function
+
+    ''' <summary>
+    ''' An import picks its reader by the file's extension: an MPX file named .mpx is read and the
+    ''' job goes on to write into the plan, which without a plan ends in Writeintoplan's message;
+    ''' the same text named .mpp goes to the MPP reader, which cannot read it here.
+    ''' </summary>
+    <Theory>
+    <InlineData("plan.mpx", "Writeintoplan")>
+    <InlineData("plan.mpp", "ReadProject")>
+    Public Sub MsProjectImport_PicksTheReaderByExtension(fileName As String, stopsIn As String)
+        Dim file As String = TempFile(fileName)
+        IO.File.WriteAllText(file, "MPX,Microsoft Project for Windows,4.0,ANSI" & vbCrLf &
+                                   "61,1,3,50,51" & vbCrLf &
+                                   "70,Pour the slab,1,2024-01-02 08:00,2024-01-05 17:00" & vbCrLf)
+        Dim reader As New ProjectMpxjReadWrite(ExcelPlanModule.GetActiveExcelPlanDraw(), file)
+        reader.ProjectType = ProjectMpxjReadWrite.EnumProjectType.MSProject
+        Using d As New DialogCloser()
+            reader.ReadProject()
+            Assert.Equal(stopsIn, Assert.Single(d.Dialogs).Caption)
+        End Using
+    End Sub
+
+    Private Shared Sub RaiseClick(button As Windows.Forms.Button)
+        GetType(Windows.Forms.Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(button, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>
+    ''' The Primavera database dialog's Link button lists the projects of a SQLite database (the
+    ''' project WBS node's name, else the short name), the first one selected; with a required box
+    ''' empty it lists nothing and says so.
+    ''' </summary>
+    <Fact>
+    Public Sub PrimaveraDatabase_LinkListsTheProjectsOfASqliteFile()
+        Dim db As String = TempFile("p6.db")
+        SQLitePCL.raw.SetProvider(New SQLitePCL.SQLite3Provider_e_sqlite3())
+        Using cn As New Microsoft.Data.Sqlite.SqliteConnection("Data Source=" & db)
+            cn.Open()
+            Using cmd = cn.CreateCommand()
+                cmd.CommandText = "CREATE TABLE PROJECT (proj_id INTEGER, proj_short_name TEXT);" &
+                    "CREATE TABLE PROJWBS (wbs_id INTEGER, proj_id INTEGER, parent_wbs_id INTEGER, wbs_short_name TEXT, wbs_name TEXT, seq_num INTEGER, proj_node_flag TEXT);" &
+                    "INSERT INTO PROJECT VALUES (2, 'TUN'), (1, 'BRG');" &
+                    "INSERT INTO PROJWBS VALUES (10, 1, NULL, 'BRG', 'Bridge', 1, 'Y'), (11, 1, 10, 'D', 'Deck', 1, 'N');"
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+        Microsoft.Data.Sqlite.SqliteConnection.ClearAllPools()
+
+        Using form As New PrimaveraDatabase(), d As New DialogCloser()
+            form.DataBaseTypeCB.SelectedItem = "SQLite"
+            form.FileNameTextBox.Text = db
+            form.DatabaseADTB.Text = "local"
+            form.DatabaseNameTB.Text = "PMDB"
+            form.UseNameTB.Text = "sa"
+            RaiseClick(form.LinkBT)
+            Assert.Empty(d.Dialogs)
+            Assert.Equal({"Bridge", "TUN"}, form.LinkCB.Items.Cast(Of Object)().Select(Function(o) o.ToString()).ToArray())
+            Assert.Equal("Bridge", form.LinkCB.SelectedItem.ToString())
+
+            form.UseNameTB.Text = ""
+            RaiseClick(form.LinkBT)
+            Assert.Empty(form.LinkCB.Items)
+            Assert.Single(d.Messages)
+        End Using
+    End Sub
+End Class
