@@ -458,9 +458,9 @@ Public Module ExcelPlanModule
             Case TimeResolution.years
                 Return New Date(IIf(issmall, adatetime.Year, adatetime.Year + 1), 1, 1, 0, 0, 0)
             Case TimeResolution.quarters
-                Return New Date(adatetime.Year, Int(adatetime.Month / 3 - 0.01) * 3 + 1, IIf(issmall, 1, (adatetime.AddMonths(1).Ticks - adatetime.Ticks) / 864000000000), 0, 0, 0)
+                Return New Date(adatetime.Year, Int(adatetime.Month / 3 - 0.01) * 3 + 1, IIf(issmall, 1, Date.DaysInMonth(adatetime.Year, Int(adatetime.Month / 3 - 0.01) * 3 + 1)), 0, 0, 0)
             Case TimeResolution.months
-                Return New Date(adatetime.Year, adatetime.Month, IIf(issmall, 1, (adatetime.AddMonths(1).Ticks - adatetime.Ticks) / 864000000000), 0, 0, 0)
+                Return New Date(adatetime.Year, adatetime.Month, IIf(issmall, 1, Date.DaysInMonth(adatetime.Year, adatetime.Month)), 0, 0, 0)
             Case TimeResolution.weeks
                 If issmall = True Then
                     GetIntDateTime = adatetime.AddDays(IIf((adatetime.DayOfWeek >= firstday), firstday - adatetime.DayOfWeek, firstday - adatetime.DayOfWeek - 7))

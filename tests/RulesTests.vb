@@ -47,6 +47,8 @@ Public Class RulesTests
     <InlineData(TimeResolution.years, False, "2024-05-15 13:47:30", "2025-01-01")>
     <InlineData(TimeResolution.quarters, True, "2024-05-15 13:47:30", "2024-04-01")>
     <InlineData(TimeResolution.months, True, "2024-05-15 13:47:30", "2024-05-01")>
+    <InlineData(TimeResolution.months, False, "2024-01-31 13:47:30", "2024-01-31")>
+    <InlineData(TimeResolution.quarters, False, "2024-05-15 13:47:30", "2024-04-30")>
     <InlineData(TimeResolution.weeks, True, "2024-05-15 13:47:30", "2024-05-13")>
     <InlineData(TimeResolution.weeks, False, "2024-05-15 13:47:30", "2024-05-19 23:59:59")>
     <InlineData(TimeResolution.weeks, True, "2024-05-19 10:00", "2024-05-13")>
