@@ -173,6 +173,7 @@ Namespace ExcelHost
                     If t Is selected Then _ribbonTabs.SelectedTab = page
                 Next
             Next
+            If _ribbonTabs.TabPages.Count = 0 Then _ribbonTabs.TabPages.Add(New TabPage("(no ribbon tab is visible now)"))
         End Sub
 
         ''' <summary>A group's controls in columns of three, as the ribbon lays out small controls.</summary>
