@@ -173,9 +173,6 @@ Namespace net.sf.mpxj
         Friend Sub New(day As Day)
             _day = day
         End Sub
-        Public Function getDay() As Day
-            Return _day
-        End Function
         Public Sub addRange(range As DateRange)
             Ranges.Add(range)
         End Sub
@@ -199,9 +196,6 @@ Namespace net.sf.mpxj
         Public Function isWorkingDay(day As Day) As Boolean
             Dim w As Boolean
             Return WorkingDays.TryGetValue(day, w) AndAlso w
-        End Function
-        Public Function getDateRange() As DateRange
-            Return _range
         End Function
         Public Sub setDateRange(range As DateRange)
             _range = range
@@ -260,15 +254,9 @@ Namespace net.sf.mpxj
         Public Sub setAutoWBS(value As Boolean)
             _autoWBS = value
         End Sub
-        Public Function getAutoWBS() As Boolean
-            Return _autoWBS
-        End Function
         Public Sub setAutoTaskID(value As Boolean)
             _autoTaskID = value
         End Sub
-        Public Function getAutoTaskID() As Boolean
-            Return _autoTaskID
-        End Function
     End Class
 
     Public Class ProjectProperties
@@ -433,9 +421,6 @@ Namespace net.sf.mpxj
         Public Sub setWBS(value As String)
             _wbs = value
         End Sub
-        Public Function getWBSLevel() As String
-            Return _wbsLevel
-        End Function
         Public Sub setWBSLevel(value As String)
             _wbsLevel = value
         End Sub

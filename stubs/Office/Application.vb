@@ -10,10 +10,9 @@
 '   app.Workbooks.Add() / .Add(templatePath) / .Open(path), workbook.Save() / .SaveAs(path) / .Close()
 '                                New, New from template, Open, Save and Close.
 '   worksheet.GetUsedCells()     every cell that holds a value (one-cell ranges: .Row, .Column, .Value, .Text, .Font, .Interior, ...);
-'   worksheet.GetMergedAreas()   the merged areas;
 '   For Each s As Shape In worksheet.Shapes
 '                                the shapes: .Name, .Type, .AutoShapeType, .Left/.Top/.Width/.Height, .Fill.ForeColor.RGB,
-'                                .Line.ForeColor.RGB, .TextFrame.AllText, .GetPoints(), .Render() (a bitmap of the shape).
+'                                .Line.ForeColor.RGB, .TextFrame.AllText.
 '   range.Left/.Top/.Width/.Height, range.ColumnWidth/.RowHeight, range.EntireRow.Hidden give the grid's layout in points.
 Imports System.Runtime.InteropServices
 Imports System.Drawing

@@ -175,11 +175,6 @@ Namespace Microsoft.Office.Core
             MyBase.New(id)
         End Sub
         Public Event Click(Ctrl As CommandBarButton, ByRef CancelDefault As Boolean)
-        ' What a click on the button does: raises Click.
-        Public Sub Execute()
-            Dim cancel As Boolean = False
-            RaiseEvent Click(Me, cancel)
-        End Sub
     End Class
 
     Public Enum MsoControlType

@@ -201,12 +201,6 @@ Namespace Microsoft.Office.Interop.Excel
             End Get
         End Property
 
-        Public ReadOnly Property EntireColumn As Range
-            Get
-                Return New Range(Sheet, 1, C1, A1.MaxRows, C2, RangeKind.Columns)
-            End Get
-        End Property
-
         Public Function Offset(Optional RowOffset As Object = Nothing, Optional ColumnOffset As Object = Nothing) As Range
             Dim dr As Integer = If(A1.IsMissing(RowOffset), 0, CInt(RowOffset))
             Dim dc As Integer = If(A1.IsMissing(ColumnOffset), 0, CInt(ColumnOffset))
@@ -515,24 +509,6 @@ Namespace Microsoft.Office.Interop.Excel
             Sheet.Merges.RemoveAll(Function(m) m(0) <= R2 AndAlso m(2) >= R1 AndAlso m(1) <= C2 AndAlso m(3) >= C1)
         End Sub
 
-        Public Property MergeCells As Object
-            Get
-                Dim m As Integer() = Sheet.MergeAreaOf(R1, C1)
-                Return m IsNot Nothing
-            End Get
-            Set(v As Object)
-                If CBool(v) Then Merge() Else UnMerge()
-            End Set
-        End Property
-
-        Public ReadOnly Property MergeArea As Range
-            Get
-                Dim m As Integer() = Sheet.MergeAreaOf(R1, C1)
-                If m Is Nothing Then Return New Range(Sheet, R1, C1, R1, C1)
-                Return New Range(Sheet, m(0), m(1), m(2), m(3))
-            End Get
-        End Property
-
         ' ---- clearing, inserting, deleting -------------------------------------------------------
 
         ''' <summary>Clears values, formats and merges.</summary>
@@ -542,22 +518,6 @@ Namespace Microsoft.Office.Interop.Excel
                 Sheet.Store.Remove(k)
             Next
             Sheet.Application.ObjectModelChanged(Me)
-            Return True
-        End Function
-
-        Public Function ClearContents() As Object
-            For Each k In StoredKeys()
-                Sheet.Store(k).Value = Nothing
-            Next
-            Sheet.Application.ObjectModelChanged(Me)
-            Return True
-        End Function
-
-        Public Function ClearFormats() As Object
-            For Each k In StoredKeys()
-                Dim v As Object = Sheet.Store(k).Value
-                Sheet.Store(k) = New Cell() With {.Value = v}
-            Next
             Return True
         End Function
 
@@ -753,14 +713,6 @@ Namespace Microsoft.Office.Interop.Excel
                     If li.Level < 7 Then li.Level += 1
                 Next
             End If
-            Return True
-        End Function
-
-        Public Function Ungroup() As Object
-            For r As Integer = R1 To R2
-                Dim li As LineInfo = Sheet.Row(r, False)
-                If li IsNot Nothing AndAlso li.Level > 0 Then li.Level -= 1
-            Next
             Return True
         End Function
 

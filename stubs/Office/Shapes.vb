@@ -242,11 +242,6 @@ Namespace Microsoft.Office.Interop.Excel
             End Set
         End Property
 
-        ''' <summary>For the host: the points of a line, polyline or freeform (sheet coordinates in points); Nothing for other shapes.</summary>
-        Public Function GetPoints() As PointF()
-            Return If(_points Is Nothing, Nothing, DirectCast(_points.Clone(), PointF()))
-        End Function
-
         Friend Sub SetPoints(pts As PointF())
             _points = pts
         End Sub
@@ -326,7 +321,7 @@ Namespace Microsoft.Office.Interop.Excel
         End Function
 
         ''' <summary>Draws the shape on a bitmap of its own size (96 dpi: 4/3 pixels per point), the line weight as margin.</summary>
-        Public Function Render() As Bitmap
+        Friend Function Render() As Bitmap
             Dim k As Single = 4.0F / 3.0F
             Dim lw As Single = If(Line.Visible = MsoTriState.msoFalse, 0, CSng(Line.Weight))
             Dim pad As Single = lw / 2

@@ -368,13 +368,6 @@ Namespace Microsoft.Office.Interop.Excel
             Return "'" & n.Replace("'", "''") & "'"
         End Function
 
-        Public ReadOnly Property RefersToRange As Range
-            Get
-                If Target Is Nothing Then Throw A1.ExcelError("Application-defined or object-defined error")
-                Return Target
-            End Get
-        End Property
-
         Public Sub Delete()
             _names.List.Remove(Me)
         End Sub

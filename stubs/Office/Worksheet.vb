@@ -308,15 +308,6 @@ Namespace Microsoft.Office.Interop.Excel
             Return result
         End Function
 
-        ''' <summary>For the host: the merged areas, as ranges.</summary>
-        Public Function GetMergedAreas() As List(Of Range)
-            Dim result As New List(Of Range)
-            For Each m In Merges
-                result.Add(New Range(Me, m(0), m(1), m(2), m(3)))
-            Next
-            Return result
-        End Function
-
         ' ---- cell store -------------------------------------------------------------------------
 
         Friend Function GetCell(r As Integer, c As Integer) As Cell
@@ -555,7 +546,6 @@ Namespace Microsoft.Office.Interop.Excel
             _sheet = sheet
         End Sub
         Public Property SummaryRow As XlSummaryRow = XlSummaryRow.xlSummaryBelow
-        Public Property SummaryColumn As Object = 1
         ''' <summary>Shows outline levels up to RowLevels (rows of deeper levels are hidden, the others shown).</summary>
         Public Function ShowLevels(Optional RowLevels As Object = Nothing, Optional ColumnLevels As Object = Nothing) As Object
             If Not A1.IsMissing(RowLevels) Then
