@@ -2588,7 +2588,7 @@ l:
                                     For p As Integer = 0 To a.Item(k).AOATimeItems.Count - 1
                                         ' Two items clash when each one's Item(0) is below the
                                         ' other's Item(4).
-                                        If a.Item(ki).AOATimeItems(j).Item(4) > a.Item(k).AOATimeItems(p).Item(0) And a.Item(ki).AOATimeItems(j).Item(0) < a.Item(k).AOATimeItems(p).Item(4) Then
+                                        If a.Item(ki).AOATimeItems(j)(4) > a.Item(k).AOATimeItems(p)(0) And a.Item(ki).AOATimeItems(j)(0) < a.Item(k).AOATimeItems(p)(4) Then
                                             tj = False
                                             Exit For
                                         End If
@@ -2612,7 +2612,7 @@ l:
                                 If Not a.Item(ktl).AOATimeItems.Item(0).CoordinateY = a.Item(ki).AOATimeItems(j).HeadPoint.AOATimeItem.CoordinateY And Not a.Item(ktl).AOATimeItems.Item(0).CoordinateY = a.Item(ki).AOATimeItems(j).EndPoint.AOATimeItem.CoordinateY Then
                                     tj = True
                                     For p As Integer = 0 To a.Item(ktl).AOATimeItems.Count - 1
-                                        If a.Item(ki).AOATimeItems(j).Item(4) > a.Item(ktl).AOATimeItems(p).Item(0) And a.Item(ki).AOATimeItems(j).Item(0) < a.Item(ktl).AOATimeItems(p).Item(4) Then
+                                        If a.Item(ki).AOATimeItems(j)(4) > a.Item(ktl).AOATimeItems(p)(0) And a.Item(ki).AOATimeItems(j)(0) < a.Item(ktl).AOATimeItems(p)(4) Then
                                             tj = False
                                         End If
                                     Next p

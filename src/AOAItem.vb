@@ -552,15 +552,6 @@ Public Class AOATimeItem
         End Set
     End Property
 
-    ''' <summary>
-    ''' The x coordinate with this index, read by name (the default property CoordinateX).
-    ''' </summary>
-    Public ReadOnly Property Item(ByVal index As Integer) As Integer
-        Get
-            Return CoordinateX(index)
-        End Get
-    End Property
-
     Public Property CoordinateY() As Integer
         Get
             Return _coordinateY

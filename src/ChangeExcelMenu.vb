@@ -12,7 +12,7 @@ Public Module ChangeExcelMenu
     Public Const KeyActionCatchDelSheet As String = "MyDelSht"
     ' Code name of the plan's data sheet (the sheet ThisAddIn watches as "Sheet2").
     Public Const dataWorkSheetName As String = "Sheet2"
-    Public Const DisableDeleteSPsDailog As String = "The plan sheet cannot be deleted."
+    Public Const DisableDeleteSPsDailog As String = "计划表不能删除。"
 
     ''' <summary>
     ''' Adds the add-in's popup to Excel's cell context menu, with one button that opens the
@@ -23,7 +23,7 @@ Public Module ChangeExcelMenu
         newCellMenu = CType(cellBar.Controls.Add(Type:=MsoControlType.msoControlPopup, Temporary:=True), CommandBarPopup)
         newCellMenu.Caption = "ExcelPlan"
         newCellMenu_TimeItem = CType(newCellMenu.Controls.Add(Type:=MsoControlType.msoControlButton, Temporary:=True), CommandBarButton)
-        newCellMenu_TimeItem.Caption = "Task settings..."
+        newCellMenu_TimeItem.Caption = "任务设置..."
         AddHandler newCellMenu_TimeItem.Click, AddressOf MyAddDateItem
     End Sub
     Private Sub MyAddDateItem(ByVal Cancel As CommandBarButton, ByRef Handled As Boolean)

@@ -28,11 +28,11 @@ Public Class DateScaler
     ''' hour 0 to 23. The constructor shows all of them.
     ''' </summary>
     Private m_bDisplayDay(6) As Boolean
+    Private m_bDisplayHour(23) As Boolean
     ' Defaults of a new scaler: the marker font family and the year and month suffixes.
     Private Const DefaultFontStyle As String = "Arial"
     Private Const YearLocalLabel As String = "年"
     Private Const MonthLocalLabel As String = "月"
-    Private m_bDisplayHour(23) As Boolean
     Public Sub New()
         m_lDateResolution = TimeResolution.days
         m_BackColor = Color.White

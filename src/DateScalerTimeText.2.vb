@@ -50,34 +50,34 @@ Partial Class DateScalerTimeText
 
         '格式化单位长度等方面的内容
         If _planDraw.TimeUnit = TimeResolution.years Then
-            TimeUnitCB.SelectedItem = My.Resources.DateMetric_years
+            TimeUnitCB.SelectedItem = ("年")
         End If
         If _planDraw.TimeUnit = TimeResolution.quarters Then
-            TimeUnitCB.SelectedItem = My.Resources.DateMetric_quarters
+            TimeUnitCB.SelectedItem = ("季度")
         End If
         If _planDraw.TimeUnit = TimeResolution.months Then
-            TimeUnitCB.SelectedItem = My.Resources.DateMetric_months
+            TimeUnitCB.SelectedItem = ("月")
         End If
         If _planDraw.TimeUnit = TimeResolution.weeks Then
-            TimeUnitCB.SelectedItem = My.Resources.DateMetric_weeks
+            TimeUnitCB.SelectedItem = ("周")
         End If
         If _planDraw.TimeUnit = TimeResolution.days Then
-            TimeUnitCB.SelectedItem = My.Resources.DateMetric_days
+            TimeUnitCB.SelectedItem = ("天")
         End If
         If _planDraw.TimeUnit = TimeResolution.hours6 Then
-            TimeUnitCB.SelectedItem = My.Resources.DateMetric_6hours
+            TimeUnitCB.SelectedItem = ("6小时")
         End If
         If _planDraw.TimeUnit = TimeResolution.hours3 Then
-            TimeUnitCB.SelectedItem = My.Resources.DateMetric_3hours
+            TimeUnitCB.SelectedItem = ("3小时")
         End If
         If _planDraw.TimeUnit = TimeResolution.hours Then
-            TimeUnitCB.SelectedItem = My.Resources.DateMetric_hours
+            TimeUnitCB.SelectedItem = ("小时")
         End If
         If _planDraw.TimeUnit = TimeResolution.minutes10 Then
-            TimeUnitCB.SelectedItem = My.Resources.DateMetric_10minutes
+            TimeUnitCB.SelectedItem = ("10分钟")
         End If
         If _planDraw.TimeUnit = TimeResolution.minutes Then
-            TimeUnitCB.SelectedItem = My.Resources.DateMetric_minutes
+            TimeUnitCB.SelectedItem = ("分钟")
         End If
 
         WeekStartday.SelectedIndex = _scaler.StartOfWeek

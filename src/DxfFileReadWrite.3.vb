@@ -262,7 +262,7 @@ Partial Public Class DxfFileReadWrite
                     ' step, so a week closes on its final 6-hour slot.
                     If RunDate.AddDays(1).DayOfWeek = _planDrawer.DateScaler.StartOfWeek And RunDate.AddHours(6).Hour < 6 Or RunDate.AddHours(6) >= _endDate Then
                         Dim S As Integer
-                        ' As in workdays, a hidden closing day added no column, so the divider
+                        ' As in days, a hidden closing day added no column, so the divider
                         ' stays at N.
                         If _planDrawer.DateScaler.VisibleDays.Contains(RunDate.DayOfWeek) Then S = N + 1 Else S = N
                         Txt = GetDateTimeLable(RunDate, _resolution2 + 2, _planDrawer.DateScaler)

@@ -174,7 +174,7 @@ NextjCol:
             End If
             Try
                 If Not Me._planDrawer.DrawActualBar Then
-                    Me.DrawTimeItemLayout(layout3, startX, topY, height, barSize)
+                    Me.DrawBar(layout3, startX, topY, height, barSize)
                 Else
                     ' With actual bars the size is split 45/10/45. For barSize 20, the planned bar
                     ' gets 9, a gap of 2 follows, and the actual bar takes the next 9 below it.
@@ -182,7 +182,7 @@ NextjCol:
                     If (halfSize < 1) Then
                         halfSize = 1
                     End If
-                    Me.DrawTimeItemLayout(layout3, startX, topY, height, halfSize)
+                    Me.DrawBar(layout3, startX, topY, height, halfSize)
                     If (alist(nCount).TimeItemActualStarttime < alist(nCount).TimeItemActualEndtime) Then
                         Dim actualX As Single
                         actualX = Me.DateToX(alist(nCount).TimeItemActualStarttime)
@@ -191,7 +191,7 @@ NextjCol:
                         If ((alist(nCount).TimeItemType = ExcelPlanModule.TimeItemTypeEnum.Milestone_Start) Or (alist(nCount).TimeItemType = ExcelPlanModule.TimeItemTypeEnum.Milestone_End)) Then
                             flate = halfSize
                         End If
-                        Me.DrawTimeItemLayout(item, actualX, actualY, flate, halfSize)
+                        Me.DrawBar(item, actualX, actualY, flate, halfSize)
                         ' barSize narrows only when an actual bar was drawn. Otherwise the
                         ' progress point, percent strip and texts below still use the full size.
                         barSize = halfSize

@@ -147,7 +147,7 @@ Partial Public Class DxfFileReadWrite
                                 ' The sample starts 4 * _scale into its slot, a quarter row below
                                 ' the row top, with a height of half the row capped at 20 *
                                 ' _scale.
-                                Call DrawTimeItemLayout(_planDrawer.TimeItemLayouts(lineitem), _originX + 4 * _scale + (timeChart / listcount) * (xline - 1), _gridTopY - ytotal - _classWidths(i - 1) * 1 / 4, width1, Math.Min(_classWidths(i - 1) * 1 / 2, 20 * _scale))
+                                Call DrawBar(_planDrawer.TimeItemLayouts(lineitem), _originX + 4 * _scale + (timeChart / listcount) * (xline - 1), _gridTopY - ytotal - _classWidths(i - 1) * 1 / 4, width1, Math.Min(_classWidths(i - 1) * 1 / 2, 20 * _scale))
 
                                 Dim SizeF1 As SizeF
                                 SizeF1 = Canvas.MeasureString(_planDrawer.TimeItemLayouts(lineitem)._name, itemFont)

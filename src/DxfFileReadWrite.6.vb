@@ -30,7 +30,7 @@ Partial Public Class DxfFileReadWrite
                 Result = (Pr_Date.Year - _ganttStartDate.Year) / 10 + (Pr_Date.Month - _ganttStartDate.Month) / (12 * 10)
                 If Result < 0 Then Result = 0
             Case TimeResolution.Years
-                ' Years, Trimesters and Months ignore the time of day. Months treats every month
+                ' Years, quarters and Months ignore the time of day. Months treats every month
                 ' as 30 days. Example: 10 Jan to 25 Mar gives 2 + 15/30 = 2.5.
                 Result = Pr_Date.Year - _ganttStartDate.Year + (Pr_Date.Month - _ganttStartDate.Month) / 12
                 If Result < 0 Then Result = 0

@@ -200,7 +200,7 @@ Partial Public Class DxfFileReadWrite
                     Me._arrowPoints(Me._arrowPoints.Length - 1).Y = _originY2 - (Me._rowIndex + 1) * Me._rowStep * Me._scale
                 End If
                 Select Case aoa(a).AOATimeItems(i).TimeItem.TimeItemType
-                    Case TimeItemType.TtituleBar, TimeItemType.TbackgrandBar
+                    Case TimeItemTypeEnum.NormalTimeItem, TimeItemTypeEnum.LineTimeItem
                         ' A node is drawn only when it belongs to this same row list, and then
                         ' the bar start moves past half the node width. A node from another
                         ' list only gets a quarter-width gap. Shapes other than these cases
@@ -265,7 +265,7 @@ Partial Public Class DxfFileReadWrite
 
                         ' Only title bars get a line, a wave and an arrowhead; background bars
                         ' get just the band, the name and the texts.
-                        If aoa(a).AOATimeItems(i).TimeItem.TimeItemType = TimeItemType.TtituleBar Then
+                        If aoa(a).AOATimeItems(i).TimeItem.TimeItemType = TimeItemTypeEnum.NormalTimeItem Then
                             DrawWeightedLine(the9, aoaEndY, the10, aoaEndY, astyle.LineColor, astyle.LineWidth, astyle.LineStyle, Me._activityLayer)
                             ' The wave marks the free float between the early end and the13.
                             If the13 > the10 Then
@@ -359,10 +359,10 @@ Partial Public Class DxfFileReadWrite
                         End If
                         DrawBarTexts(the9, aoaEndY + the / 2 * Me._scale, the10 - the9, the * Me._scale, aoa(a).AOATimeItems(i).TimeItemTexts)
 
-                    Case TimeItemType.TpointOB, TimeItemType.TpointOE
+                    Case TimeItemTypeEnum.Milestone_Start, TimeItemTypeEnum.Milestone_End
                         Dim pointStyle As AOATimeItemStyle = Me._planDrawer.AOAPlan.AOATimeItemStyles(0)
                         Dim aoapoint As TimeItemLayout = _planDrawer.TimeItemLayouts.GetFromName(aoa(a).AOATimeItems(i).TimeItem.TimeItemLayoutName)
-                        Me.DrawTimeItemLayout(aoapoint, the9 - _planDrawer.AOAPlan.ItemPointStyle.Region.X * Me._scale / 2, aoaEndY + _planDrawer.AOAPlan.ItemPointStyle.Region.Y * Me._scale / 2, _planDrawer.AOAPlan.ItemPointStyle.Region.X * Me._scale, _planDrawer.AOAPlan.ItemPointStyle.Region.Y * Me._scale)
+                        Me.DrawBar(aoapoint, the9 - _planDrawer.AOAPlan.ItemPointStyle.Region.X * Me._scale / 2, aoaEndY + _planDrawer.AOAPlan.ItemPointStyle.Region.Y * Me._scale / 2, _planDrawer.AOAPlan.ItemPointStyle.Region.X * Me._scale, _planDrawer.AOAPlan.ItemPointStyle.Region.Y * Me._scale)
 
                         Dim asd As String
                         ' The milestone number is the plain number, not coded through

@@ -253,10 +253,9 @@ Partial Public Class DxfFileReadWrite
 	''' downward like DrawBackground: the outline in the frame colour and the fill in the layout
 	''' colour, hatched through ApplyHatchStyle when the brush is a hatch (a DXF solid has no
 	''' gradient, so gradients fill with the first colour). A Romb layout is drawn as a diamond,
-	''' every other style as the rectangle. Zero or negative sizes draw nothing.
+	''' every other style as the rectangle.
 	''' </summary>
-	Private Sub DrawTimeItemLayout(ByVal tli As TimeItemLayout, ByVal x As Single, ByVal topY As Single, ByVal w As Single, ByVal h As Single)
-		If tli Is Nothing Or w <= 0 Or h <= 0 Then Exit Sub
+	Private Sub DrawBar(ByVal tli As TimeItemLayout, ByVal x As Single, ByVal topY As Single, ByVal w As Single, ByVal h As Single)
 		' Corners in outline order.
 		Dim corners() As netDxf.Vector2
 		If tli._timeItemStyle = ExcelPlanModule.TimeItemStyle.Romb Then

@@ -69,7 +69,7 @@ Partial Public Class ExcelPlanDraw
                 Dim isgptchitemstarttime As Single = rigstarttime
                 Dim isgptchitemendtime As Single = rigendtime
                 Select Case .Item(i).AOATimeItems.Item(i0).TimeItem.TimeItemType
-                    Case AOATimeItemType.ActivityItem, AOATimeItemType.TimeNodeItem
+                    Case TimeItemTypeEnum.NormalTimeItem, TimeItemTypeEnum.LineTimeItem
                         ' A node is drawn only by the item that owns it, so a point shared by
                         ' several activities is drawn once.
                         If .Item(i).AOATimeItems.Item(i0).HeadPoint.AOATimeItem Is .Item(i).AOATimeItems.Item(i0) Then
@@ -90,7 +90,7 @@ Partial Public Class ExcelPlanDraw
                         ' listed here draw no end node.
                         If .Item(i).AOATimeItems.Item(i0).EndPoint.AOATimeItem Is .Item(i).AOATimeItems.Item(i0) Then
                             Select Case _aoaCode.ItemPointStyle.CodingStyle
-                                Case CodeNumStyle.ABC, CodeNumStyle.Digit, CodeNumStyle.Roman
+                                Case CodeNumStyle.UpperEnglishName, CodeNumStyle.Sequence, CodeNumStyle.Roman
                                     DrawPointItem(.Item(i).AOATimeItems.Item(i0), _aoaCode.ItemPointStyle.Shape, rigtotaltime, drawy, ExcelPlanModule.GetSerielStringfromNum(.Item(i).AOATimeItems.Item(i0).EndPoint.PointNum, _aoaCode.ItemPointStyle.CodingStyle))
                                 Case CodeNumStyle.Time
                                     If _dateScaler.UnitDrawStyle = UnitDrawStyles.Figured Then
@@ -167,7 +167,7 @@ Partial Public Class ExcelPlanDraw
                         If thisitemstyle.IsUseBackGrand Then
                             DrawBackground(AOAworkSheet, thisitemstyle, rigstarttime, drawy - thisitemstyle.BackgrandHeight / 2, rigtotaltime - rigstarttime, thisitemstyle.BackgrandHeight)
                         End If
-                        If .Item(i).AOATimeItems.Item(i0).TimeItem.TimeItemType = ExcelPlanAddin.AOATimeItemType.ActivityItem Then
+                        If .Item(i).AOATimeItems.Item(i0).TimeItem.TimeItemType = TimeItemTypeEnum.NormalTimeItem Then
                             Dim drawhead As Boolean = False
                             ' An arrowhead is drawn only when the end node's owner is on this row.
                             ' It goes on whichever segment reaches the total end: the line, the
@@ -241,7 +241,7 @@ Partial Public Class ExcelPlanDraw
                             End Try
                             DrawCellText(AOAworkSheet, rigstarttime, drawy - rowhigh / 2, rigendtime - rigstarttime, rowhigh, thisitemstyle.LayoutTexts.Item(i2), GanttworkSheet.Range(ExcelPlanModule.RowColToExcelRange(.Item(i).AOATimeItems.Item(i0).TimeItem.TimeItemRowNum, layoutcolnum, 0, 0), Type.Missing))
                         Next i2
-                    Case AOATimeItemType.MilestoneItem, AOATimeItemType.SummaryItem
+                    Case TimeItemTypeEnum.Milestone_Start, TimeItemTypeEnum.Milestone_End
                         ' Milestones and summaries are drawn as one node centred on the start x.
                         ' The label is the head point number.
                         Dim pointshape As Microsoft.Office.Interop.Excel.Shape = DrawTimeItem(AOAworkSheet, _timeItemLayouts.GetFromName(.Item(i).AOATimeItems.Item(i0).TimeItem.TimeItemLayoutName), rigstarttime - _aoaCode.ItemPointStyle.Region.X / 2, drawy - _aoaCode.ItemPointStyle.Region.Y / 2, _aoaCode.ItemPointStyle.Region.X, _aoaCode.ItemPointStyle.Region.Y)

@@ -9,7 +9,7 @@ Partial Public Class ExcelPlanDraw
     Private Sub DrawLineItem(ByVal layoutstyle As AOATimeItemStyle, ByVal cellImage As System.Drawing.Image, ByVal tx1 As Single, ByVal tx2 As Single, ByVal y As Single, ByVal isCircular As Boolean)
         Dim s As Microsoft.Office.Interop.Excel.Shape
         Select Case layoutstyle.LineType
-            Case AOALineShapeType.Elastic
+            Case AOALineShape.Line
                 s = AOAworkSheet.Shapes.AddLine(tx1, y, tx2, y)
                 s.Name = "$Line"
                 s.Line.DashStyle = ToMsoDashStyle(layoutstyle.LineStyle)
@@ -21,7 +21,7 @@ Partial Public Class ExcelPlanDraw
                     s.Line.EndArrowheadStyle = Microsoft.Office.Core.MsoArrowheadStyle.msoArrowheadOpen
                     s.Line.EndArrowheadWidth = Microsoft.Office.Core.MsoArrowheadWidth.msoArrowheadNarrow
                 End If
-            Case AOALineShapeType.Picture
+            Case AOALineShape.Picture
                 If cellImage IsNot Nothing Then
                     ' The same temp file is overwritten on every call. Because AddPicture embeds
                     ' the picture rather than linking it, each shape keeps its own copy.
@@ -63,7 +63,7 @@ Partial Public Class ExcelPlanDraw
                     shapebox.Placement = Microsoft.Office.Interop.Excel.XlPlacement.xlMoveAndSize
                     shapebox.Name = "$Line"
                 End If
-            Case AOALineShapeType.AutoShape
+            Case AOALineShape.AutoShape
                 ' This shape's height comes from BackgrandHeight, not LineWidth.
                 Dim pimage As Microsoft.Office.Interop.Excel.Shape = CopyShapeToSheet(AOAworkSheet, layoutstyle.ShapeName, tx1, y - layoutstyle.BackgrandHeight / 2, tx2 - tx1, layoutstyle.BackgrandHeight)
                 pimage.Name = "$Line"
@@ -75,7 +75,7 @@ Partial Public Class ExcelPlanDraw
     Private Sub DrawConnector(ByVal layoutstyle As AOATimeItemStyle, ByVal tx1 As Single, ByVal tx2 As Single, ByVal y As Single, ByVal isCircular As Boolean)
         If tx2 > tx1 Then
             Select Case layoutstyle.LineType
-                Case AOALineShapeType.Elastic
+                Case AOALineShape.Line
                     Dim s As Microsoft.Office.Interop.Excel.Shape = AOAworkSheet.Shapes.AddLine(tx1, y, tx2, y)
                     s.Name = "$Line"
                     s.Line.DashStyle = ToMsoDashStyle(layoutstyle.LineStyle)
@@ -86,14 +86,14 @@ Partial Public Class ExcelPlanDraw
                         s.Line.EndArrowheadStyle = Microsoft.Office.Core.MsoArrowheadStyle.msoArrowheadOpen
                         s.Line.EndArrowheadWidth = Microsoft.Office.Core.MsoArrowheadWidth.msoArrowheadNarrow
                     End If
-                Case AOALineShapeType.Picture
+                Case AOALineShape.Picture
                     ' The Picture connector is filled through DrawBackground with the style's
                     ' background settings. tx1 is rounded to a whole point here.
                     DrawBackground(AOAworkSheet, layoutstyle, CInt(tx1), y - layoutstyle.BackgrandHeight / 2, tx2 - tx1, layoutstyle.BackgrandHeight)
-                Case AOALineShapeType.AutoShape
+                Case AOALineShape.AutoShape
                     Dim pimage As Microsoft.Office.Interop.Excel.Shape = CopyShapeToSheet(AOAworkSheet, layoutstyle.ShapeName, tx1, y - layoutstyle.BackgrandHeight / 2, tx2 - tx1, layoutstyle.BackgrandHeight)
                     pimage.Name = "$Line"
-                Case AOALineShapeType.Wave
+                Case AOALineShape.Wave
                     Dim stp As New System.Drawing.Point(CInt(tx1), CInt(y))
                     Dim enp As New System.Drawing.Point(CInt(tx2), CInt(y))
                     ' The wave's amplitude or height comes from BackgrandHeight. Points are

@@ -109,6 +109,8 @@ Partial Public Class ExcelPlanDraw
 	Friend InteropSheet As Excel.Worksheet
 	Private WorksheetFunctions As Excel.WorksheetFunction
 	Friend FileWriter As ExcelPlanFileRW
+	''' <summary>The file version tag that ExcelPlanFileWriter2.WriteInfo puts in B1 of the settings sheet.</summary>
+	Friend ReadOnly Property LineLayoutName As String = ExcelPlanModule.CurrentFileVersion
 
 #End Region
 

@@ -19,7 +19,7 @@ Public Class ExcelPlanFileRW
             Case "Version2_7", "Version2_9"
                 Dim tempfr As New ExcelPlanFileWriter(m_ExcelDraw)
                 tempfr.ReadAllRef()
-            Case "Version3_0"
+            Case CurrentFileVersion
                 Dim tempfr As New ExcelPlanFileWriter2(m_ExcelDraw)
                 tempfr.ReadAllRef()
         End Select

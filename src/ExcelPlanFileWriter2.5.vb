@@ -8,7 +8,7 @@ Partial Public Class ExcelPlanFileWriter2
     ''' </summary>
     Public Sub WriteInfo()
 
-        Me._planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(1, 2, 0, 0)).Value = "Version3_0"
+        Me._planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(1, 2, 0, 0)).Value = Me._planDraw.LineLayoutName
         Me._planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(1, 3, 0, 0)).Value = Me._planDraw._caculatestyle
         ' Flags in these fixed rows are stored as 1 or 0. The working-day block below stores the
         ' text "True" or "False" instead, so each cell must be read back in its own form.

@@ -352,7 +352,7 @@ Partial Public Class ExcelPlanRibbon
 
             ' The folder is stored whenever a file was chosen, even if the import threw, so the
             ' next dialog opens there.
-            SetRegistValue("projectdirectory", Path.GetDirectoryName(opFileDialog1.FileName))
+            SetRegistValue(RegisterPathStr, Path.GetDirectoryName(opFileDialog1.FileName))
         End If
     End Sub
 
@@ -389,7 +389,7 @@ Partial Public Class ExcelPlanRibbon
                 MsgBox(ex.Message)
             End Try
 
-            SetRegistValue("projectdirectory", Path.GetDirectoryName(opFileDialog1.FileName))
+            SetRegistValue(RegisterPathStr, Path.GetDirectoryName(opFileDialog1.FileName))
         End If
     End Sub
 

@@ -46,7 +46,7 @@ Partial Public Class ExcelPlanRibbon
             End Try
             ' This runs even after a failed import, so the next dialog still opens in this file's
             ' folder.
-            SetRegistValue("ProjFolder", System.IO.Path.GetDirectoryName(OpenFileDialog1.FileName))
+            SetRegistValue(RegisterPathStr, System.IO.Path.GetDirectoryName(OpenFileDialog1.FileName))
 
 
         End If
@@ -88,7 +88,7 @@ Partial Public Class ExcelPlanRibbon
                 MsgBox(ex.Message)
             End Try
 
-            SetRegistValue("ProjFolder", System.IO.Path.GetDirectoryName(OpenFileDialog1.FileName))
+            SetRegistValue(RegisterPathStr, System.IO.Path.GetDirectoryName(OpenFileDialog1.FileName))
 
         End If
     End Sub

@@ -12,7 +12,6 @@ End Enum
 ''' How event nodes are numbered (AOATimeItemPointStyle.CodingStyle). The first five are the
 ''' HeadCodeStyle list in AOALinesStyle, whose SelectedIndex is stored as this value;
 ''' GetSerielStringfromNum turns a number into text for None, Sequence and the two letter styles.
-''' Digit and ABC are the names that ExcelPlanDraw.15 uses for Sequence and UpperEnglishName.
 ''' </summary>
 Public Enum CodeNumStyle As Integer
     None = 0
@@ -21,50 +20,17 @@ Public Enum CodeNumStyle As Integer
     LowerEnglishName = 3
     Time = 4
     Roman = 5
-    Digit = Sequence
-    ABC = UpperEnglishName
 End Enum
 
 ''' <summary>
-''' Line kind of an AOA activity style (AOATimeItemStyle.LineType). The style editor lists these
-''' names in this order and stores the selected index.
+''' Line kind of an AOA activity style (AOATimeItemStyle.LineType), stored as its index:
+''' ExcelPlanDraw.16 draws the activity as a plain line, a picture, an AutoShape or a wave.
 ''' </summary>
 Public Enum AOALineShape As Integer
     Line = 0
     Picture = 1
     AutoShape = 2
     Wave = 3
-End Enum
-
-''' <summary>
-''' The AOALineShape values under the names ExcelPlanDraw.16 uses; Elastic is the plain line.
-''' </summary>
-Public Enum AOALineShapeType As Integer
-    Elastic = AOALineShape.Line
-    Picture = AOALineShape.Picture
-    AutoShape = AOALineShape.AutoShape
-    Wave = AOALineShape.Wave
-End Enum
-
-''' <summary>
-''' TimeItem.TimeItemType codes as DxfFileReadWrite.7 names them: 0 an activity bar, 1 a
-''' background bar, 2 and 3 the start and end milestones (drawn as points).
-''' </summary>
-Public Enum TimeItemType As Integer
-    TtituleBar = 0
-    TbackgrandBar = 1
-    TpointOB = 2
-    TpointOE = 3
-End Enum
-
-''' <summary>
-''' TimeItem.TimeItemType codes as ExcelPlanDraw.15 names them; see TimeItemType.
-''' </summary>
-Public Enum AOATimeItemType As Integer
-    ActivityItem = 0
-    TimeNodeItem = 1
-    MilestoneItem = 2
-    SummaryItem = 3
 End Enum
 
 ''' <summary>
@@ -80,10 +46,10 @@ End Enum
 
 ''' <summary>
 ''' DateScaler.UnitDrawStyle: 0 draws the scale as a date header (DrawTimeHeader), 1 as a
-''' numbered timeline (DrawTimeline).
+''' numbered timeline (DrawTimeline), in which one unit of the weeks resolution is a week.
 ''' </summary>
 Public Enum DrawStyle As Integer
-    Draw_Style_Scale = 0
+    Draw_Style_Scale = 1
 End Enum
 
 ''' <summary>

@@ -275,8 +275,8 @@ Public Class PrimaveraDatabase
                 MsgBox(ex.Message)
             End Try
 
-            ' The folder of the chosen file is stored under GanttFilePath.
-            SetRegistValue("GanttFilePath", System.IO.Path.GetDirectoryName(fdlg.FileName))
+            ' The folder of the chosen file is stored where GetProjectPath reads it.
+            SetRegistValue(RegisterPathStr, System.IO.Path.GetDirectoryName(fdlg.FileName))
         End If
     End Sub
 

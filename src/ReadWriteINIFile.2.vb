@@ -15,10 +15,8 @@ Partial Public Class ReadWriteINIFile
     ''' </summary>
     Public Class SectionNotFoundException
         Inherits Exception
-        Public ReadOnly SectionName As String
         Public Sub New(ByVal SectionName As String)
             MyBase.New("INI section not found: " & SectionName)
-            Me.SectionName = SectionName
         End Sub
     End Class
 

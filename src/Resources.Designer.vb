@@ -22,15 +22,6 @@ Namespace My.Resources
             End Get
         End Property
 
-        Friend Property Culture() As Global.System.Globalization.CultureInfo
-            Get
-                Return resourceCulture
-            End Get
-            Set(ByVal value As Global.System.Globalization.CultureInfo)
-                resourceCulture = value
-            End Set
-        End Property
-
         Friend ReadOnly Property DateMetric_years() As String
             Get
                 Return ResourceManager.GetString("DateMetric_years", resourceCulture)
@@ -106,24 +97,6 @@ Namespace My.Resources
         Friend ReadOnly Property IndexOutOfBoundsException() As String
             Get
                 Return ResourceManager.GetString("IndexOutOfBoundsException", resourceCulture)
-            End Get
-        End Property
-
-        Friend ReadOnly Property systemfileversion() As String
-            Get
-                Return ResourceManager.GetString("systemfileversion", resourceCulture)
-            End Get
-        End Property
-
-        Friend ReadOnly Property noganttsheetactive() As String
-            Get
-                Return ResourceManager.GetString("noganttsheetactive", resourceCulture)
-            End Get
-        End Property
-
-        Friend ReadOnly Property getresultindexerror() As String
-            Get
-                Return ResourceManager.GetString("getresultindexerror", resourceCulture)
             End Get
         End Property
 

@@ -46,21 +46,21 @@ Public Class TimeItemSet
         Me.TPText.Text = Int(TimeItem.TimeItemPeriod / TickPerDay)
 
         Me.CodeTB.Text = Me.TimeItem.TimeItemCode
-        Me.ItemTypeCM.Items.Add(ResourceStrings2.StringResources.StringValue06)
-        Me.ItemTypeCM.Items.Add(ResourceStrings2.StringResources.StringValue07)
-        Me.ItemTypeCM.Items.Add(ResourceStrings2.StringResources.StringValue08)
-        Me.ItemTypeCM.Items.Add(ResourceStrings2.StringResources.StringValue09)
+        Me.ItemTypeCM.Items.Add(AppInfo.StringResources.StringValue06)
+        Me.ItemTypeCM.Items.Add(AppInfo.StringResources.StringValue07)
+        Me.ItemTypeCM.Items.Add(AppInfo.StringResources.StringValue08)
+        Me.ItemTypeCM.Items.Add(AppInfo.StringResources.StringValue09)
         ' The type codes are 0, 2, 3 and 4, mapped to four list entries. Any other value leaves
         ' nothing selected.
         Select Case Me.TimeItem.TimeItemType
             Case 0
-                Me.ItemTypeCM.SelectedItem = ResourceStrings2.StringResources.StringValue06
+                Me.ItemTypeCM.SelectedItem = AppInfo.StringResources.StringValue06
             Case 2
-                Me.ItemTypeCM.SelectedItem = ResourceStrings2.StringResources.StringValue07
+                Me.ItemTypeCM.SelectedItem = AppInfo.StringResources.StringValue07
             Case 3
-                Me.ItemTypeCM.SelectedItem = ResourceStrings2.StringResources.StringValue08
+                Me.ItemTypeCM.SelectedItem = AppInfo.StringResources.StringValue08
             Case 4
-                Me.ItemTypeCM.SelectedItem = ResourceStrings2.StringResources.StringValue09
+                Me.ItemTypeCM.SelectedItem = AppInfo.StringResources.StringValue09
         End Select
         For i As Integer = 0 To Me.Exceldraw.TimeItemLayouts.Count - 1
             Me.BarStyleComboBox.Items.Add(Me.Exceldraw.TimeItemLayouts(i)._name)
@@ -79,13 +79,13 @@ Public Class TimeItemSet
             Dim xx As String
             Select Case CType(alinks(x), TimeItemRelation).TimeItemLinkStyle
                 Case ExcelPlanModule.TimeItemLinkStyle.StartToStart
-                    xx = ResourceStrings2.StringResources.StringValue02
+                    xx = AppInfo.StringResources.StringValue02
                 Case ExcelPlanModule.TimeItemLinkStyle.StartToStop
-                    xx = ResourceStrings2.StringResources.StringValue03
+                    xx = AppInfo.StringResources.StringValue03
                 Case ExcelPlanModule.TimeItemLinkStyle.StopToStart
-                    xx = ResourceStrings2.StringResources.StringValue04
+                    xx = AppInfo.StringResources.StringValue04
                 Case ExcelPlanModule.TimeItemLinkStyle.StopToStop
-                    xx = ResourceStrings2.StringResources.StringValue05
+                    xx = AppInfo.StringResources.StringValue05
             End Select
             ' The lag is shown in hours, rounded to 4 decimals, which is the inverse of the
             ' conversion used on save. The row's columns are key, code, name, style text and lag.
@@ -109,25 +109,25 @@ Public Class TimeItemSet
                 End If
             End If
         Next
-        Me.RelationCB.Items.Add(ResourceStrings2.StringResources.StringValue02)
-        Me.RelationCB.Items.Add(ResourceStrings2.StringResources.StringValue03)
-        Me.RelationCB.Items.Add(ResourceStrings2.StringResources.StringValue04)
-        Me.RelationCB.Items.Add(ResourceStrings2.StringResources.StringValue05)
+        Me.RelationCB.Items.Add(AppInfo.StringResources.StringValue02)
+        Me.RelationCB.Items.Add(AppInfo.StringResources.StringValue03)
+        Me.RelationCB.Items.Add(AppInfo.StringResources.StringValue04)
+        Me.RelationCB.Items.Add(AppInfo.StringResources.StringValue05)
     End Sub
     Private Sub setobject()
         ' Any failing line is skipped and the next one runs. For example, a date outside the
         ' picker's MinDate/MaxDate throws when assigned. That picker then keeps its previous
         ' value, and OK writes that value back through setitembase.
         On Error Resume Next
-        LimitedComboBox.Items.Add(ResourceStrings2.StringResources.StringValue11)
-        LimitedComboBox.Items.Add(ResourceStrings2.StringResources.StringValue12)
-        LimitedComboBox.Items.Add(ResourceStrings2.StringResources.StringValue13)
-        LimitedComboBox.Items.Add(ResourceStrings2.StringResources.StringValue14)
-        LimitedComboBox.Items.Add(ResourceStrings2.StringResources.StringValue15)
-        LimitedComboBox.Items.Add(ResourceStrings2.StringResources.StringValue16)
-        LimitedComboBox.Items.Add(ResourceStrings2.StringResources.StringValue17)
-        LimitedComboBox.Items.Add(ResourceStrings2.StringResources.StringValue18)
-        LimitedComboBox.Items.Add(ResourceStrings2.StringResources.StringValue19)
+        LimitedComboBox.Items.Add(AppInfo.StringResources.StringValue11)
+        LimitedComboBox.Items.Add(AppInfo.StringResources.StringValue12)
+        LimitedComboBox.Items.Add(AppInfo.StringResources.StringValue13)
+        LimitedComboBox.Items.Add(AppInfo.StringResources.StringValue14)
+        LimitedComboBox.Items.Add(AppInfo.StringResources.StringValue15)
+        LimitedComboBox.Items.Add(AppInfo.StringResources.StringValue16)
+        LimitedComboBox.Items.Add(AppInfo.StringResources.StringValue17)
+        LimitedComboBox.Items.Add(AppInfo.StringResources.StringValue18)
+        LimitedComboBox.Items.Add(AppInfo.StringResources.StringValue19)
 
         EstartDTP.Format = DateTimePickerFormat.Custom
         EendDTP.Format = DateTimePickerFormat.Custom
@@ -302,7 +302,7 @@ Public Class TimeItemSet
         If Me.ItemsListview.SelectedItems.Count > 0 Then
             ' A newly added row gets the StringValue04 style text (stop-to-start) and a lag of
             ' "0". It is added only when TestRelation returns "".
-            Me.sub1 = {Me.ItemsListview.SelectedItems(0).SubItems(0).Text, Me.ItemsListview.SelectedItems(0).SubItems(1).Text, Me.ItemsListview.SelectedItems(0).SubItems(2).Text, ResourceStrings2.StringResources.StringValue04, "0"}
+            Me.sub1 = {Me.ItemsListview.SelectedItems(0).SubItems(0).Text, Me.ItemsListview.SelectedItems(0).SubItems(1).Text, Me.ItemsListview.SelectedItems(0).SubItems(2).Text, AppInfo.StringResources.StringValue04, "0"}
             Dim e1 As String = TestRelation(Me.sub1(0), linkStyle)
             If e1 = "" Then
                 Me.LVI = New System.Windows.Forms.ListViewItem(Me.sub1)
@@ -367,14 +367,14 @@ Public Class TimeItemSet
         Me.TimeItem.TimeItemName = Me.NameTB.Text
         Me.TimeItem.TimeItemCode = Me.CodeTB.Text
         Select Case Me.ItemTypeCM.SelectedItem.ToString
-            Case ResourceStrings2.StringResources.StringValue06
+            Case AppInfo.StringResources.StringValue06
                 Me.TimeItem.TimeItemType = 0
                 Exceldraw.changeworkproperty(0)
-            Case ResourceStrings2.StringResources.StringValue07
+            Case AppInfo.StringResources.StringValue07
                 Me.TimeItem.TimeItemType = 2
-            Case ResourceStrings2.StringResources.StringValue08
+            Case AppInfo.StringResources.StringValue08
                 Me.TimeItem.TimeItemType = 3
-            Case ResourceStrings2.StringResources.StringValue09
+            Case AppInfo.StringResources.StringValue09
                 Exceldraw.changeworkproperty(1)
         End Select
         '工作性质列表
@@ -403,13 +403,13 @@ Public Class TimeItemSet
                     ' The style text must match one of StringValue02..05 exactly. Otherwise the
                     ' link keeps whatever style AddLink gave it.
                     Select Case Me.RelationListView.Items(x).SubItems(3).Text
-                        Case ResourceStrings2.StringResources.StringValue02
+                        Case AppInfo.StringResources.StringValue02
                             link.TimeItemLinkStyle = ExcelPlanModule.TimeItemLinkStyle.StartToStart
-                        Case ResourceStrings2.StringResources.StringValue03
+                        Case AppInfo.StringResources.StringValue03
                             link.TimeItemLinkStyle = ExcelPlanModule.TimeItemLinkStyle.StartToStop
-                        Case ResourceStrings2.StringResources.StringValue04
+                        Case AppInfo.StringResources.StringValue04
                             link.TimeItemLinkStyle = ExcelPlanModule.TimeItemLinkStyle.StopToStart
-                        Case ResourceStrings2.StringResources.StringValue05
+                        Case AppInfo.StringResources.StringValue05
                             link.TimeItemLinkStyle = ExcelPlanModule.TimeItemLinkStyle.StopToStop
                     End Select
                     If IsNumeric(Me.RelationListView.Items(x).SubItems(4).Text) Then

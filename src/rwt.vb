@@ -1,8 +1,6 @@
 ''' <summary>
 ''' Numbered resource strings read by ExcelPlanFileWriter2.3 (sheet titles and the title column).
-''' Their texts are not part of the repository, and the ids are not those of
-''' ResourceStrings3.StringTable (this table also has odd ids), so each id gives a fixed
-''' placeholder of its own, e.g. GetResString(7001) gives "&lt;resstring 7001&gt;".
+''' Their texts are not part of the repository, so each id gives a fixed placeholder of its own.
 ''' </summary>
 Public Module rwt
 

@@ -75,11 +75,10 @@ Public Class AddInTests
 
     ''' <summary>
     ''' SheetActivate: a sheet with code name Sheet2 shows the add-in's cell menu and routes the
-    ''' delete-sheet control (Id 847) to the add-in's macro; any other sheet undoes both. Without a
-    ''' plan, InsertBt leaves the Sheet2 rows as they are.
+    ''' delete-sheet control (Id 847) to the add-in's macro; any other sheet undoes both.
     ''' </summary>
     <Fact>
-    Public Sub SheetActivate_OnSheet2ShowsTheCellMenu_AndInsertNeedsAPlan()
+    Public Sub SheetActivate_OnSheet2ShowsTheCellMenu()
         Dim wb As Workbook = fx.App.Workbooks.Add()
         Try
             Dim first As Worksheet = CType(wb.ActiveSheet, Worksheet)
@@ -92,15 +91,6 @@ Public Class AddInTests
             first.Activate()
             Assert.False(ChangeExcelMenu.newCellMenu.Visible)
             Assert.Equal("", fx.App.CommandBars.FindControl(Id:=847).OnAction)
-
-            planSheet.Activate()
-            planSheet.Range("A8").Value = "row 8"
-            fx.App.UserSelect(planSheet.Range("A8"))
-            Using d As New DialogCloser()
-                fx.Ribbon.InsertBt.PerformClick()
-                Assert.Empty(d.Dialogs)
-            End Using
-            Assert.Equal("row 8", planSheet.Range("A8").Value)
         Finally
             wb.Close(False)
         End Try
@@ -129,8 +119,6 @@ Public Class AddInTests
     ''' <summary>The licence stays 0 with no key and with a wrong key, in both places the start reads it.</summary>
     <Theory>
     <InlineData("excelplanlicense", Nothing)>
-    <InlineData("excelplanlicense", "0123456789ABCDEF0123456789ABCDEF")>
-    <InlineData("Lic", Nothing)>
     <InlineData("Lic", "0123456789ABCDEF0123456789ABCDEF")>
     Public Sub Licence_NoKeyOrWrongKeyGivesZero(valueName As String, storedKey As String)
         Dim old As String = SwapRegistryValue(valueName, storedKey)

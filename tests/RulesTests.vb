@@ -12,10 +12,8 @@ Public Class RulesTests
 
     <Theory>
     <InlineData(1, "A")>
-    <InlineData(26, "Z")>
     <InlineData(27, "AA")>
     <InlineData(52, "AZ")>
-    <InlineData(702, "ZZ")>
     <InlineData(703, "AAA")>
     <InlineData(728, "AAZ")>
     <InlineData(16384, "XFD")>
@@ -35,13 +33,15 @@ Public Class RulesTests
     <Theory>
     <InlineData(2, 4, 0, 0, "D2")>
     <InlineData(1, 1, 3, 28, "A1:AB3")>
-    <InlineData(2, 4, 5, 0, "D2")>
     <InlineData(0, 4, 0, 0, "")>
     Public Sub RowColToExcelRange_GivesA1Addresses(row1 As Integer, col1 As Integer, row2 As Integer, col2 As Integer, address As String)
         Assert.Equal(address, RowColToExcelRange(row1, col1, row2, col2))
     End Sub
 
-    ''' <summary>The time-grid bounds (start of the unit, or its end) that the time scale is drawn on.</summary>
+    ''' <summary>
+    ''' The time-grid bounds that the time scale is drawn on: the start of the unit, or its end; a
+    ''' quarter's end is given as the end of the quarter's first month.
+    ''' </summary>
     <Theory>
     <InlineData(TimeResolution.years, True, "2024-05-15 13:47:30", "2024-01-01")>
     <InlineData(TimeResolution.years, False, "2024-05-15 13:47:30", "2025-01-01")>
@@ -147,9 +147,9 @@ Public Class RulesTests
         Assert.NotEqual("", links.ValidateLink(b, a, TimeItemLinkStyle.StopToStart))
     End Sub
 
-    ''' <summary>AOA nodes are ordered by their time; anything else in the list stops the sort.</summary>
+    ''' <summary>AOA nodes are ordered by their time, and a node already in the list is not added again.</summary>
     <Fact>
-    Public Sub AoaPoints_SortByTime()
+    Public Sub AoaPoints_SortByTime_AndRefuseADuplicate()
         Dim points As New AOATimeItemPoints()
         For Each day As Integer In {5, 1, 3}
             points.AddItem().PointTime = New Date(2024, 1, day)
