@@ -35,8 +35,6 @@ Namespace BSE.Windows.Forms
     Public Class XPanderPanel
         Inherits System.Windows.Forms.Panel
 
-        Private ReadOnly _customColors As New XPanderPanelColors()
-
         Public Property CaptionFont As Font
         Public Property Image As Image
         Public Property PanelStyle As PanelStyle
@@ -44,11 +42,7 @@ Namespace BSE.Windows.Forms
         Public Property ToolTipTextExpandIconPanelCollapsed As String
         Public Property ToolTipTextExpandIconPanelExpanded As String
 
-        Public ReadOnly Property CustomColors As XPanderPanelColors
-            Get
-                Return _customColors
-            End Get
-        End Property
+        Public ReadOnly Property CustomColors As New XPanderPanelColors()
     End Class
 
 End Namespace

@@ -37,7 +37,6 @@ Namespace System.Management
 
     ''' <summary>The properties of a WMI object, looked up by name without regard to case.</summary>
     Public Class PropertyDataCollection
-        Implements IEnumerable
         Private ReadOnly _items As New List(Of PropertyData)
         Friend Sub Add(p As PropertyData)
             _items.Add(p)
@@ -50,14 +49,6 @@ Namespace System.Management
                 Throw New ManagementException("Not found")
             End Get
         End Property
-        Public ReadOnly Property Count As Integer
-            Get
-                Return _items.Count
-            End Get
-        End Property
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return _items.GetEnumerator()
-        End Function
     End Class
 
     Public Class ManagementBaseObject
@@ -88,9 +79,7 @@ Namespace System.Management
         Inherits ManagementObject
         Private ReadOnly _className As String
         Public Sub New(path As String)
-            ' "Win32_Processor" or "root\cimv2:Win32_Processor"
-            Dim i As Integer = path.LastIndexOf(":"c)
-            _className = If(i >= 0, path.Substring(i + 1), path).Trim()
+            _className = path
         End Sub
         Public Function GetInstances() As ManagementObjectCollection
             Return New ManagementObjectCollection(Win32Providers.GetInstances(_className))
@@ -103,17 +92,12 @@ Namespace System.Management
         Friend Sub New(items As List(Of ManagementBaseObject))
             _items = items
         End Sub
-        Public ReadOnly Property Count As Integer
-            Get
-                Return _items.Count
-            End Get
-        End Property
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
             Return _items.GetEnumerator()
         End Function
     End Class
 
-    ''' <summary>Runs a WQL query of the form "SELECT p1,p2|* FROM Class [WHERE Prop LIKE 'pattern' | Prop = 'value']".</summary>
+    ''' <summary>Runs a WQL query of the form "SELECT p1,p2 FROM Class [WHERE Prop LIKE 'pattern']".</summary>
     Public Class ManagementObjectSearcher
         Private ReadOnly _query As String
         Public Sub New(queryString As String)
@@ -122,36 +106,27 @@ Namespace System.Management
 
         Public Function [Get]() As ManagementObjectCollection
             Dim m As Match = Regex.Match(_query,
-                "^\s*SELECT\s+(?<props>.+?)\s+FROM\s+(?<cls>\w+)(\s+WHERE\s+(?<wprop>\w+)\s*(?<op>LIKE|=|<>)\s*'(?<wval>[^']*)')?\s*$",
+                "^\s*SELECT\s+(?<props>.+?)\s+FROM\s+(?<cls>\w+)(\s+WHERE\s+(?<wprop>\w+)\s*LIKE\s*'(?<wval>[^']*)')?\s*$",
                 RegexOptions.IgnoreCase Or RegexOptions.Singleline)
             If Not m.Success Then Throw New ManagementException("Invalid query")
             Dim result As New List(Of ManagementBaseObject)
             For Each obj As ManagementBaseObject In Win32Providers.GetInstances(m.Groups("cls").Value)
-                If m.Groups("wprop").Success AndAlso Not Matches(obj, m.Groups("wprop").Value, m.Groups("op").Value, m.Groups("wval").Value) Then Continue For
+                If m.Groups("wprop").Success AndAlso Not Matches(obj, m.Groups("wprop").Value, m.Groups("wval").Value) Then Continue For
                 result.Add(Project(obj, m.Groups("props").Value))
             Next
             Return New ManagementObjectCollection(result)
         End Function
 
-        Private Shared Function Matches(obj As ManagementBaseObject, prop As String, op As String, value As String) As Boolean
+        Private Shared Function Matches(obj As ManagementBaseObject, prop As String, value As String) As Boolean
             Dim v As Object = obj.Properties(prop).Value
             If v Is Nothing Then Return False
-            Dim s As String = v.ToString()
-            Select Case op.ToUpperInvariant()
-                Case "LIKE"
-                    ' WQL LIKE: % any run of characters, _ any one character, compared without case.
-                    Dim pattern As String = "^" & Regex.Escape(value).Replace("%", ".*").Replace("_", ".") & "$"
-                    Return Regex.IsMatch(s, pattern, RegexOptions.IgnoreCase Or RegexOptions.Singleline)
-                Case "="
-                    Return String.Equals(s, value, StringComparison.OrdinalIgnoreCase)
-                Case Else
-                    Return Not String.Equals(s, value, StringComparison.OrdinalIgnoreCase)
-            End Select
+            ' WQL LIKE: % any run of characters, _ any one character, compared without case.
+            Dim pattern As String = "^" & Regex.Escape(value).Replace("%", ".*").Replace("_", ".") & "$"
+            Return Regex.IsMatch(v.ToString(), pattern, RegexOptions.IgnoreCase Or RegexOptions.Singleline)
         End Function
 
         ' Keeps only the selected properties, as WMI returns them.
         Private Shared Function Project(obj As ManagementBaseObject, props As String) As ManagementBaseObject
-            If props.Trim() = "*" Then Return obj
             Dim r As New ManagementObject()
             For Each name As String In props.Split(","c)
                 Dim p As PropertyData = obj.Properties(name.Trim())

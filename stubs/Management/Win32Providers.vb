@@ -33,16 +33,12 @@ Namespace System.Management
 
         Private Function NetworkAdapters() As List(Of ManagementBaseObject)
             Dim result As New List(Of ManagementBaseObject)
-            Dim index As Integer = 0
             For Each ni As NetworkInterface In NetworkInterface.GetAllNetworkInterfaces()
                 result.Add(NewObject(
-                    "DeviceID", index.ToString(),
                     "Name", ni.Description,
-                    "NetConnectionID", ni.Name,
                     "MACAddress", MacText(ni.GetPhysicalAddress()),
                     "PNPDeviceID", PnpDeviceId(ni.Name),
                     "Status", StatusText(ni.OperationalStatus)))
-                index += 1
             Next
             Return result
         End Function
@@ -157,13 +153,8 @@ Namespace System.Management
             Next
 
             Dim result As New List(Of ManagementBaseObject)
-            For i As Integer = 0 To packages.Count - 1
-                Dim info As Dictionary(Of String, String) = packages(i)
-                result.Add(NewObject(
-                    "DeviceID", "CPU" & i.ToString(),
-                    "Name", Field(info, "model name"),
-                    "Manufacturer", Field(info, "vendor_id"),
-                    "ProcessorId", ProcessorId(info)))
+            For Each info As Dictionary(Of String, String) In packages
+                result.Add(NewObject("ProcessorId", ProcessorId(info)))
             Next
             Return result
         End Function

@@ -383,7 +383,7 @@ Namespace Global.netDxf
                     G(40, t.Height)
                     S(1, t.Value)
                     S(7, _styles(t.Style.Name).Name)
-                    ' Horizontal 0 (left) for both; bottom-left also gives its vertical 1 and the alignment point.
+                    ' Horizontal 0 (left); bottom-left also gives its vertical 1 and the alignment point, unset is baseline-left.
                     If t.Alignment = TextAlignment.BottomLeft Then
                         G(72, 0)
                         Point(11, t.Position.X, t.Position.Y, t.Position.Z)

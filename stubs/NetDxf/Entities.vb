@@ -183,8 +183,7 @@ Namespace Global.netDxf.Entities
 
     ''' <summary>Where a text's insertion point lies on the text.</summary>
     Public Enum TextAlignment
-        BaselineLeft
-        BottomLeft
+        BottomLeft = 1
     End Enum
 
     ''' <summary>A single-line text.</summary>
@@ -204,7 +203,7 @@ Namespace Global.netDxf.Entities
             Me.Style = style
         End Sub
 
-        Public Property Alignment As TextAlignment = TextAlignment.BaselineLeft
+        Public Property Alignment As TextAlignment
 
         Friend Overrides ReadOnly Property DxfName As String
             Get

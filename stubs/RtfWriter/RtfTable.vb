@@ -162,12 +162,6 @@ Namespace XUtilityLib.RtfWriter
             End Get
         End Property
 
-        Public ReadOnly Property ColCount As Integer
-            Get
-                Return cols
-            End Get
-        End Property
-
         ''' <summary>The cell at (row, col); for a cell inside a merged block, the block's top-left cell.</summary>
         Public Function cell(ByVal row As Integer, ByVal col As Integer) As RtfTableCell
             CheckCell(row, col)

@@ -18,7 +18,7 @@ Namespace Microsoft.Office.Tools.Excel
 
         Private Sub New(sheet As XL.Worksheet)
             _sheet = sheet
-            _controls = New ControlCollection(Me)
+            _controls = New ControlCollection()
         End Sub
 
         Public Shared Function GetVstoObject(worksheet As XL.Worksheet) As Worksheet
@@ -108,18 +108,10 @@ Namespace Microsoft.Office.Tools.Excel
     Public Class ControlCollection
         Implements IEnumerable
 
-        Private ReadOnly _owner As Worksheet
         Private ReadOnly _items As New List(Of System.Windows.Forms.Control)
 
-        Friend Sub New(owner As Worksheet)
-            _owner = owner
+        Friend Sub New()
         End Sub
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return _items.Count
-            End Get
-        End Property
 
         ''' <summary>Adds a month calendar named name at the top-left corner of range.</summary>
         Public Function AddMonthCalendar(range As XL.Range, name As String) As Controls.MonthCalendar

@@ -56,13 +56,7 @@ Namespace Microsoft.Office.Tools.Ribbon
         Public Sub SuspendLayout()
         End Sub
 
-        Public Sub ResumeLayout()
-        End Sub
-
         Public Sub ResumeLayout(performLayout As Boolean)
-        End Sub
-
-        Public Sub PerformLayout()
         End Sub
 
         Friend Sub RaiseInvalidated()
@@ -211,32 +205,15 @@ Namespace Microsoft.Office.Tools.Ribbon
 
     Public Class RibbonUIEventArgs
         Inherits EventArgs
-        Private ReadOnly _ribbonUI As IRibbonUI
-        Public Sub New(ribbonUI As IRibbonUI)
-            _ribbonUI = ribbonUI
-        End Sub
-        Public ReadOnly Property RibbonUI As IRibbonUI
-            Get
-                Return _ribbonUI
-            End Get
-        End Property
     End Class
 
     ''' <summary>Where an Office-menu item goes among Office's own items.</summary>
     Public NotInheritable Class RibbonPosition
-        Private ReadOnly _officeId As String
-        Private Sub New(officeId As String)
-            _officeId = officeId
+        Private Sub New()
         End Sub
         Public Shared Function AfterOfficeId(officeId As String) As RibbonPosition
-            Return New RibbonPosition(officeId)
+            Return New RibbonPosition()
         End Function
-        ''' <summary>The Office control the item follows.</summary>
-        Public ReadOnly Property OfficeId As String
-            Get
-                Return _officeId
-            End Get
-        End Property
     End Class
 
     Public Class RibbonButton
@@ -269,7 +246,7 @@ Namespace Microsoft.Office.Tools.Ribbon
         End Sub
     End Class
 
-    ''' <summary>A gallery: clicking it raises Click, clicking one of its Buttons raises ButtonClick.</summary>
+    ''' <summary>A gallery: clicking one of its Buttons raises ButtonClick.</summary>
     Public Class RibbonGallery
         Inherits RibbonControl
         Private ReadOnly _buttons As New RibbonButtonCollection()
@@ -284,11 +261,6 @@ Namespace Microsoft.Office.Tools.Ribbon
 
         Public Event Click As EventHandler(Of RibbonControlEventArgs)
         Public Event ButtonClick As EventHandler(Of RibbonControlEventArgs)
-
-        ''' <summary>The user clicks the gallery itself.</summary>
-        Public Sub PerformClick()
-            RaiseEvent Click(Me, New RibbonControlEventArgs(Me))
-        End Sub
 
         ''' <summary>
         ''' The user clicks one of the gallery's buttons: ButtonClick with that button as the event's Control.
@@ -335,11 +307,6 @@ Namespace Microsoft.Office.Tools.Ribbon
         Public Sub PerformSelectionChanged(item As RibbonDropDownItem)
             If item IsNot Nothing AndAlso Not _items.Contains(item) Then Throw New ArgumentException("The item is not in this drop-down.", NameOf(item))
             SelectedItem = item
-            PerformSelectionChanged()
-        End Sub
-
-        ''' <summary>Raises SelectionChanged for the current SelectedItem.</summary>
-        Public Sub PerformSelectionChanged()
             RaiseEvent SelectionChanged(Me, New RibbonControlEventArgs(Me))
         End Sub
     End Class
