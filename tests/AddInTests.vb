@@ -70,6 +70,8 @@ Public Class AddInTests
         Using d As New DialogCloser()
             fx.Ribbon.AbortButton.PerformClick()
             Assert.Contains(d.Dialogs, Function(s) s.FormType = GetType(AboutBox).Name)
+            fx.Ribbon.FilterGallery.PerformButtonClick(fx.Ribbon.TimeperiodBT)
+            Assert.Contains(d.Dialogs, Function(s) s.FormType = GetType(TimePeriodSelectForm).Name)
         End Using
     End Sub
 

@@ -246,7 +246,7 @@ Namespace Microsoft.Office.Tools.Ribbon
         End Sub
     End Class
 
-    ''' <summary>A gallery: clicking one of its Buttons raises ButtonClick.</summary>
+    ''' <summary>A gallery: clicking one of its Buttons raises the button's Click, then ButtonClick.</summary>
     Public Class RibbonGallery
         Inherits RibbonControl
         Private ReadOnly _buttons As New RibbonButtonCollection()
@@ -263,12 +263,13 @@ Namespace Microsoft.Office.Tools.Ribbon
         Public Event ButtonClick As EventHandler(Of RibbonControlEventArgs)
 
         ''' <summary>
-        ''' The user clicks one of the gallery's buttons: ButtonClick with that button as the event's Control.
-        ''' A gallery button raises no Click of its own, as in Office.
+        ''' The user clicks one of the gallery's buttons: the button's Click, then ButtonClick, both with that
+        ''' button as sender and as the event's Control.
         ''' </summary>
         Public Sub PerformButtonClick(button As RibbonButton)
             If Not _buttons.Contains(button) Then Throw New ArgumentException("The button is not in this gallery.", NameOf(button))
-            RaiseEvent ButtonClick(Me, New RibbonControlEventArgs(button))
+            button.PerformClick()
+            RaiseEvent ButtonClick(button, New RibbonControlEventArgs(button))
         End Sub
     End Class
 
