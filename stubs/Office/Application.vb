@@ -37,18 +37,11 @@ Namespace Microsoft.Office.Interop.Excel
         Friend ClipRange As Range
         Friend ClipRangeIsCut As Boolean
         Friend ClipShape As Shape
-        Friend ClipShapeIsCut As Boolean
 
         Public Sub New()
             _workbooks = New Workbooks(Me)
             _functions = New WorksheetFunction()
         End Sub
-
-        Public ReadOnly Property Application As Application
-            Get
-                Return Me
-            End Get
-        End Property
 
         Public ReadOnly Property Workbooks As Workbooks
             Get
@@ -122,15 +115,12 @@ Namespace Microsoft.Office.Interop.Excel
             If _undo Is Nothing Then Throw New COMException("Undo method of Application class failed", &H800A03EC)
             Dim items As List(Of KeyValuePair(Of Range, Object)) = _undo
             _undo = Nothing
-            Dim changed As Range = Nothing
             For Each kv In items
                 kv.Key.WriteValues(kv.Value)
-                changed = kv.Key
             Next
             If items.Count > 0 Then
                 Dim first As Range = items(0).Key
                 Dim target As New Range(first.Sheet, first.R1, first.C1, items(items.Count - 1).Key.R2, items(items.Count - 1).Key.C2)
-                first.Sheet.Parent.Saved = False
                 If EnableEvents Then RaiseEvent SheetChange(target.Sheet, target)
             End If
         End Sub
@@ -147,7 +137,6 @@ Namespace Microsoft.Office.Interop.Excel
             Next
             target.WriteValues(value)
             _undo = old
-            target.Sheet.Parent.Saved = False
             If EnableEvents Then RaiseEvent SheetChange(target.Sheet, target)
         End Sub
 
@@ -161,7 +150,6 @@ Namespace Microsoft.Office.Interop.Excel
         ''' <summary>Cells were changed through the object model: Excel clears its undo list and raises SheetChange.</summary>
         Friend Sub ObjectModelChanged(target As Range)
             _undo = Nothing
-            target.Sheet.Parent.Saved = False
             If EnableEvents Then RaiseEvent SheetChange(target.Sheet, target)
         End Sub
 

@@ -58,11 +58,6 @@ Namespace Microsoft.Office.Interop.Excel
     End Class
 
     Friend Class ValidationState
-        Public Type As Integer
-        Public AlertStyle As Integer
-        Public [Operator] As Integer
-        Public Formula1 As Object
-        Public Formula2 As Object
         Public IgnoreBlank As Boolean = True
         Public InCellDropdown As Boolean = True
         Public ShowInput As Boolean = True

@@ -4,8 +4,6 @@ Namespace Microsoft.Office.Core
     Public Enum MsoTriState
         msoTrue = -1
         msoFalse = 0
-        msoCTrue = 1
-        msoTriStateMixed = -2
     End Enum
 
     Public Enum MsoAutoShapeType
@@ -18,7 +16,6 @@ Namespace Microsoft.Office.Core
     End Enum
 
     Public Enum MsoShapeType
-        msoShapeTypeMixed = -2
         msoAutoShape = 1
         msoFreeform = 5
         msoLine = 9
@@ -34,28 +31,23 @@ Namespace Microsoft.Office.Core
     End Enum
 
     Public Enum MsoArrowheadWidth
-        msoArrowheadWidthMixed = -2
         msoArrowheadNarrow = 1
         msoArrowheadWidthMedium = 2
         msoArrowheadWide = 3
     End Enum
 
     Public Enum MsoArrowheadLength
-        msoArrowheadLengthMixed = -2
         msoArrowheadShort = 1
         msoArrowheadLengthMedium = 2
-        msoArrowheadLong = 3
     End Enum
 
     Public Enum MsoArrowheadStyle
-        msoArrowheadStyleMixed = -2
         msoArrowheadNone = 1
         msoArrowheadTriangle = 2
         msoArrowheadOpen = 3
     End Enum
 
     Public Enum MsoLineDashStyle
-        msoLineDashStyleMixed = -2
         msoLineSolid = 1
         msoLineDash = 4
         msoLineDashDot = 5
@@ -64,13 +56,11 @@ Namespace Microsoft.Office.Core
     End Enum
 
     Public Enum MsoEditingType
-        msoEditingAuto = 0
         msoEditingCorner = 1
     End Enum
 
     Public Enum MsoSegmentType
         msoSegmentLine = 0
-        msoSegmentCurve = 1
     End Enum
 
     Public Enum MsoTextOrientation
@@ -155,15 +145,6 @@ Namespace Microsoft.Office.Core
 
     ''' <summary>A built-in command bar control: the add-in routes it to a macro (OnAction) and shows or hides it.</summary>
     Public Class CommandBarControl
-        Private ReadOnly _id As Integer
-        Public Sub New(id As Integer)
-            _id = id
-        End Sub
-        Public ReadOnly Property Id As Integer
-            Get
-                Return _id
-            End Get
-        End Property
         Public Property OnAction As String = ""
         Public Property Visible As Boolean = True
         Public Property Caption As String = ""
@@ -171,9 +152,6 @@ Namespace Microsoft.Office.Core
 
     Public Class CommandBarButton
         Inherits CommandBarControl
-        Public Sub New(id As Integer)
-            MyBase.New(id)
-        End Sub
         Public Event Click(Ctrl As CommandBarButton, ByRef CancelDefault As Boolean)
     End Class
 
@@ -186,12 +164,11 @@ Namespace Microsoft.Office.Core
     Public Class CommandBarControls
         Inherits System.Collections.ObjectModel.Collection(Of CommandBarControl)
         Public Overloads Function Add(Optional Type As Object = Nothing, Optional Id As Object = Nothing, Optional Parameter As Object = Nothing, Optional Before As Object = Nothing, Optional Temporary As Object = Nothing) As CommandBarControl
-            Dim newId As Integer = If(Id Is Nothing, 1, CInt(Id))
             Dim c As CommandBarControl
             If Type IsNot Nothing AndAlso CInt(Type) = MsoControlType.msoControlPopup Then
-                c = New CommandBarPopup(newId)
+                c = New CommandBarPopup()
             Else
-                c = New CommandBarButton(newId)
+                c = New CommandBarButton()
             End If
             MyBase.Add(c)
             Return c
@@ -200,17 +177,10 @@ Namespace Microsoft.Office.Core
 
     Public Class CommandBarPopup
         Inherits CommandBarControl
-        Public Sub New(id As Integer)
-            MyBase.New(id)
-        End Sub
         Public ReadOnly Property Controls As New CommandBarControls
     End Class
 
     Public Class CommandBar
-        Public Sub New(name As String)
-            Me.Name = name
-        End Sub
-        Public ReadOnly Property Name As String
         Public ReadOnly Property Controls As New CommandBarControls
     End Class
 
@@ -222,7 +192,7 @@ Namespace Microsoft.Office.Core
         Default Public ReadOnly Property Item(Index As Object) As CommandBar
             Get
                 Dim name As String = CStr(Index)
-                If Not _bars.ContainsKey(name) Then _bars(name) = New CommandBar(name)
+                If Not _bars.ContainsKey(name) Then _bars(name) = New CommandBar()
                 Return _bars(name)
             End Get
         End Property
@@ -231,7 +201,7 @@ Namespace Microsoft.Office.Core
             Dim key As Integer = CInt(Id)
             Dim c As CommandBarControl = Nothing
             If Not _controls.TryGetValue(key, c) Then
-                c = New CommandBarButton(key)
+                c = New CommandBarButton()
                 _controls(key) = c
             End If
             Return c

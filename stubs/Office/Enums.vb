@@ -61,30 +61,25 @@ Namespace Microsoft.Office.Interop.Excel
     End Enum
 
     Public Enum XlColorIndex
-        xlColorIndexNone = -4142
         xlColorIndexAutomatic = -4105
     End Enum
 
     Public Enum XlCopyPictureFormat
-        xlPicture = -4147
         xlBitmap = 2
     End Enum
 
     Public Enum XlPictureAppearance
         xlScreen = 1
-        xlPrinter = 2
     End Enum
 
     Public Enum XlDirection
         xlUp = -4162
-        xlToRight = -4161
         xlToLeft = -4159
         xlDown = -4121
     End Enum
 
     Public Enum XlPlacement
         xlMoveAndSize = 1
-        xlMove = 2
         xlFreeFloating = 3
     End Enum
 
@@ -100,17 +95,13 @@ Namespace Microsoft.Office.Interop.Excel
 
     Public Enum XlLookAt
         xlWhole = 1
-        xlPart = 2
     End Enum
 
     Public Enum XlDVAlertStyle
         xlValidAlertStop = 1
-        xlValidAlertWarning = 2
-        xlValidAlertInformation = 3
     End Enum
 
     Public Enum XlDVType
-        xlValidateInputOnly = 0
         xlValidateList = 3
     End Enum
 
@@ -120,7 +111,6 @@ Namespace Microsoft.Office.Interop.Excel
 
     Public Enum XlFileFormat
         xlOpenXMLWorkbook = 51
-        xlOpenXMLTemplate = 54
     End Enum
 
     Public Enum XlPasteSpecialOperation
@@ -129,7 +119,6 @@ Namespace Microsoft.Office.Interop.Excel
 
     Public Enum XlPasteType
         xlPasteValues = -4163
-        xlPasteAll = -4104
     End Enum
 
     Public Enum XlSheetVisibility
@@ -145,12 +134,10 @@ Namespace Microsoft.Office.Interop.Excel
 
     Public Enum XlInsertShiftDirection
         xlShiftToRight = -4161
-        xlShiftDown = -4121
     End Enum
 
     Public Enum XlDeleteShiftDirection
         xlShiftToLeft = -4159
-        xlShiftUp = -4162
     End Enum
 
 End Namespace

@@ -11,8 +11,6 @@ Namespace Microsoft.Office.Interop.Excel
     End Enum
 
     Public Class Range
-        Implements IEnumerable
-
         Friend ReadOnly Sheet As Worksheet
         Friend ReadOnly R1 As Integer, C1 As Integer, R2 As Integer, C2 As Integer
         Friend ReadOnly Kind As RangeKind
@@ -85,12 +83,6 @@ Namespace Microsoft.Office.Interop.Excel
         End Property
 
         Public ReadOnly Property Worksheet As Worksheet
-            Get
-                Return Sheet
-            End Get
-        End Property
-
-        Public ReadOnly Property Parent As Object
             Get
                 Return Sheet
             End Get
@@ -207,46 +199,6 @@ Namespace Microsoft.Office.Interop.Excel
             Return New Range(Sheet, R1 + dr, C1 + dc, R2 + dr, C2 + dc)
         End Function
 
-        Public Function Resize(Optional RowSize As Object = Nothing, Optional ColumnSize As Object = Nothing) As Range
-            Dim nr As Integer = If(A1.IsMissing(RowSize), RowCount, CInt(RowSize))
-            Dim nc As Integer = If(A1.IsMissing(ColumnSize), ColCount, CInt(ColumnSize))
-            Return New Range(Sheet, R1, C1, R1 + nr - 1, C1 + nc - 1)
-        End Function
-
-        ''' <summary>A range of this range: addresses resolve relative to its top-left cell (Range("A1") is that cell).</summary>
-        Public Function Range(Cell1 As Object, Optional Cell2 As Object = Nothing) As Range
-            Dim a As Range = Relative(Cell1)
-            If A1.IsMissing(Cell2) Then Return a
-            Dim b As Range = Relative(Cell2)
-            Return New Range(Sheet, Math.Min(a.R1, b.R1), Math.Min(a.C1, b.C1), Math.Max(a.R2, b.R2), Math.Max(a.C2, b.C2))
-        End Function
-
-        Private Function Relative(ref As Object) As Range
-            If TypeOf ref Is Range Then Return DirectCast(ref, Range)
-            Dim r1, c1, r2, c2 As Integer
-            If Not A1.TryParse(CStr(ref), r1, c1, r2, c2) Then Throw A1.ExcelError("Method 'Range' of object 'Range' failed")
-            Return New Range(Sheet, R1 + r1 - 1, C1 + c1 - 1, Math.Min(A1.MaxRows, R1 + r2 - 1), Math.Min(A1.MaxCols, C1 + c2 - 1))
-        End Function
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Dim items As New List(Of Range)
-            Select Case Kind
-                Case RangeKind.Rows
-                    For r As Integer = R1 To R2
-                        items.Add(New Range(Sheet, r, C1, r, C2, RangeKind.Rows))
-                    Next
-                Case RangeKind.Columns
-                    For c As Integer = C1 To C2
-                        items.Add(New Range(Sheet, R1, c, R2, c, RangeKind.Columns))
-                    Next
-                Case Else
-                    For Each p In Positions()
-                        items.Add(New Range(Sheet, p(0), p(1), p(0), p(1)))
-                    Next
-            End Select
-            Return items.GetEnumerator()
-        End Function
-
         ' ---- values ------------------------------------------------------------------------------
 
         ''' <summary>One cell: its value (Nothing when empty; a cell covered by a merge other than its top-left is empty).
@@ -346,31 +298,12 @@ Namespace Microsoft.Office.Interop.Excel
             End Get
         End Property
 
-        Public Property Formula As Object
-            Get
-                Dim v As Object = CellValue(R1, C1, True)
-                Return If(v Is Nothing, "", A1.FormatValue(v, "General"))
-            End Get
-            Set(v As Object)
-                Value = v
-            End Set
-        End Property
-
-        Public Property NumberFormat As Object
+        Public Property NumberFormatLocal As Object
             Get
                 Return FormatOf(Function(c) c.NumberFormat, "General")
             End Get
             Set(v As Object)
                 ForEachCell(Sub(c) c.NumberFormat = CStr(v))
-            End Set
-        End Property
-
-        Public Property NumberFormatLocal As Object
-            Get
-                Return NumberFormat
-            End Get
-            Set(v As Object)
-                NumberFormat = v
             End Set
         End Property
 
@@ -812,19 +745,6 @@ Namespace Microsoft.Office.Interop.Excel
             Return (CLng(r) << 21) Or c
         End Function
 
-        ' ---- selection ---------------------------------------------------------------------------
-
-        ''' <summary>Selects the range (activating its sheet); its top-left cell becomes the active cell. Raises SheetSelectionChange.</summary>
-        Public Function [Select]() As Object
-            Sheet.Application.SelectRange(Me, Me.R1, Me.C1)
-            Return True
-        End Function
-
-        Public Function Activate() As Object
-            Sheet.Application.SelectRange(Me, Me.R1, Me.C1)
-            Return True
-        End Function
-
         ' ---- clipboard ---------------------------------------------------------------------------
 
         Public Function Copy(Optional Destination As Object = Nothing) As Object
@@ -1150,26 +1070,13 @@ Namespace Microsoft.Office.Interop.Excel
         Public Sub Add(Type As Object, Optional AlertStyle As Object = Nothing, Optional [Operator] As Object = Nothing, Optional Formula1 As Object = Nothing, Optional Formula2 As Object = Nothing)
             Dim existing As Cell = _r.Sheet.GetCell(_r.R1, _r.C1)
             If existing IsNot Nothing AndAlso existing.Validation IsNot Nothing Then Throw A1.ExcelError("Application-defined or object-defined error")
-            Dim st As New ValidationState With {.Type = CInt(Type), .AlertStyle = If(A1.IsMissing(AlertStyle), 1, CInt(AlertStyle)),
-                .[Operator] = If(A1.IsMissing([Operator]), 1, CInt([Operator])), .Formula1 = Formula1, .Formula2 = Formula2}
+            Dim st As New ValidationState()
             _r.ForEachCell(Sub(c) c.Validation = st)
         End Sub
 
         Public Sub Delete()
             _r.ForEachCell(Sub(c) c.Validation = Nothing)
         End Sub
-
-        Public ReadOnly Property Type As Integer
-            Get
-                Return State().Type
-            End Get
-        End Property
-
-        Public ReadOnly Property Formula1 As String
-            Get
-                Return CStr(State().Formula1)
-            End Get
-        End Property
 
         Public Property IgnoreBlank As Boolean
             Get

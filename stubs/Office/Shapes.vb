@@ -13,18 +13,6 @@ Namespace Microsoft.Office.Interop.Excel
             _sheet = sheet
         End Sub
 
-        Public ReadOnly Property Parent As Worksheet
-            Get
-                Return _sheet
-            End Get
-        End Property
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return _sheet.ShapeList.Count
-            End Get
-        End Property
-
         ''' <summary>A shape by name (case-insensitive) or 1-based index; Excel raises an error when there is none.</summary>
         Default Public ReadOnly Property Item(Index As Object) As Shape
             Get
@@ -196,12 +184,6 @@ Namespace Microsoft.Office.Interop.Excel
             End Get
         End Property
 
-        Public ReadOnly Property Parent As Worksheet
-            Get
-                Return _sheet
-            End Get
-        End Property
-
         Public Property Left As Single
             Get
                 Return _left
@@ -262,7 +244,6 @@ Namespace Microsoft.Office.Interop.Excel
 
         Public Sub Delete()
             _sheet.ShapeList.Remove(Me)
-            If _sheet.Application.ClipShape Is Me AndAlso Not _sheet.Application.ClipShapeIsCut Then _sheet.Application.ClipShape = Nothing
         End Sub
 
         ''' <summary>A copy on the same sheet with a new name, placed over the original.</summary>
@@ -277,12 +258,6 @@ Namespace Microsoft.Office.Interop.Excel
         Public Sub Cut()
             _sheet.ShapeList.Remove(Me)
             _sheet.Application.ClipShape = Me
-            _sheet.Application.ClipShapeIsCut = True
-        End Sub
-
-        Public Sub Copy()
-            _sheet.Application.ClipShape = Me
-            _sheet.Application.ClipShapeIsCut = False
         End Sub
 
         Friend Sub MoveTo(sheet As Worksheet)
@@ -403,12 +378,10 @@ Namespace Microsoft.Office.Interop.Excel
         Public Property Transparency As Single
         Public Property Visible As MsoTriState = MsoTriState.msoTrue
         Public Property GradientStyle As MsoGradientStyle = MsoGradientStyle.msoGradientMixed
-        Public Property GradientVariant As Integer
         Public Property Pattern As MsoPatternType = MsoPatternType.msoPatternMixed
 
         Public Sub TwoColorGradient(Style As MsoGradientStyle, [Variant] As Integer)
             GradientStyle = Style
-            GradientVariant = [Variant]
             Pattern = MsoPatternType.msoPatternMixed
             Visible = MsoTriState.msoTrue
         End Sub
@@ -419,16 +392,10 @@ Namespace Microsoft.Office.Interop.Excel
             Visible = MsoTriState.msoTrue
         End Sub
 
-        Public Sub Solid()
-            GradientStyle = MsoGradientStyle.msoGradientMixed
-            Pattern = MsoPatternType.msoPatternMixed
-            Visible = MsoTriState.msoTrue
-        End Sub
-
         Friend Sub CopyTo(f As FillFormat)
             f.ForeColor.RGB = ForeColor.RGB : f.BackColor.RGB = BackColor.RGB
             f.Transparency = Transparency : f.Visible = Visible
-            f.GradientStyle = GradientStyle : f.GradientVariant = GradientVariant : f.Pattern = Pattern
+            f.GradientStyle = GradientStyle : f.Pattern = Pattern
         End Sub
 
         Friend Function MakeBrush(box As RectangleF) As Brush
@@ -513,14 +480,13 @@ Namespace Microsoft.Office.Interop.Excel
         Public Property Visible As MsoTriState = MsoTriState.msoTrue
         Public Property BeginArrowheadStyle As MsoArrowheadStyle = MsoArrowheadStyle.msoArrowheadNone
         Public Property BeginArrowheadWidth As MsoArrowheadWidth = MsoArrowheadWidth.msoArrowheadWidthMedium
-        Public Property BeginArrowheadLength As MsoArrowheadLength = MsoArrowheadLength.msoArrowheadLengthMedium
         Public Property EndArrowheadStyle As MsoArrowheadStyle = MsoArrowheadStyle.msoArrowheadNone
         Public Property EndArrowheadWidth As MsoArrowheadWidth = MsoArrowheadWidth.msoArrowheadWidthMedium
         Public Property EndArrowheadLength As MsoArrowheadLength = MsoArrowheadLength.msoArrowheadLengthMedium
 
         Friend Sub CopyTo(l As LineFormat)
             l.Weight = Weight : l.ForeColor.RGB = ForeColor.RGB : l.DashStyle = DashStyle : l.Visible = Visible
-            l.BeginArrowheadStyle = BeginArrowheadStyle : l.BeginArrowheadWidth = BeginArrowheadWidth : l.BeginArrowheadLength = BeginArrowheadLength
+            l.BeginArrowheadStyle = BeginArrowheadStyle : l.BeginArrowheadWidth = BeginArrowheadWidth
             l.EndArrowheadStyle = EndArrowheadStyle : l.EndArrowheadWidth = EndArrowheadWidth : l.EndArrowheadLength = EndArrowheadLength
         End Sub
 

@@ -4,8 +4,6 @@ Imports System.IO
 Namespace Microsoft.Office.Interop.Excel
 
     Public Class Workbooks
-        Implements IEnumerable
-
         Private ReadOnly _app As Application
         Friend ReadOnly List As New List(Of Workbook)
         Private _bookCounter As Integer
@@ -15,35 +13,11 @@ Namespace Microsoft.Office.Interop.Excel
             _app = app
         End Sub
 
-        Public ReadOnly Property Application As Application
-            Get
-                Return _app
-            End Get
-        End Property
-
         Public ReadOnly Property Count As Integer
             Get
                 Return List.Count
             End Get
         End Property
-
-        Default Public ReadOnly Property Item(Index As Object) As Workbook
-            Get
-                If TypeOf Index Is String Then
-                    For Each wb In List
-                        If String.Equals(wb.Name, CStr(Index), StringComparison.OrdinalIgnoreCase) Then Return wb
-                    Next
-                    Throw A1.ExcelError("Subscript out of range")
-                End If
-                Dim i As Integer = CInt(Index)
-                If i < 1 OrElse i > List.Count Then Throw A1.ExcelError("Subscript out of range")
-                Return List(i - 1)
-            End Get
-        End Property
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return New List(Of Workbook)(List).GetEnumerator()
-        End Function
 
         ''' <summary>Add(): a blank workbook with one sheet; it becomes active (WorkbookActivate).
         ''' Add(path): a new, unsaved workbook made from the template or workbook file (sheets, code names, values, formats,
@@ -62,7 +36,6 @@ Namespace Microsoft.Office.Interop.Excel
             Dim wb As New Workbook(_app, baseName & n, "")
             XlsxFile.Load(wb, path)
             List.Add(wb)
-            wb.Saved = True
             _app.RaiseWorkbookOpen(wb)
             ' A WorkbookOpen handler may have closed it.
             If List.Contains(wb) Then _app.ActivateWorkbook(wb)
@@ -82,7 +55,6 @@ Namespace Microsoft.Office.Interop.Excel
             Dim wb As New Workbook(_app, IO.Path.GetFileName(full), IO.Path.GetDirectoryName(full))
             XlsxFile.Load(wb, full)
             List.Add(wb)
-            wb.Saved = True
             _app.RaiseWorkbookOpen(wb)
             ' A WorkbookOpen handler may have closed it.
             If List.Contains(wb) Then _app.ActivateWorkbook(wb)
@@ -96,7 +68,6 @@ Namespace Microsoft.Office.Interop.Excel
             wb.SheetList.Add(ws)
             wb.SetActiveSheet(ws)
             List.Add(wb)
-            wb.Saved = True
             If activate Then _app.ActivateWorkbook(wb)
             Return wb
         End Function
@@ -146,8 +117,6 @@ Namespace Microsoft.Office.Interop.Excel
             End Get
         End Property
 
-        Public Property Saved As Boolean
-
         Public ReadOnly Property Worksheets As Sheets
             Get
                 Return New Sheets(Me)
@@ -157,12 +126,6 @@ Namespace Microsoft.Office.Interop.Excel
         Public ReadOnly Property Sheets As Sheets
             Get
                 Return New Sheets(Me)
-            End Get
-        End Property
-
-        Public ReadOnly Property Names As Names
-            Get
-                Return NameList
             End Get
         End Property
 
@@ -179,12 +142,6 @@ Namespace Microsoft.Office.Interop.Excel
         Public ReadOnly Property VBProject As Microsoft.Vbe.Interop.VBProject
             Get
                 Return New Microsoft.Vbe.Interop.VBProject(Me)
-            End Get
-        End Property
-
-        Public ReadOnly Property Windows As IList(Of Window)
-            Get
-                Return New List(Of Window) From {Window}
             End Get
         End Property
 
@@ -231,7 +188,6 @@ Namespace Microsoft.Office.Interop.Excel
             XlsxFile.Save(Me, file)
             _path = IO.Path.GetDirectoryName(file)
             _name = IO.Path.GetFileName(file)
-            Saved = True
         End Sub
 
         Friend Function FindSheet(name As String) As Worksheet
@@ -265,7 +221,7 @@ Namespace Microsoft.Office.Interop.Excel
         End Function
     End Class
 
-    ''' <summary>A workbook's sheets: Item by 1-based index or name, Count, Add, For Each.</summary>
+    ''' <summary>A workbook's sheets: Item by 1-based index or name, Add, For Each.</summary>
     Public Class Sheets
         Implements IEnumerable
 
@@ -273,18 +229,6 @@ Namespace Microsoft.Office.Interop.Excel
         Friend Sub New(wb As Workbook)
             _wb = wb
         End Sub
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return _wb.SheetList.Count
-            End Get
-        End Property
-
-        Public ReadOnly Property Parent As Workbook
-            Get
-                Return _wb
-            End Get
-        End Property
 
         Default Public ReadOnly Property Item(Index As Object) As Object
             Get
@@ -329,74 +273,33 @@ Namespace Microsoft.Office.Interop.Excel
 
     ''' <summary>A defined name referring to a range (workbook scope, or one sheet's).</summary>
     Public Class Name
-        Private ReadOnly _names As Names
         Friend Target As Range
         Friend Scope As Worksheet
         Private _name As String
 
-        Friend Sub New(names As Names, name As String, target As Range, scope As Worksheet)
-            _names = names
+        Friend Sub New(name As String, target As Range, scope As Worksheet)
             _name = name
             Me.Target = target
             Me.Scope = scope
         End Sub
-
-        Public Property Name As String
-            Get
-                Return If(Scope Is Nothing, _name, Scope.Name & "!" & _name)
-            End Get
-            Set(v As String)
-                _name = v
-            End Set
-        End Property
 
         Friend ReadOnly Property LocalName As String
             Get
                 Return _name
             End Get
         End Property
-
-        Public ReadOnly Property RefersTo As String
-            Get
-                If Target Is Nothing Then Return "=#REF!"
-                Return "=" & QuoteSheet(Target.Sheet.Name) & "!" & Target.Address()
-            End Get
-        End Property
-
-        Friend Shared Function QuoteSheet(n As String) As String
-            If System.Text.RegularExpressions.Regex.IsMatch(n, "^[\p{L}_][\p{L}\p{N}_.]*$") Then Return n
-            Return "'" & n.Replace("'", "''") & "'"
-        End Function
-
-        Public Sub Delete()
-            _names.List.Remove(Me)
-        End Sub
     End Class
 
     Public Class Names
-        Implements IEnumerable
-
         Private ReadOnly _wb As Workbook
         Friend ReadOnly List As New List(Of Name)
         Friend Sub New(wb As Workbook)
             _wb = wb
         End Sub
 
-        Public ReadOnly Property Count As Integer
-            Get
-                Return List.Count
-            End Get
-        End Property
-
-        ''' <summary>Adds (or replaces) a workbook-level name; RefersTo is a Range or a formula text such as "=Sheet1!$A$1:$B$2".</summary>
-        Public Function Add(Optional Name As Object = Nothing, Optional RefersTo As Object = Nothing) As Name
-            Dim target As Range = If(TypeOf RefersTo Is Range, DirectCast(RefersTo, Range), ParseRef(CStr(RefersTo)))
-            Return AddInternal(CStr(Name), target, Nothing)
-        End Function
-
         Friend Function AddInternal(n As String, target As Range, scope As Worksheet) As Name
             List.RemoveAll(Function(x) x.Scope Is scope AndAlso String.Equals(x.LocalName, n, StringComparison.OrdinalIgnoreCase))
-            Dim nm As New Name(Me, n, target, scope)
+            Dim nm As New Name(n, target, scope)
             List.Add(nm)
             Return nm
         End Function
@@ -415,23 +318,6 @@ Namespace Microsoft.Office.Interop.Excel
             Dim r1, c1, r2, c2 As Integer
             If Not A1.TryParse(t.Substring(bang + 1), r1, c1, r2, c2) Then Return Nothing
             Return New Range(ws, r1, c1, r2, c2)
-        End Function
-
-        Default Public ReadOnly Property Item(Index As Object) As Name
-            Get
-                If TypeOf Index Is String Then
-                    Dim s As String = CStr(Index)
-                    For Each n In List
-                        If String.Equals(n.Name, s, StringComparison.OrdinalIgnoreCase) Then Return n
-                    Next
-                    Throw A1.ExcelError("Application-defined or object-defined error")
-                End If
-                Return List(CInt(Index) - 1)
-            End Get
-        End Property
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return New List(Of Name)(List).GetEnumerator()
         End Function
 
         ''' <summary>The name as seen from a sheet: its own sheet-level name first, then the workbook-level one.</summary>

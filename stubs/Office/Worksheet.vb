@@ -30,7 +30,7 @@ Namespace Microsoft.Office.Interop.Excel
             _wb = wb
             _name = name
             _codeName = codeName
-            _pageBreaks = New HPageBreaks(Me)
+            _pageBreaks = New HPageBreaks()
             _outline = New Outline(Me)
             _shapes = New Shapes(Me)
         End Sub
@@ -46,10 +46,6 @@ Namespace Microsoft.Office.Interop.Excel
                 Return _wb
             End Get
         End Property
-
-        Friend Sub SetWorkbook(wb As Workbook)
-            _wb = wb
-        End Sub
 
         Public Property Name As String
             Get
@@ -86,12 +82,6 @@ Namespace Microsoft.Office.Interop.Excel
             Next
             _codeName = value
         End Sub
-
-        Public ReadOnly Property Index As Integer
-            Get
-                Return _wb.SheetList.IndexOf(Me) + 1
-            End Get
-        End Property
 
         ''' <summary>XlSheetVisibility; True/False are taken as visible/hidden.</summary>
         Public Property Visible As Object
@@ -273,17 +263,13 @@ Namespace Microsoft.Office.Interop.Excel
             End If
         End Sub
 
-        ''' <summary>Pastes what was cut or copied: a shape goes onto this sheet; cells go to Destination or the active cell.</summary>
+        ''' <summary>Pastes what was cut or copied: a cut shape moves onto this sheet; cells go to Destination or the active cell.</summary>
         Public Sub Paste(Optional Destination As Object = Nothing, Optional Link As Object = Nothing)
             Dim app As Application = _wb.Application
             If app.ClipShape IsNot Nothing Then
                 Dim s As Shape = app.ClipShape
-                If app.ClipShapeIsCut Then
-                    app.ClipShape = Nothing
-                    s.MoveTo(Me)
-                Else
-                    _shapes.AddExisting(s.CloneTo(Me, Nothing))
-                End If
+                app.ClipShape = Nothing
+                s.MoveTo(Me)
                 Return
             End If
             If app.ClipRange Is Nothing Then Throw A1.ExcelError("Paste method of Worksheet class failed")
@@ -506,34 +492,23 @@ Namespace Microsoft.Office.Interop.Excel
 
     Public Class HPageBreak
         Private ReadOnly _owner As HPageBreaks
-        Friend ReadOnly Location As Range
-        Friend Sub New(owner As HPageBreaks, location As Range)
+        Friend Sub New(owner As HPageBreaks)
             _owner = owner
-            Me.Location = location
         End Sub
         Public Sub Delete()
             _owner.List.Remove(Me)
         End Sub
     End Class
 
-    ''' <summary>Manual horizontal page breaks, each above the row of the range given to Add.</summary>
+    ''' <summary>Manual horizontal page breaks: Add, For Each and Delete keep the list (where a break lies is not kept).</summary>
     Public Class HPageBreaks
         Implements IEnumerable
         Friend ReadOnly List As New List(Of HPageBreak)
-        Private ReadOnly _sheet As Worksheet
-        Friend Sub New(sheet As Worksheet)
-            _sheet = sheet
-        End Sub
         Public Function Add(Before As Object) As HPageBreak
-            Dim b As New HPageBreak(Me, DirectCast(Before, Range))
+            Dim b As New HPageBreak(Me)
             List.Add(b)
             Return b
         End Function
-        Public ReadOnly Property Count As Integer
-            Get
-                Return List.Count
-            End Get
-        End Property
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
             Return New List(Of HPageBreak)(List).GetEnumerator()
         End Function
