@@ -9,18 +9,13 @@ Namespace net.sf.mpxj.ganttproject
             Dim doc As XDocument = LoadXml(fileName)
             If doc.Root.Name.LocalName <> "project" Then Throw New MPXJException("Not a GanttProject file: " & fileName)
             Dim pf As New ProjectFile()
-            pf.getProjectProperties().setName(Val(doc.Root, "name"))
             ' default-week: 1 marks a weekend (non-working) day.
             Dim weekend(6) As Boolean
             weekend(0) = True : weekend(6) = True
             Dim week As XElement = doc.Root.Descendants().FirstOrDefault(Function(x) x.Name.LocalName = "default-week")
-            Dim cal As New ProjectCalendar(pf)
-            cal.setName(If(week IsNot Nothing AndAlso Val(week, "name") IsNot Nothing, Val(week, "name"), "default"))
             For Each d As Day In Day.values()
                 If week IsNot Nothing Then weekend(d.Value - 1) = Val(week, Planner_DayAttr(d)) = "1"
-                cal.setWorkingDay(d, Not weekend(d.Value - 1))
             Next
-            pf.getCalendars().add(cal)
             Dim byId As New Generic.Dictionary(Of String, Task)
             Dim links As New Generic.List(Of KeyValuePair(Of Task, XElement))
             Dim addTasks As Action(Of XElement, Task) = Nothing
@@ -30,7 +25,6 @@ Namespace net.sf.mpxj.ganttproject
                         Dim t As Task = If(parent Is Nothing, pf.addTask(), parent.addTask())
                         byId(Val(te, "id")) = t
                         t.setName(Val(te, "name"))
-                        t.setCalendar(cal)
                         Dim days As Double = NumOr(Val(te, "duration"), 0)
                         Dim startDay As DateTime = DateTime.ParseExact(Val(te, "start"), "yyyy-MM-dd", Inv)
                         t.setStart(java.util.Date.FromLocal(startDay))
@@ -43,10 +37,8 @@ Namespace net.sf.mpxj.ganttproject
                             finishDay = finishDay.AddDays(1)
                         End While
                         t.setFinish(java.util.Date.FromLocal(If(t.getMilestone(), startDay, finishDay)))
-                        t.setDuration(Duration.getInstance(days, TimeUnit.DAYS))
                         t.setPercentageComplete(java.lang.Double.valueOf(NumOr(Val(te, "complete"), 0)))
                         t.setConstraintType(ConstraintType.AS_SOON_AS_POSSIBLE)
-                        t.setNotes(Val(te, "notes"))
                         For Each dep As XElement In Kids(te, "depend")
                             links.Add(New KeyValuePair(Of Task, XElement)(t, dep))
                         Next
@@ -90,7 +82,6 @@ Namespace net.sf.mpxj.phoenix
             Dim storepoint As XElement = doc.Root.Descendants().Where(Function(x) x.Name.LocalName = "storepoint").LastOrDefault()
             If storepoint Is Nothing Then Throw New MPXJException("The Phoenix file holds no storepoint: " & fileName)
             Dim pf As New ProjectFile()
-            pf.getProjectProperties().setName(If(Val(storepoint, "name"), Val(doc.Root, "name")))
             Dim byUuid As New Generic.Dictionary(Of String, Task)
             Dim acts As XElement = Kid(storepoint, "activities")
             If acts IsNot Nothing Then
@@ -101,8 +92,6 @@ Namespace net.sf.mpxj.phoenix
                     t.setWBS(Val(a, "id"))
                     t.setStart(ParseDate(If(If(Val(a, "actual_start"), Val(a, "early_start")), Val(a, "start")), DateFormats))
                     t.setFinish(ParseDate(If(If(Val(a, "actual_finish"), Val(a, "early_finish")), Val(a, "finish")), DateFormats))
-                    Dim dur As String = If(Val(a, "original_duration"), Val(a, "duration"))
-                    If dur IsNot Nothing Then t.setDuration(ParsePhoenixDuration(dur))
                     Dim pct As String = If(Val(a, "physical_percent_complete"), Val(a, "complete"))
                     If pct IsNot Nothing Then t.setPercentageComplete(java.lang.Double.valueOf(Num(pct.TrimEnd("%"c))))
                     Dim type As String = If(Val(a, "type"), "")

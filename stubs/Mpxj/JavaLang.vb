@@ -29,13 +29,6 @@ Namespace java.lang
         Public Overrides Function ToString() As String
             Return _value.ToString(Globalization.CultureInfo.InvariantCulture)
         End Function
-        Public Overrides Function Equals(obj As Object) As Boolean
-            Dim o As [Integer] = TryCast(obj, [Integer])
-            Return o IsNot Nothing AndAlso o._value = _value
-        End Function
-        Public Overrides Function GetHashCode() As Integer
-            Return _value
-        End Function
     End Class
 
     Public NotInheritable Class [Double]
@@ -50,14 +43,10 @@ Namespace java.lang
         Public Overrides Function doubleValue() As Double
             Return _value
         End Function
-        Public Overrides Function ToString() As String
-            Return _value.ToString("R", Globalization.CultureInfo.InvariantCulture)
-        End Function
     End Class
 
     Public NotInheritable Class Runtime
         Private Shared ReadOnly _instance As New Runtime()
-        Private ReadOnly _loaded As New System.Collections.Generic.List(Of String)
         Private Sub New()
         End Sub
         Public Shared Function getRuntime() As Runtime
@@ -65,12 +54,9 @@ Namespace java.lang
         End Function
         ''' <summary>
         ''' The add-in loads the JDBC driver's jar/dll from its folder. The drivers are part of this
-        ''' stand-in, so there is nothing to map into the process: the path is only noted.
+        ''' stand-in, so there is nothing to map into the process.
         ''' </summary>
         Public Sub load(filename As String)
-            SyncLock _loaded
-                If Not _loaded.Contains(filename) Then _loaded.Add(filename)
-            End SyncLock
         End Sub
     End Class
 
@@ -91,10 +77,7 @@ Namespace java.util
 
     Public Interface Map
         Function size() As Integer
-        Function [get](key As Object) As Object
-        Function put(key As Object, value As Object) As Object
         Function values() As Collection
-        Function keySet() As Collection
     End Interface
 
     ''' <summary>An ordered list (Java's ArrayList); kept Friend so it hides no name in files that import java.util.</summary>
@@ -126,34 +109,15 @@ Namespace java.util
         End Function
     End Class
 
-    ''' <summary>A map that keeps insertion order (Java's LinkedHashMap).</summary>
+    ''' <summary>A map's values in insertion order (Java's LinkedHashMap): its size and values are all that is read, so no keys are kept.</summary>
     Friend Class JMap
         Implements Map
-        Private ReadOnly _keys As New System.Collections.Generic.List(Of Object)
-        Private ReadOnly _values As New System.Collections.Generic.List(Of Object)
+        Friend ReadOnly Items As New System.Collections.Generic.List(Of Object)
         Public Function size() As Integer Implements Map.size
-            Return _keys.Count
-        End Function
-        Public Function [get](key As Object) As Object Implements Map.get
-            Dim i As Integer = _keys.IndexOf(key)
-            Return If(i < 0, Nothing, _values(i))
-        End Function
-        Public Function put(key As Object, value As Object) As Object Implements Map.put
-            Dim i As Integer = _keys.IndexOf(key)
-            If i < 0 Then
-                _keys.Add(key)
-                _values.Add(value)
-                Return Nothing
-            End If
-            Dim old As Object = _values(i)
-            _values(i) = value
-            Return old
+            Return Items.Count
         End Function
         Public Function values() As Collection Implements Map.values
-            Return New JList(_values)
-        End Function
-        Public Function keySet() As Collection Implements Map.keySet
-            Return New JList(_keys)
+            Return New JList(Items)
         End Function
     End Class
 
@@ -165,17 +129,11 @@ Namespace java.util
         Private _ms As Long
         Private Shared ReadOnly Epoch As New DateTime(1970, 1, 1, 0, 0, 0, DateTimeKind.Utc)
 
-        Public Sub New()
-            _ms = CLng((DateTime.UtcNow - Epoch).TotalMilliseconds)
-        End Sub
         Public Sub New(time As Long)
             _ms = time
         End Sub
         Public Sub New(year As Integer, month As Integer, day As Integer)
             Me.New(year, month, day, 0, 0, 0)
-        End Sub
-        Public Sub New(year As Integer, month As Integer, day As Integer, hrs As Integer, min As Integer)
-            Me.New(year, month, day, hrs, min, 0)
         End Sub
         Public Sub New(year As Integer, month As Integer, day As Integer, hrs As Integer, min As Integer, sec As Integer)
             ' Java lets fields overflow (month 12 is January of the next year) and allows years past
@@ -217,17 +175,6 @@ Namespace java.util
         Public Function getHours() As Integer
             Dim localMs As Long = _ms - getTimezoneOffset() * 60000L
             Return CInt((((localMs Mod 86400000L) + 86400000L) Mod 86400000L) \ 3600000L)
-        End Function
-
-        Public Overrides Function Equals(obj As Object) As Boolean
-            Dim d As [Date] = TryCast(obj, [Date])
-            Return d IsNot Nothing AndAlso d._ms = _ms
-        End Function
-        Public Overrides Function GetHashCode() As Integer
-            Return _ms.GetHashCode()
-        End Function
-        Public Overrides Function ToString() As String
-            Return ToLocal().ToString("ddd MMM dd HH:mm:ss yyyy", Globalization.CultureInfo.InvariantCulture)
         End Function
 
         ''' <summary>The local wall-clock time of this instant (used by the file readers and writers).</summary>
@@ -275,8 +222,6 @@ Namespace java.io
 
     Public MustInherit Class OutputStream
         Public MustOverride Sub write(b As Byte(), off As Integer, len As Integer)
-        Public Overridable Sub flush()
-        End Sub
         Public Overridable Sub close()
         End Sub
     End Class
@@ -291,9 +236,6 @@ Namespace java.io
         Public Overrides Sub write(b As Byte(), off As Integer, len As Integer)
             If _stream Is Nothing Then Throw New System.IO.IOException("Stream Closed")
             _stream.Write(b, off, len)
-        End Sub
-        Public Overrides Sub flush()
-            If _stream IsNot Nothing Then _stream.Flush()
         End Sub
         Public Overrides Sub close()
             If _stream IsNot Nothing Then

@@ -22,12 +22,6 @@ Namespace java.sql
         Friend Sub New(db As System.Data.Common.DbConnection)
             Me.Db = db
         End Sub
-        Public Sub close()
-            Db.Dispose()
-        End Sub
-        Public Function isClosed() As Boolean
-            Return Db.State = System.Data.ConnectionState.Closed
-        End Function
     End Class
 
     Public NotInheritable Class DriverManager
@@ -39,9 +33,6 @@ Namespace java.sql
                 If Not _drivers.Contains(driver) Then _drivers.Add(driver)
             End SyncLock
         End Sub
-        Public Shared Function getConnection(url As String) As Connection
-            Return Open(url, New java.util.Properties())
-        End Function
         Public Shared Function getConnection(url As String, user As String, password As String) As Connection
             Dim p As New java.util.Properties()
             If user IsNot Nothing Then p.setProperty("user", user)

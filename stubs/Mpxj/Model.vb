@@ -1,4 +1,4 @@
-' Stand-in for MPXJ's project model (net.sf.mpxj.*, old API through IKVM): in-memory ProjectFile, Task, Relation, Duration, the Java enums (TimeUnit, RelationType, ConstraintType, Day), calendars, ProjectProperties and ProjectConfig holding what the add-in and the file readers put in them.
+' Stand-in for MPXJ's project model (net.sf.mpxj.*, old API through IKVM): in-memory ProjectFile, Task, Relation, Duration, the Java enums (TimeUnit, RelationType, ConstraintType, Day), calendars and ProjectProperties holding what the add-in and the file readers put in them; the setters whose values nothing reads (ProjectConfig's, setDateRange, setWBSLevel) keep nothing.
 
 Namespace net.sf.mpxj
 
@@ -139,17 +139,11 @@ Namespace net.sf.mpxj
         Public Shared Function values() As Day()
             Return New Day() {SUNDAY, MONDAY, TUESDAY, WEDNESDAY, THURSDAY, FRIDAY, SATURDAY}
         End Function
-        Public Overrides Function ToString() As String
-            Return _name.ToUpperInvariant()
-        End Function
         Friend ReadOnly Property Name As String
             Get
                 Return _name
             End Get
         End Property
-        Friend Shared Function FromValue(v As Integer) As Day
-            Return values()(v - 1)
-        End Function
     End Class
 
     Public NotInheritable Class DateRange
@@ -168,20 +162,15 @@ Namespace net.sf.mpxj
     End Class
 
     Public Class ProjectCalendarHours
-        Private ReadOnly _day As Day
         Friend ReadOnly Ranges As New Generic.List(Of DateRange)
-        Friend Sub New(day As Day)
-            _day = day
-        End Sub
         Public Sub addRange(range As DateRange)
             Ranges.Add(range)
         End Sub
     End Class
 
-    ''' <summary>Name, working days, hours and date range of a week (the old API's base of ProjectCalendar).</summary>
+    ''' <summary>Name, working days and hours of a week (the old API's base of ProjectCalendar).</summary>
     Public Class ProjectCalendarWeek
         Private _name As String
-        Private _range As DateRange
         Friend ReadOnly WorkingDays As New Generic.Dictionary(Of Day, Boolean)
         Friend ReadOnly Hours As New Generic.Dictionary(Of Day, ProjectCalendarHours)
         Public Function getName() As String
@@ -198,10 +187,9 @@ Namespace net.sf.mpxj
             Return WorkingDays.TryGetValue(day, w) AndAlso w
         End Function
         Public Sub setDateRange(range As DateRange)
-            _range = range
         End Sub
         Public Function addCalendarHours(day As Day) As ProjectCalendarHours
-            Dim h As New ProjectCalendarHours(day)
+            Dim h As New ProjectCalendarHours()
             Hours(day) = h
             Return h
         End Function
@@ -214,22 +202,13 @@ Namespace net.sf.mpxj
 
     Public Class ProjectCalendar
         Inherits ProjectCalendarWeek
-        Private ReadOnly _file As ProjectFile
         Friend UniqueID As Integer
         Public Sub New(file As ProjectFile)
-            _file = file
         End Sub
-        Public Function getParentFile() As ProjectFile
-            Return _file
-        End Function
     End Class
 
     Public Class ProjectCalendarContainer
         Private ReadOnly _items As New Generic.List(Of ProjectCalendar)
-        Private ReadOnly _file As ProjectFile
-        Friend Sub New(file As ProjectFile)
-            _file = file
-        End Sub
         Public Function add(calendar As ProjectCalendar) As Boolean
             If calendar.UniqueID = 0 Then calendar.UniqueID = _items.Count + 1
             _items.Add(calendar)
@@ -249,13 +228,9 @@ Namespace net.sf.mpxj
     End Class
 
     Public Class ProjectConfig
-        Private _autoWBS As Boolean = True
-        Private _autoTaskID As Boolean = True
         Public Sub setAutoWBS(value As Boolean)
-            _autoWBS = value
         End Sub
         Public Sub setAutoTaskID(value As Boolean)
-            _autoTaskID = value
         End Sub
     End Class
 
@@ -316,24 +291,16 @@ Namespace net.sf.mpxj
         End Property
     End Class
 
-    ''' <summary>
-    ''' A link held on the successor: getSourceTask is the task that owns the predecessor list and
-    ''' getTargetTask the predecessor (the old API's meaning, which the add-in relies on).
-    ''' </summary>
+    ''' <summary>A link held on the successor: getTargetTask is the predecessor (the old API's meaning, which the add-in relies on).</summary>
     Public Class Relation
-        Private ReadOnly _source As Task
         Private ReadOnly _target As Task
         Private ReadOnly _type As RelationType
         Private ReadOnly _lag As Duration
-        Friend Sub New(source As Task, target As Task, type As RelationType, lag As Duration)
-            _source = source
+        Friend Sub New(target As Task, type As RelationType, lag As Duration)
             _target = target
             _type = If(type, RelationType.FINISH_START)
             _lag = If(lag, Duration.getInstance(0, TimeUnit.DAYS))
         End Sub
-        Public Function getSourceTask() As Task
-            Return _source
-        End Function
         Public Function getTargetTask() As Task
             Return _target
         End Function
@@ -354,7 +321,7 @@ Namespace net.sf.mpxj
         Private _uniqueID As java.lang.Integer
         Private _id As java.lang.Integer
         Private _outlineLevel As java.lang.Integer
-        Private _name, _wbs, _wbsLevel, _notes As String
+        Private _name, _wbs As String
         Private _start, _finish, _earlyStart, _earlyFinish, _lateStart, _lateFinish, _constraintDate As java.util.Date
         Private _duration, _actualDuration, _durationVariance, _baselineDuration, _totalSlack As Duration
         Private _percent As java.lang.Number
@@ -386,7 +353,7 @@ Namespace net.sf.mpxj
         End Function
 
         Public Function addPredecessor(targetTask As Task, type As RelationType, lag As Duration) As Relation
-            Dim r As New Relation(Me, targetTask, type, lag)
+            Dim r As New Relation(targetTask, type, lag)
             Predecessors.add(r)
             Return r
         End Function
@@ -422,13 +389,6 @@ Namespace net.sf.mpxj
             _wbs = value
         End Sub
         Public Sub setWBSLevel(value As String)
-            _wbsLevel = value
-        End Sub
-        Public Function getNotes() As String
-            Return _notes
-        End Function
-        Public Sub setNotes(value As String)
-            _notes = value
         End Sub
         Public Function getText(index As Integer) As String
             Dim s As String = Nothing
@@ -536,23 +496,16 @@ Namespace net.sf.mpxj
         Public Sub setCalendar(value As ProjectCalendar)
             _calendar = value
         End Sub
-        Public Overrides Function ToString() As String
-            Return "[Task id=" & If(_id Is Nothing, "", _id.ToString()) & " uniqueID=" & If(_uniqueID Is Nothing, "", _uniqueID.ToString()) & " name=" & _name & "]"
-        End Function
     End Class
 
     Public Class ProjectFile
         Private ReadOnly _allTasks As New java.util.JList()
         Friend ReadOnly TopTasks As New java.util.JList()
-        Private ReadOnly _calendars As ProjectCalendarContainer
+        Private ReadOnly _calendars As New ProjectCalendarContainer()
         Private ReadOnly _properties As New ProjectProperties()
         Private ReadOnly _config As New ProjectConfig()
         Private _nextUniqueID As Integer = 1
         Private _nextID As Integer = 1
-
-        Public Sub New()
-            _calendars = New ProjectCalendarContainer(Me)
-        End Sub
 
         ''' <summary>Adds a top-level task (outline level 1) with the next unique ID and ID.</summary>
         Public Function addTask() As Task
@@ -571,9 +524,6 @@ Namespace net.sf.mpxj
         ''' <summary>Every task, nested ones included, in the order they were added.</summary>
         Public Function getAllTasks() As java.util.List
             Return _allTasks
-        End Function
-        Public Function getChildTasks() As java.util.List
-            Return TopTasks
         End Function
         Public Function getTaskByUniqueID(id As java.lang.Integer) As Task
             If id Is Nothing Then Return Nothing

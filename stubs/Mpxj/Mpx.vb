@@ -1,4 +1,4 @@
-' Stand-in for MPXJ's MPX reader and writer, net.sf.mpxj.mpx: the MPX 4.0 text format (comma-separated records: 10 header, 11 date and number settings, 20/25 base calendars and hours, 30 project header, 61 task field list, 70 tasks with outline level, dates, durations, percent complete, constraint, milestone and predecessors). Files are written as UTF-8 (code page field "UTF8"); the reader takes UTF-8 and falls back to Latin-1.
+' Stand-in for MPXJ's MPX reader and writer, net.sf.mpxj.mpx: the MPX 4.0 text format (comma-separated records: 10 header, 11 date and number settings, 20/25 base calendars and hours, 30 project header, 61 task field list, 70 tasks with outline level, dates, durations, percent complete, constraint, milestone and predecessors). Files are written as UTF-8 (code page field "UTF8"); the reader takes UTF-8 and falls back to Latin-1, and keeps only what the add-in takes (not records 20, 25 and 30, task durations or early/late dates).
 
 Imports System.Text
 
@@ -190,12 +190,10 @@ Namespace net.sf.mpxj.mpx
             Dim st As New MpxSettings()
             Dim formats As String() = st.ParseFormats()
             Dim pf As New ProjectFile()
-            Dim props As ProjectProperties = pf.getProjectProperties()
             Dim builder As New TaskTreeBuilder(pf)
             Dim fields As Generic.List(Of Integer) = Nothing
             Dim byId As New Generic.Dictionary(Of String, Task)
             Dim preds As New Generic.List(Of KeyValuePair(Of Task, String))
-            Dim cal As ProjectCalendar = Nothing
             For Each line As String In lines.Skip(1)
                 Dim r As Generic.List(Of String) = Split(line, sep)
                 Dim g As Func(Of Integer, String) = Function(i) If(i < r.Count AndAlso r(i).Trim() <> "", r(i).Trim(), Nothing)
@@ -205,29 +203,6 @@ Namespace net.sf.mpxj.mpx
                         st.Time24 = NumOr(g(7), 1) = 1
                         If g(9) IsNot Nothing Then st.DateSeparator = g(9)
                         formats = st.ParseFormats()
-                    Case "20"
-                        cal = New ProjectCalendar(pf)
-                        cal.setName(g(1))
-                        For Each d As Day In Day.values()
-                            ' 0 non-working, 1 working (2, "default", counts as working).
-                            cal.setWorkingDay(d, NumOr(g(1 + d.Value), 1) <> 0)
-                        Next
-                        pf.getCalendars().add(cal)
-                    Case "25"
-                        If cal Is Nothing OrElse g(1) Is Nothing Then Continue For
-                        Dim h As ProjectCalendarHours = cal.addCalendarHours(Day.FromValue(CInt(Num(g(1)))))
-                        Dim i As Integer = 2
-                        While g(i) IsNot Nothing AndAlso g(i + 1) IsNot Nothing
-                            Dim a As java.util.Date = ParseDate("1970-01-01 " & g(i), "yyyy-MM-dd HH:mm", "yyyy-MM-dd hh:mm tt")
-                            Dim b As java.util.Date = ParseDate("1970-01-01 " & g(i + 1), "yyyy-MM-dd HH:mm", "yyyy-MM-dd hh:mm tt")
-                            If b.getTime() <= a.getTime() Then b = New java.util.Date(b.getTime() + 86400000L)
-                            h.addRange(New DateRange(a, b))
-                            i += 2
-                        End While
-                    Case "30"
-                        props.setName(g(1))
-                        props.setStartDate(ParseDate(g(5), formats))
-                        props.setFinishDate(ParseDate(g(6), formats))
                     Case "61"
                         fields = New Generic.List(Of Integer)
                         For i As Integer = 1 To r.Count - 1
@@ -241,15 +216,10 @@ Namespace net.sf.mpxj.mpx
                         t.setName(v(FName))
                         t.setWBS(v(FWbs))
                         If v(FText1) IsNot Nothing Then t.setText(1, v(FText1))
-                        If v(FDuration) IsNot Nothing Then t.setDuration(ParseDuration(v(FDuration)))
                         If v(FBaselineDuration) IsNot Nothing Then t.setBaselineDuration(ParseDuration(v(FBaselineDuration)))
                         If v(FPercent) IsNot Nothing Then t.setPercentageComplete(java.lang.Double.valueOf(Num(v(FPercent).TrimEnd("%"c))))
                         t.setStart(ParseDate(v(FStart), formats))
                         t.setFinish(ParseDate(v(FFinish), formats))
-                        t.setEarlyStart(ParseDate(v(FEarlyStart), formats))
-                        t.setEarlyFinish(ParseDate(v(FEarlyFinish), formats))
-                        t.setLateStart(ParseDate(v(FLateStart), formats))
-                        t.setLateFinish(ParseDate(v(FLateFinish), formats))
                         If v(FConstraintType) IsNot Nothing Then t.setConstraintType(ConstraintType.FromText(v(FConstraintType)))
                         t.setConstraintDate(ParseDate(v(FConstraintDate), formats))
                         t.setMilestone(String.Equals(v(FMilestone), "Yes", StringComparison.OrdinalIgnoreCase))

@@ -1,14 +1,11 @@
-' Stand-in for MPXJ's MSPDI (Microsoft Project XML) reader and writer, net.sf.mpxj.mspdi: writes and reads the Project XML schema's project properties, calendars, tasks (outline, dates, durations, percent complete, milestone, constraint, Text1, baseline duration) and predecessor links.
+' Stand-in for MPXJ's MSPDI (Microsoft Project XML) reader and writer, net.sf.mpxj.mspdi: writes the Project XML schema's project properties, calendars, tasks (outline, dates, durations, percent complete, milestone, constraint, Text1, baseline duration) and predecessor links, and reads back the minutes per day, the tasks and the links with the fields the add-in takes (not the calendars, durations, early/late dates, slack or variance).
 
 Imports System.Xml.Linq
 
 Namespace net.sf.mpxj.mspdi
 
     Public Enum SaveVersion
-        Project2002 = 9
         Project2003 = 11
-        Project2007 = 12
-        Project2010 = 14
     End Enum
 
     Friend Module MspdiFormat
@@ -50,7 +47,7 @@ Namespace net.sf.mpxj.mspdi
     End Module
 
     Public Class MSPDIWriter
-        Private _saveVersion As SaveVersion = SaveVersion.Project2010
+        Private _saveVersion As SaveVersion
 
         Public Sub setSaveVersion(version As SaveVersion)
             _saveVersion = version
@@ -169,43 +166,8 @@ Namespace net.sf.mpxj.mspdi
             Dim pf As New ProjectFile()
             Dim props As ProjectProperties = pf.getProjectProperties()
             Const df As String = MspdiFormat.DateFormat
-            props.setName(Val(root, "Name"))
-            props.setStartDate(ParseDate(Val(root, "StartDate"), df))
-            props.setFinishDate(ParseDate(Val(root, "FinishDate"), df))
             If Val(root, "MinutesPerDay") IsNot Nothing Then props.setMinutesPerDay(java.lang.Integer.valueOf(CInt(Num(Val(root, "MinutesPerDay")))))
-            If Val(root, "DaysPerMonth") IsNot Nothing Then props.setDaysPerMonth(java.lang.Integer.valueOf(CInt(Num(Val(root, "DaysPerMonth")))))
-            If Val(root, "WeekStartDay") IsNot Nothing Then props.setWeekStartDay(Day.FromValue(CInt(Num(Val(root, "WeekStartDay"))) + 1))
             Dim mpd As Double = MinutesPerDay(pf)
-
-            Dim calByUid As New Generic.Dictionary(Of String, ProjectCalendar)
-            Dim calsEl As XElement = Kid(root, "Calendars")
-            If calsEl IsNot Nothing Then
-                For Each ce As XElement In Kids(calsEl, "Calendar")
-                    Dim c As New ProjectCalendar(pf)
-                    c.setName(Val(ce, "Name"))
-                    c.UniqueID = CInt(NumOr(Val(ce, "UID"), 0))
-                    pf.getCalendars().add(c)
-                    If Val(ce, "UID") IsNot Nothing Then calByUid(Val(ce, "UID")) = c
-                    Dim wds As XElement = Kid(ce, "WeekDays")
-                    If wds Is Nothing Then Continue For
-                    For Each wd As XElement In Kids(wds, "WeekDay")
-                        Dim dt As Integer = CInt(NumOr(Val(wd, "DayType"), 0))
-                        If dt < 1 OrElse dt > 7 Then Continue For ' exceptions (DayType 0) are not kept
-                        Dim d As Day = Day.FromValue(dt)
-                        c.setWorkingDay(d, Val(wd, "DayWorking") = "1")
-                        Dim wts As XElement = Kid(wd, "WorkingTimes")
-                        If wts Is Nothing Then Continue For
-                        Dim h As ProjectCalendarHours = c.addCalendarHours(d)
-                        For Each wt As XElement In Kids(wts, "WorkingTime")
-                            Dim f As java.util.Date = ParseDate("1970-01-01T" & Val(wt, "FromTime"), df)
-                            Dim t As java.util.Date = ParseDate("1970-01-01T" & Val(wt, "ToTime"), df)
-                            If f Is Nothing OrElse t Is Nothing Then Continue For
-                            If t.getTime() <= f.getTime() Then t = New java.util.Date(t.getTime() + 86400000L)
-                            h.addRange(New DateRange(f, t))
-                        Next
-                    Next
-                Next
-            End If
 
             Dim byUid As New Generic.Dictionary(Of String, Task)
             Dim links As New Generic.List(Of KeyValuePair(Of Task, XElement))
@@ -223,21 +185,10 @@ Namespace net.sf.mpxj.mspdi
                     t.setWBS(Val(te, "WBS"))
                     t.setStart(ParseDate(Val(te, "Start"), df))
                     t.setFinish(ParseDate(Val(te, "Finish"), df))
-                    t.setEarlyStart(ParseDate(Val(te, "EarlyStart"), df))
-                    t.setEarlyFinish(ParseDate(Val(te, "EarlyFinish"), df))
-                    t.setLateStart(ParseDate(Val(te, "LateStart"), df))
-                    t.setLateFinish(ParseDate(Val(te, "LateFinish"), df))
-                    Dim units As TimeUnit = UnitOf(CInt(NumOr(Val(te, "DurationFormat"), 7)))
-                    If Val(te, "Duration") IsNot Nothing Then t.setDuration(Duration.getInstance(ParseIsoMinutes(Val(te, "Duration")), TimeUnit.MINUTES).ConvertTo(units, mpd))
-                    If Val(te, "ActualDuration") IsNot Nothing Then t.setActualDuration(Duration.getInstance(ParseIsoMinutes(Val(te, "ActualDuration")), TimeUnit.MINUTES).ConvertTo(units, mpd))
-                    If Val(te, "DurationVariance") IsNot Nothing Then t.setDurationVariance(Duration.getInstance(Num(Val(te, "DurationVariance")) / 10, TimeUnit.MINUTES).ConvertTo(units, mpd))
-                    If Val(te, "TotalSlack") IsNot Nothing Then t.setTotalSlack(Duration.getInstance(Num(Val(te, "TotalSlack")) / 10, TimeUnit.MINUTES).ConvertTo(units, mpd))
                     If Val(te, "PercentComplete") IsNot Nothing Then t.setPercentageComplete(java.lang.Double.valueOf(Num(Val(te, "PercentComplete"))))
                     t.setMilestone(Val(te, "Milestone") = "1")
                     If Val(te, "ConstraintType") IsNot Nothing Then t.setConstraintType(ConstraintType.FromValue(CInt(Num(Val(te, "ConstraintType")))))
                     t.setConstraintDate(ParseDate(Val(te, "ConstraintDate"), df))
-                    Dim cal As ProjectCalendar = Nothing
-                    If Val(te, "CalendarUID") IsNot Nothing AndAlso calByUid.TryGetValue(Val(te, "CalendarUID"), cal) Then t.setCalendar(cal)
                     For Each ea As XElement In Kids(te, "ExtendedAttribute")
                         If Val(ea, "FieldID") = Text1FieldID Then t.setText(1, Val(ea, "Value"))
                     Next

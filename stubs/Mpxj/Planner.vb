@@ -1,4 +1,4 @@
-' Stand-in for MPXJ's Planner reader and writer, net.sf.mpxj.planner: GNOME Planner XML (.planner/.mrproject): project, calendars with day types and the default week, nested tasks with start, end, work (seconds), percent complete, milestone type, constraint (Planner has must-start-on and start-no-earlier-than only) and predecessors with lag in seconds. Times are written in UTC (yyyyMMddTHHmmssZ).
+' Stand-in for MPXJ's Planner reader and writer, net.sf.mpxj.planner: GNOME Planner XML (.planner/.mrproject): project, calendars with day types and the default week, nested tasks with start, end, work (seconds), percent complete, milestone type, constraint (Planner has must-start-on and start-no-earlier-than only) and predecessors with lag in seconds. Times are written in UTC (yyyyMMddTHHmmssZ). The reader takes the tasks and predecessors only, without work or notes.
 
 Imports System.Xml.Linq
 
@@ -65,7 +65,7 @@ Namespace net.sf.mpxj.planner
         End Sub
 
         Private Function TaskElement(t As Task, mpd As Double) As XElement
-            Dim e As New XElement("task", New XAttribute("id", t.getUniqueID().intValue()), New XAttribute("name", If(t.getName(), "")), New XAttribute("note", If(t.getNotes(), "")),
+            Dim e As New XElement("task", New XAttribute("id", t.getUniqueID().intValue()), New XAttribute("name", If(t.getName(), "")), New XAttribute("note", ""),
                 New XAttribute("work", CLng(Math.Round(TaskHours(t) * 3600))))
             ' Planner gives every task dates; a summary without its own takes its children's span.
             Dim s As java.util.Date = SpanStart(t), f As java.util.Date = SpanFinish(t)
@@ -100,23 +100,6 @@ Namespace net.sf.mpxj.planner
             Dim doc As XDocument = LoadXml(fileName)
             If doc.Root.Name.LocalName <> "project" Then Throw New MPXJException("Not a Planner file: " & fileName)
             Dim pf As New ProjectFile()
-            pf.getProjectProperties().setName(Val(doc.Root, "name"))
-            pf.getProjectProperties().setStartDate(ParseUtc(Val(doc.Root, "project-start")))
-            Dim calsEl As XElement = Kid(doc.Root, "calendars")
-            If calsEl IsNot Nothing Then
-                For Each ce As XElement In calsEl.Descendants().Where(Function(x) x.Name.LocalName = "calendar")
-                    Dim c As New ProjectCalendar(pf)
-                    c.setName(Val(ce, "name"))
-                    c.UniqueID = CInt(NumOr(Val(ce, "id"), 0))
-                    Dim week As XElement = Kid(ce, "default-week")
-                    If week IsNot Nothing Then
-                        For Each d As Day In Day.values()
-                            c.setWorkingDay(d, Val(week, DayAttrs(d.Value - 1)) <> "1")
-                        Next
-                    End If
-                    pf.getCalendars().add(c)
-                Next
-            End If
             Dim byId As New Generic.Dictionary(Of String, Task)
             Dim preds As New Generic.List(Of KeyValuePair(Of Task, XElement))
             Dim addTasks As Action(Of XElement, Task) = Nothing
@@ -126,10 +109,8 @@ Namespace net.sf.mpxj.planner
                         Dim t As Task = If(parent Is Nothing, pf.addTask(), parent.addTask())
                         byId(Val(te, "id")) = t
                         t.setName(Val(te, "name"))
-                        t.setNotes(Val(te, "note"))
                         t.setStart(ParseUtc(Val(te, "start")))
                         t.setFinish(ParseUtc(Val(te, "end")))
-                        t.setDuration(Duration.getInstance(NumOr(Val(te, "work"), 0) / 3600, TimeUnit.HOURS))
                         t.setPercentageComplete(java.lang.Double.valueOf(NumOr(Val(te, "percent-complete"), 0)))
                         t.setMilestone(Val(te, "type") = "milestone")
                         Dim c As XElement = Kid(te, "constraint")
@@ -150,7 +131,6 @@ Namespace net.sf.mpxj.planner
                 End Sub
             Dim tasksEl As XElement = Kid(doc.Root, "tasks")
             If tasksEl IsNot Nothing Then addTasks(tasksEl, Nothing)
-            Dim mpd As Double = MinutesPerDay(pf)
             For Each p As KeyValuePair(Of Task, XElement) In preds
                 Dim pred As Task = Nothing
                 If Not byId.TryGetValue(If(Val(p.Value, "predecessor-id"), ""), pred) Then Continue For

@@ -44,14 +44,10 @@ Namespace net.sf.mpxj.primavera
             Dim pf As New ProjectFile()
             Dim proj = Projects.FirstOrDefault(Function(p) V(p, "proj_id") = projId)
             If proj Is Nothing Then Throw New MPXJException("No Primavera project with proj_id " & projId)
-            pf.getProjectProperties().setName(V(proj, "proj_short_name"))
             Dim wbsRows = Wbs.Where(Function(w) V(w, "proj_id") = projId).ToList()
             Dim ids As New Generic.HashSet(Of String)(wbsRows.Select(Function(w) V(w, "wbs_id")))
             ' The project node (proj_node_flag Y) stands for the project itself; its children are the top level.
             Dim rootIds As New Generic.HashSet(Of String)(wbsRows.Where(Function(w) V(w, "proj_node_flag") = "Y").Select(Function(w) V(w, "wbs_id")))
-            For Each w In wbsRows.Where(Function(x) V(x, "proj_node_flag") = "Y")
-                If V(w, "wbs_name") IsNot Nothing Then pf.getProjectProperties().setName(V(w, "wbs_name"))
-            Next
             Dim acts = Tasks.Where(Function(t) V(t, "proj_id") = projId).ToList()
             Dim byTaskId As New Generic.Dictionary(Of String, Task)
             Dim seq As Func(Of Generic.Dictionary(Of String, String), Double) = Function(w) NumOr(V(w, "seq_num"), 0)
@@ -65,11 +61,6 @@ Namespace net.sf.mpxj.primavera
                         t.setWBS(V(a, "task_code"))
                         t.setStart(D(a, "act_start_date", "restart_date", "early_start_date", "target_start_date"))
                         t.setFinish(D(a, "act_end_date", "reend_date", "early_end_date", "target_end_date"))
-                        t.setEarlyStart(D(a, "early_start_date"))
-                        t.setEarlyFinish(D(a, "early_end_date"))
-                        t.setLateStart(D(a, "late_start_date"))
-                        t.setLateFinish(D(a, "late_end_date"))
-                        If V(a, "target_drtn_hr_cnt") IsNot Nothing Then t.setDuration(Duration.getInstance(Num(V(a, "target_drtn_hr_cnt")), TimeUnit.HOURS))
                         If V(a, "phys_complete_pct") IsNot Nothing Then t.setPercentageComplete(java.lang.Double.valueOf(Num(V(a, "phys_complete_pct"))))
                         Dim type As String = V(a, "task_type")
                         t.setMilestone(type = "TT_Mile" OrElse type = "TT_FinMile")
@@ -150,24 +141,22 @@ Namespace net.sf.mpxj.primavera
 
     ''' <summary>
     ''' Reads P6 tables through a java.sql connection. listProjects and readAll list the projects in
-    ''' proj_id order; setProjectID picks the project that read() returns.
+    ''' proj_id order; the add-in picks one of readAll's by position, so setProjectID keeps nothing.
     ''' </summary>
     Public Class PrimaveraDatabaseReader
         Private _connection As java.sql.Connection
-        Private _projectID As Integer = -1
 
         Public Sub setConnection(connection As java.sql.Connection)
             _connection = connection
         End Sub
         Public Sub setProjectID(projectID As Integer)
-            _projectID = projectID
         End Sub
 
-        ''' <summary>proj_id → project name (the project WBS node's name, else proj_short_name).</summary>
+        ''' <summary>The project names (the project WBS node's name, else proj_short_name).</summary>
         Public Function listProjects() As java.util.Map
             Dim m As New java.util.JMap()
             For Each p In ProjectRows()
-                m.put(java.lang.Integer.valueOf(CInt(Num(p.Key))), p.Value)
+                m.Items.Add(p.Value)
             Next
             Return m
         End Function
@@ -178,11 +167,6 @@ Namespace net.sf.mpxj.primavera
                 l.add(Load(p.Key))
             Next
             Return l
-        End Function
-
-        Public Function read() As ProjectFile
-            If _projectID < 0 Then Throw New MPXJException("No project ID set")
-            Return Load(_projectID.ToString(Inv))
         End Function
 
         Private Function Db() As System.Data.Common.DbConnection
@@ -204,7 +188,7 @@ Namespace net.sf.mpxj.primavera
             Dim t As New P6Tables()
             t.Projects = Query("SELECT proj_id, proj_short_name FROM PROJECT WHERE proj_id = @p", projId)
             t.Wbs = Query("SELECT wbs_id, proj_id, parent_wbs_id, wbs_short_name, wbs_name, seq_num, proj_node_flag FROM PROJWBS WHERE proj_id = @p", projId)
-            t.Tasks = Query("SELECT task_id, proj_id, wbs_id, task_code, task_name, task_type, phys_complete_pct, act_start_date, act_end_date, restart_date, reend_date, early_start_date, early_end_date, late_start_date, late_end_date, target_start_date, target_end_date, target_drtn_hr_cnt, cstr_type, cstr_date FROM TASK WHERE proj_id = @p", projId)
+            t.Tasks = Query("SELECT task_id, proj_id, wbs_id, task_code, task_name, task_type, phys_complete_pct, act_start_date, act_end_date, restart_date, reend_date, early_start_date, early_end_date, target_start_date, target_end_date, cstr_type, cstr_date FROM TASK WHERE proj_id = @p", projId)
             t.Preds = Query("SELECT task_id, pred_task_id, proj_id, pred_type, lag_hr_cnt FROM TASKPRED WHERE proj_id = @p", projId)
             Return t.Build(projId)
         End Function
@@ -358,8 +342,6 @@ Namespace net.sf.mpxj.primavera
             If doc.Root.Name.LocalName <> "APIBusinessObjects" OrElse proj Is Nothing Then Throw New MPXJException("Not a Primavera PMXML file with a project: " & fileName)
             Const df As String = PmxmlFormat.DateFormat
             Dim pf As New ProjectFile()
-            pf.getProjectProperties().setName(Val(proj, "Name"))
-            pf.getProjectProperties().setStartDate(ParseDate(Val(proj, "PlannedStartDate"), df))
             Dim cal As XElement = Kids(doc.Root, "Calendar").FirstOrDefault(Function(c) Val(c, "ObjectId") = Val(proj, "ActivityDefaultCalendarObjectId"))
             If cal IsNot Nothing AndAlso Val(cal, "HoursPerDay") IsNot Nothing Then pf.getProjectProperties().setMinutesPerDay(java.lang.Integer.valueOf(CInt(Num(Val(cal, "HoursPerDay")) * 60)))
             Dim wbs As Generic.List(Of XElement) = Kids(proj, "WBS").ToList()
@@ -375,7 +357,6 @@ Namespace net.sf.mpxj.primavera
                         t.setWBS(Val(a, "Id"))
                         t.setStart(ParseDate(If(Val(a, "StartDate"), Val(a, "PlannedStartDate")), df))
                         t.setFinish(ParseDate(If(Val(a, "FinishDate"), Val(a, "PlannedFinishDate")), df))
-                        If Val(a, "PlannedDuration") IsNot Nothing Then t.setDuration(Duration.getInstance(Num(Val(a, "PlannedDuration")), TimeUnit.HOURS))
                         If Val(a, "PhysicalPercentComplete") IsNot Nothing Then t.setPercentageComplete(java.lang.Double.valueOf(Num(Val(a, "PhysicalPercentComplete"))))
                         Dim type As String = Val(a, "Type")
                         t.setMilestone(type = "Finish Milestone" OrElse type = "Start Milestone")
