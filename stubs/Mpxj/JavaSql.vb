@@ -1,4 +1,4 @@
-' Stand-in for java.sql (DriverManager, Connection, Driver) and the JDBC driver classes the add-in registers (jTDS, Oracle, SQLite JDBC): a jdbc:sqlite:<file> URL opens the file through Microsoft.Data.Sqlite (SQLitePCLRaw's e_sqlite3, which loads under Mono); SQL Server and Oracle URLs name servers that are not here and are refused with an SQLException.
+' Stand-in for java.sql (DriverManager, Connection, Driver) and the JDBC driver classes the add-in registers (jTDS, Oracle, SQLite JDBC): DriverManager hands a URL to the registered driver whose acceptsURL takes it, else refuses it ("No suitable driver"); the SQLite driver opens a jdbc:sqlite:<file> URL's file through Microsoft.Data.Sqlite (SQLitePCLRaw's e_sqlite3, which loads under Mono); the jTDS and Oracle drivers' servers are not here, so they refuse with an SQLException.
 
 Namespace java.sql
 
@@ -14,6 +14,7 @@ Namespace java.sql
 
     Public Interface Driver
         Function acceptsURL(url As String) As Boolean
+        Function connect(url As String, info As java.util.Properties) As Connection
     End Interface
 
     ''' <summary>An open database connection. Only the SQLite kind can be had here.</summary>
@@ -43,39 +44,42 @@ Namespace java.sql
             Return Open(url, If(info, New java.util.Properties()))
         End Function
 
+        ''' <summary>Asks the registered drivers in turn, as Java does; the first whose acceptsURL takes the URL connects.</summary>
         Private Shared Function Open(url As String, info As java.util.Properties) As Connection
             If url Is Nothing Then Throw New SQLException("The url cannot be null")
-            If url.StartsWith("jdbc:sqlite:", StringComparison.OrdinalIgnoreCase) Then
-                Return org.sqlite.JDBC.Connect(url.Substring("jdbc:sqlite:".Length), info)
-            End If
-            If url.StartsWith("jdbc:jtds:", StringComparison.OrdinalIgnoreCase) OrElse url.StartsWith("jdbc:sqlserver:", StringComparison.OrdinalIgnoreCase) Then
-                Throw New SQLException("SQL Server is not reachable from this machine: no connection can be made to " & url)
-            End If
-            If url.StartsWith("jdbc:oracle:", StringComparison.OrdinalIgnoreCase) Then
-                Throw New SQLException("Oracle is not reachable from this machine: no connection can be made to " & url)
-            End If
-            Throw New SQLException("No suitable driver found for " & url)
+            Dim driver As Driver
+            SyncLock _drivers
+                driver = _drivers.FirstOrDefault(Function(d) d.acceptsURL(url))
+            End SyncLock
+            If driver Is Nothing Then Throw New SQLException("No suitable driver found for " & url)
+            Return driver.connect(url, info)
         End Function
     End Class
 
 End Namespace
 
 Namespace net.sourceforge.jtds.jdbc
-    ''' <summary>jTDS (SQL Server) driver: its servers are not here, so DriverManager refuses its URLs.</summary>
+    ''' <summary>jTDS (SQL Server) driver: its servers are not here, so it refuses to connect.</summary>
     Public Class Driver
         Implements java.sql.Driver
         Public Function acceptsURL(url As String) As Boolean Implements java.sql.Driver.acceptsURL
             Return url IsNot Nothing AndAlso url.StartsWith("jdbc:jtds:", StringComparison.OrdinalIgnoreCase)
         End Function
+        Public Function connect(url As String, info As java.util.Properties) As java.sql.Connection Implements java.sql.Driver.connect
+            Throw New java.sql.SQLException("SQL Server is not reachable from this machine: no connection can be made to " & url)
+        End Function
     End Class
 End Namespace
 
 Namespace oracle.jdbc.driver
-    ''' <summary>Oracle thin driver: its servers are not here, so DriverManager refuses its URLs.</summary>
+    ''' <summary>Oracle thin driver: its servers are not here, so it refuses to connect.</summary>
     Public Class OracleDriver
         Implements java.sql.Driver
         Public Function acceptsURL(url As String) As Boolean Implements java.sql.Driver.acceptsURL
             Return url IsNot Nothing AndAlso url.StartsWith("jdbc:oracle:", StringComparison.OrdinalIgnoreCase)
+        End Function
+        Public Function connect(url As String, info As java.util.Properties) As java.sql.Connection Implements java.sql.Driver.connect
+            Throw New java.sql.SQLException("Oracle is not reachable from this machine: no connection can be made to " & url)
         End Function
     End Class
 End Namespace
@@ -89,8 +93,9 @@ Namespace org.sqlite
             Return url IsNot Nothing AndAlso url.StartsWith("jdbc:sqlite:", StringComparison.OrdinalIgnoreCase)
         End Function
 
-        ''' <summary>Opens the file; the property readOnly=true opens it read-only. A missing file is refused rather than created when read-only.</summary>
-        Friend Shared Function Connect(file As String, info As java.util.Properties) As java.sql.Connection
+        ''' <summary>Opens the file of a jdbc:sqlite:file URL; the property readOnly=true opens it read-only. A missing file is refused rather than created when read-only.</summary>
+        Public Function connect(url As String, info As java.util.Properties) As java.sql.Connection Implements java.sql.Driver.connect
+            Dim file As String = url.Substring("jdbc:sqlite:".Length)
             SyncLock GetType(JDBC)
                 If Not _providerSet Then
                     ' The e_sqlite3 provider binds libe_sqlite3.so beside this assembly (Mono finds it there).
