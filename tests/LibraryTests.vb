@@ -14,14 +14,14 @@ Public Class LibraryTests
     End Function
 
     ''' <summary>
-    ''' An import picks its reader by the file's extension: an MPX file named .mpx is read and the
-    ''' job goes on to write into the plan, which without a plan ends in Writeintoplan's message;
-    ''' the same text named .mpp goes to the MPP reader, which cannot read it here.
+    ''' An import picks its reader by the file's extension: an MPX file named .mpx is read and its
+    ''' task handed on to the plan, which without a plan ends in Writeintoplan's message; the same
+    ''' text named .mpp goes to the MPP reader, which cannot read it here.
     ''' </summary>
     <Theory>
-    <InlineData("plan.mpx", "Writeintoplan")>
-    <InlineData("plan.mpp", "ReadProject")>
-    Public Sub MsProjectImport_PicksTheReaderByExtension(fileName As String, stopsIn As String)
+    <InlineData("plan.mpx", "Writeintoplan", "Pour the slab")>
+    <InlineData("plan.mpp", "ReadProject", Nothing)>
+    Public Sub MsProjectImport_PicksTheReaderByExtension(fileName As String, stopsIn As String, read As String)
         Dim file As String = TempFile(fileName)
         IO.File.WriteAllText(file, "MPX,Microsoft Project for Windows,4.0,ANSI" & vbCrLf &
                                    "61,1,3,50,51" & vbCrLf &
@@ -32,6 +32,8 @@ Public Class LibraryTests
             reader.ReadProject()
             Assert.Equal(stopsIn, Assert.Single(d.Dialogs).Caption)
         End Using
+        Dim tasks As java.util.List = GetType(ProjectMpxjReadWrite).GetField("plane", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(reader)
+        Assert.Equal(read, If(tasks Is Nothing, Nothing, String.Join(",", tasks.toArray().Select(Function(t) t.getName()))))
     End Sub
 
     Private Shared Sub RaiseClick(button As Windows.Forms.Button)
