@@ -230,8 +230,8 @@ Public Class AOACode
     ''' </summary>
     ''' <remarks></remarks>
     Sub SortByWBS()
-        SortAOAByClass()
         ClertAOATimeItemLinkLib()
+        SortAOAByClass()
         SortDummyActivity()
         SortPointItems()
         ' SortɅDummy reads the SuccessorsItems built here, and links it adds afterwards are not
@@ -313,8 +313,8 @@ Public Class AOACode
             If GanttPlan.ExcelGanttRows.FrontOpenItem Then
                 _FrontPoint = New AOATimeItemPoint
                 _AOATimeItemPoints.AddItem(_FrontPoint)
-                ' The link library has not yet been rebuilt at this stage of SortByWBS, so
-                ' GetMinTime reads the library left by the previous build.
+                ' The link library has already been rebuilt at this stage of SortByWBS, so
+                ' GetMinTime reads the links of the current build.
                 _FrontPoint.PointTime = AOATimeItemLinkLib.GetMinTime
                 ' Comparing a Date with Nothing in VB tests for Date.MinValue. That value means no
                 ' time was found, and the project start is used instead.
@@ -788,16 +788,18 @@ l:
         Dim sAOATimeItemLink As AOATimeItemLink
 
         For j As Integer = 0 To i
+            If j > i Then Exit For
             sAOATimeItemLink = AOATimeItemLinkLib.Item(j)
             ts = sAOATimeItemLink.TatgetAOA.TimeItem.TimeItemEStarTime.Subtract(sAOATimeItemLink.StartAOA.TimeItem.TimeItemEEndTime.AddTicks(sAOATimeItemLink.StartAOA.TimeItem.TimeItemFFloat)).Ticks
-            If j > i Then Exit For
 
-            ' SortDummyLink removes the link in each branch that rewrites it, so j and i are
-            ' rolled back and the same slot is read again.
+            ' When SortDummyLink removes the link, j and i are rolled back and the same slot is
+            ' read again.
             If Not (sAOATimeItemLink.LinkStyle = TimeItemLinkStyle.StopToStart And ts <= 10000000 And ts >= -10000000) Then
                 SortDummyLink(sAOATimeItemLink)
-                j = j - 1
-                i = i - 1
+                If Not (j < AOATimeItemLinkLib.Count AndAlso AOATimeItemLinkLib.Item(j) Is sAOATimeItemLink) Then
+                    j = j - 1
+                    i = i - 1
+                End If
             End If
         Next
 
@@ -1110,7 +1112,7 @@ l:
                 CLinks = AOATimeItemLinkLib.GetLinksFromTarget(a.StartAOA)
                 If CLinks.Count > 0 Then
                     For i As Integer = 0 To CLinks.Count - 1
-                        AOATimeItemLinkLib.AddLink(New AOATimeItemLink(DirectCast(CLinks.Item(i), AOATimeItem), Nnaoatimeitem, TimeItemLinkStyle.StopToStart))
+                        AOATimeItemLinkLib.AddLink(New AOATimeItemLink(DirectCast(CLinks.Item(i), AOATimeItemLink).StartAOA, Nnaoatimeitem, TimeItemLinkStyle.StopToStart))
                     Next i
                 Else
                     Nnaoatimeitem.HeadPoint.AOATimeItem = a.StartAOA
@@ -1146,7 +1148,7 @@ l:
                 CLinks = AOATimeItemLinkLib.GetLinksFromTarget(a.StartAOA)
                 If CLinks.Count > 0 Then
                     For i As Integer = 0 To CLinks.Count - 1
-                        AOATimeItemLinkLib.AddLink(New AOATimeItemLink(DirectCast(CLinks.Item(i), AOATimeItem), Nnaoatimeitem1, TimeItemLinkStyle.StopToStart))
+                        AOATimeItemLinkLib.AddLink(New AOATimeItemLink(DirectCast(CLinks.Item(i), AOATimeItemLink).StartAOA, Nnaoatimeitem1, TimeItemLinkStyle.StopToStart))
                     Next i
                 Else
                     Nnaoatimeitem1.HeadPoint.AOATimeItem = a.StartAOA
@@ -1351,7 +1353,7 @@ l:
                 For j As Integer = 0 To tf.Count - 2
 
                     Dim __thetimeitem As New TimeItem(GanttPlan.ExcelGanttRows)
-                    t(j) = New AOATimeItem(DirectCast(a.Item(i), AOATimeItem).TimeItem, DirectCast(a.Item(i), AOATimeItem).AOATimeItems)
+                    t(j) = New AOATimeItem(__thetimeitem, DirectCast(a.Item(i), AOATimeItem).AOATimeItems)
                     DirectCast(a.Item(i), AOATimeItem).AOATimeItems.AddItem(t(j))
                     t(j).TimeItem.TimeItemEStarTime = CDate(tf.Item(j))
                     t(j).TimeItem.TimeItemEEndTime = CDate(tf.Item(j + 1))
@@ -1593,7 +1595,7 @@ l:
 
                     If empty.Count = 1 Then
                         aoalist.Add(empty.Item(0))
-                    End If
+                    Else
 
                     For w As Integer = 0 To empty.Count - 1
 
@@ -1639,6 +1641,7 @@ l:
                         Next j
 
                     Next
+                    End If
                 End If
 
                 For f As Integer = 0 To aoalist.Count - 1
@@ -1745,7 +1748,7 @@ l:
 
             If findings.Count > 1 Then
 
-                Dim theBaseAOA As AOATimeItem
+                Dim theBaseAOA As AOATimeItem = Nothing
                 For w3 As Integer = 0 To findings.Count - 1
                     ' The base is the item that owns the shared end point, or else the first one
                     ' found. The others get their own end point at the same time and a zero-length
@@ -1763,7 +1766,7 @@ l:
                         Dim theaoapoint As AOATimeItemPoint = _AOATimeItemPoints.AddItem
                         theaoapoint.AOATimeItem = DirectCast(findings.Item(EW), AOATimeItem)
                         DirectCast(findings.Item(EW), AOATimeItem).EndPoint = theaoapoint
-                        theaoapoint.PointTime = DirectCast(a.Item(w1), AOATimeItem).EndPoint.PointTime
+                        theaoapoint.PointTime = theBaseAOA.EndPoint.PointTime
 
                         Dim thedummy As New AOATimeItem(New TimeItem(Nothing), DirectCast(findings.Item(EW), AOATimeItem).AOATimeItems)
                         thedummy.TimeItemProperty = AOATimeItemProperty.DummyActivity
@@ -2596,6 +2599,7 @@ l:
                                     If tj Then
                                         a.Item(k).AOATimeItems.AddItem(a.Item(ki).AOATimeItems(j))
                                         a.Item(ki).AOATimeItems.Remove(j)
+                                        j = j - 1
                                         GoTo m
                                     End If
                                 End If
@@ -2619,6 +2623,7 @@ l:
                                     If tj Then
                                         a.Item(ktl).AOATimeItems.AddItem(a.Item(ki).AOATimeItems(j))
                                         a.Item(ki).AOATimeItems.Remove(j)
+                                        j = j - 1
                                         GoTo m
                                     End If
                                 End If
@@ -2629,7 +2634,7 @@ l:
 m:          Next j
 
             If a.Item(ki).SubAOAs.Count > 0 Then
-                Call SortB(a.Item(0).SubAOAs)           '递归
+                Call SortB(a.Item(ki).SubAOAs)           '递归
             End If
 
         Next
