@@ -163,7 +163,7 @@ Public Class AOAItems
 
     Public Function AddItem(ByVal aAOAItem As AOAItem) As AOAItem
         List.Add(aAOAItem)
-
+        Return aAOAItem
     End Function
 
     Public Function AddItemAt(ByVal index As Integer) As AOAItem
@@ -174,6 +174,7 @@ Public Class AOAItems
 
     Public Function AddItemAt(ByVal index As Integer, ByVal aAOAItem As AOAItem) As AOAItem
         List.Insert(index, aAOAItem)
+        Return aAOAItem
     End Function
 
     ''' <summary>
