@@ -85,6 +85,7 @@ Partial Public Class AOALinesStyle
         DLineFontName.SelectFontName = _excelPlanDraw.AOAPlan.AOATimeItemStyles.Item(1).TextFont.Name
         DLineFontSize.SelectedItem = _excelPlanDraw.AOAPlan.AOATimeItemStyles.Item(1).TextFont.Size
         DLineFontColor.SelectedColor = _excelPlanDraw.AOAPlan.AOATimeItemStyles.Item(1).TextFontColor
+        st = 0
         Select Case _excelPlanDraw.AOAPlan.AOATimeItemStyles.Item(1).TextFont.Style
             Case FontStyle.Regular
                 st = 0
@@ -117,6 +118,7 @@ Partial Public Class AOALinesStyle
         TLineFontName.SelectFontName = _excelPlanDraw.AOAPlan.AOATimeItemStyles.Item(2).TextFont.Name
         TLineFontSize.SelectedItem = _excelPlanDraw.AOAPlan.AOATimeItemStyles.Item(2).TextFont.Size
         TLineFontColor.SelectedColor = _excelPlanDraw.AOAPlan.AOATimeItemStyles.Item(2).TextFontColor
+        st = 0
         Select Case _excelPlanDraw.AOAPlan.AOATimeItemStyles.Item(2).TextFont.Style
             Case FontStyle.Regular
                 st = 0
@@ -149,6 +151,7 @@ Partial Public Class AOALinesStyle
         KLineFontName.SelectFontName = _excelPlanDraw.AOAPlan.AOATimeItemStyles.Item(3).TextFont.Name
         KLineFontSize.SelectedItem = _excelPlanDraw.AOAPlan.AOATimeItemStyles.Item(3).TextFont.Size
         KLineFontColor.SelectedColor = _excelPlanDraw.AOAPlan.AOATimeItemStyles.Item(3).TextFontColor
+        st = 0
         Select Case _excelPlanDraw.AOAPlan.AOATimeItemStyles.Item(3).TextFont.Style
             Case FontStyle.Regular
                 st = 0
@@ -195,6 +198,7 @@ Partial Public Class AOALinesStyle
         HeadCodeStyle.SelectedIndex = _excelPlanDraw.AOAPlan.ItemPointStyle.CodingStyle
         HeadFontColor.SelectedColor = _excelPlanDraw.AOAPlan.ItemPointStyle.TextColor
         HeadFontName.SelectFontName = _excelPlanDraw.AOAPlan.ItemPointStyle.TextFont.Name
+        st = 0
         Select Case _excelPlanDraw.AOAPlan.ItemPointStyle.TextFont.Style
             Case FontStyle.Regular
                 st = 0
