@@ -223,7 +223,16 @@ Partial Public Class AOALinesStyle
 
         ' The image is assigned before the size checks, so it is shown briefly even when it is
         ' then rejected.
+        Dim previousImage As System.Drawing.Image = aPct.Image
         aPct.Image = System.Drawing.Image.FromFile(dig.FileName)
+        ' A replaced image is released unless the plan's styles still hold it.
+        If previousImage IsNot Nothing AndAlso previousImage IsNot _excelPlanDraw.AOAPlan.ItemPointStyle.Image Then
+            Dim isStyleImage As Boolean = False
+            For Each aStyle As AOATimeItemStyle In _excelPlanDraw.AOAPlan.AOATimeItemStyles
+                If aStyle.BackImage Is previousImage Then isStyleImage = True
+            Next
+            If Not isStyleImage Then previousImage.Dispose()
+        End If
         ' The folder is saved before the checks, so it is kept even when the image is rejected.
         SetRegistValue("PictureBGPath", System.IO.Path.GetDirectoryName(dig.FileName))
         ' Both limits must hold: the file under 10000 bytes, and its ToBase64String text at most
@@ -231,12 +240,14 @@ Partial Public Class AOALinesStyle
         If fi.Length < 10000 Then
             If ToBase64String(aPct.Image).Length > 32000 Then
                 MsgBox(ResourceStrings3.StringTable.Get(17398))
+                aPct.Image.Dispose()
                 aPct.Image = Nothing
             Else
 
             End If
         Else
             MsgBox(ResourceStrings3.StringTable.Get(17398))
+            aPct.Image.Dispose()
             aPct.Image = Nothing
         End If
     End Sub
@@ -300,6 +311,7 @@ Partial Public Class AOALinesStyle
     ''' ItemsListviewSelectionChanged also raises this event, which writes the same value back.
     ''' </summary>
     Private Sub ApplyPositionText(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WZPositionCB.SelectedIndexChanged
+        If ItemsListview.SelectedItems.Count = 0 Then Exit Sub
         ItemsListview.SelectedItems.Item(0).SubItems(1).Text = Me.WZPositionCB.SelectedItem
     End Sub
 
@@ -307,6 +319,7 @@ Partial Public Class AOALinesStyle
     ''' Writes the chosen content back into column 2 of the selected row.
     ''' </summary>
     Private Sub ApplyContentText(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WZContentCB.SelectedIndexChanged
+        If ItemsListview.SelectedItems.Count = 0 Then Exit Sub
         ItemsListview.SelectedItems.Item(0).SubItems(2).Text = Me.WZContentCB.SelectedItem
 
     End Sub
@@ -316,6 +329,7 @@ Partial Public Class AOALinesStyle
     ''' with the localized Yes name.
     ''' </summary>
     Private Sub ApplyUsedColText(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WZUsedColCB.SelectedIndexChanged
+        If ItemsListview.SelectedItems.Count = 0 Then Exit Sub
         ItemsListview.SelectedItems.Item(0).SubItems(3).Text = Me.WZUsedColCB.SelectedItem
     End Sub
 
@@ -339,9 +353,9 @@ Partial Public Class AOALinesStyle
     Private Sub ClearSelectedItem(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DELBT.Click
         If ItemsListview.SelectedItems.Count = 0 Then Exit Sub
         Dim tmpitem(3) As String
-        ' Column 0 takes the row's zero-based Index, unlike the one-based number that AddListItem
+        ' Column 0 takes the row's one-based number, matching the number that AddListItem
         ' writes.
-        tmpitem(0) = ItemsListview.SelectedItems.Item(0).Index.ToString
+        tmpitem(0) = (ItemsListview.SelectedItems.Item(0).Index + 1).ToString
         tmpitem(1) = ""
         tmpitem(2) = ""
         tmpitem(3) = ""
