@@ -164,7 +164,7 @@ Partial Class AOARef
         '
         Me.AOAstartcolCB.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.AOAstartcolCB.FormattingEnabled = True
-        Me.AOAstartcolCB.Items.AddRange(New Object() {"A", "B", "C", "D", "E", "F", "G", "H", "I", "J", "K", "L", "M", "N", "O"})
+        Me.AOAstartcolCB.Items.AddRange(New Object() {"1", "2", "3", "4", "5", "6", "7", "8", "9", "10", "11", "12", "13", "14", "15"})
         Me.AOAstartcolCB.Location = New System.Drawing.Point(140, 159)
         Me.AOAstartcolCB.Name = "AOAstartcolCB"
         Me.AOAstartcolCB.Size = New System.Drawing.Size(121, 20)
@@ -174,7 +174,7 @@ Partial Class AOARef
         '
         Me.AOAstartrowCB.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.AOAstartrowCB.FormattingEnabled = True
-        Me.AOAstartrowCB.Items.AddRange(New Object() {"A", "B", "C", "D", "E", "F", "G", "H", "I", "J", "K", "L", "M", "N", "O"})
+        Me.AOAstartrowCB.Items.AddRange(New Object() {"1", "2", "3", "4", "5", "6", "7", "8", "9", "10", "11", "12", "13", "14", "15"})
         Me.AOAstartrowCB.Location = New System.Drawing.Point(141, 122)
         Me.AOAstartrowCB.Name = "AOAstartrowCB"
         Me.AOAstartrowCB.Size = New System.Drawing.Size(121, 20)
