@@ -5,10 +5,21 @@ Public Class AOATimeItemStyles
     Inherits CollectionBase
 
     Public Function AddStyle() As AOATimeItemStyle
-        ' The name uses the count before adding, so with 3 styles the new one is "样式3". After a
-        ' removal, a later add can repeat an existing name, and GetStyleFromName returns the first
-        ' match.
-        Dim aAOATimeItemStyle As New AOATimeItemStyle("样式" & (List.Count).ToString)
+        ' The name starts from the count before adding, so with 3 styles the new one is "样式3". If
+        ' that name is already in use, the number is raised until the name is unused.
+        Dim n As Integer = List.Count
+        Dim taken As Boolean = True
+        Do While taken
+            taken = False
+            For Each s As AOATimeItemStyle In List
+                If s.Name = "样式" & n.ToString Then
+                    taken = True
+                    n += 1
+                    Exit For
+                End If
+            Next
+        Loop
+        Dim aAOATimeItemStyle As New AOATimeItemStyle("样式" & n.ToString)
         List.Add(aAOATimeItemStyle)
         Return aAOATimeItemStyle
     End Function
