@@ -139,7 +139,7 @@ Public Class CalendarSet
         Calendarname_font_CB.SelectedItem = planDraw.Calendarname_font.Name
         Calendarname_font_size_CB.SelectedItem = planDraw.Calendarname_font.Size
         ' Only single styles match a case. A combined style such as Bold plus Italic matches none,
-        ' so styleIndex keeps the value from the previous block, or 0 in this first block.
+        ' so the style box is left with no selection.
         Select Case planDraw.Calendarname_font.Style
             Case FontStyle.Regular
                 styleIndex = 0
@@ -151,6 +151,8 @@ Public Class CalendarSet
                 styleIndex = 3
             Case FontStyle.Strikeout
                 styleIndex = 4
+            Case Else
+                styleIndex = -1
         End Select
         Calendarname_font_Style_CB.SelectedIndex = styleIndex
         Calendarname_font_color_CB.SelectedColor = planDraw.Calendarname_fontcolor
@@ -169,6 +171,8 @@ Public Class CalendarSet
                 styleIndex = 3
             Case FontStyle.Strikeout
                 styleIndex = 4
+            Case Else
+                styleIndex = -1
         End Select
         CalendarYearMonth_font_style_CB.SelectedIndex = styleIndex
         CalendarYearMonth_font_color_CB.SelectedColor = planDraw.CalendarYearMonth_fontcolor
@@ -187,6 +191,8 @@ Public Class CalendarSet
                 styleIndex = 3
             Case FontStyle.Strikeout
                 styleIndex = 4
+            Case Else
+                styleIndex = -1
         End Select
         Calendarweek_font_style_CB.SelectedIndex = styleIndex
         Calendarweek_font_color_CB.SelectedColor = planDraw.Calendarweek_fontcolor
@@ -206,6 +212,8 @@ Public Class CalendarSet
                 styleIndex = 3
             Case FontStyle.Strikeout
                 styleIndex = 4
+            Case Else
+                styleIndex = -1
         End Select
         Calendarday_font_style_CB.SelectedIndex = styleIndex
         Calendarday_font_color_CB.SelectedColor = planDraw.Calendarday_fontcolor
@@ -228,6 +236,8 @@ Public Class CalendarSet
                 styleIndex = 3
             Case FontStyle.Strikeout
                 styleIndex = 4
+            Case Else
+                styleIndex = -1
         End Select
         CalendarBarText_font_style_CB.SelectedIndex = styleIndex
         CalendarBarText_font_color_CB.SelectedColor = planDraw.CalendarBarText_color
@@ -241,8 +251,8 @@ Public Class CalendarSet
     ''' heights and flags back to planDraw.
     ''' </summary>
     Private Sub mSaveObject()
-        ' Starts as Regular (0). If a style box has SelectedIndex -1, the value chosen for the
-        ' previous row is carried over.
+        ' Starts as Regular (0). If a style box has SelectedIndex -1, the row's current font
+        ' style is kept.
         Dim selectedStyle As FontStyle
         ' A failing statement is skipped, so the property it would have set keeps its old value.
         ' If a font or size box has no selection, for example, that row's font stays unchanged.
@@ -273,6 +283,8 @@ Public Class CalendarSet
                 selectedStyle = FontStyle.Underline
             Case 4
                 selectedStyle = FontStyle.Strikeout
+            Case Else
+                selectedStyle = planDraw.Calendarname_font.Style
         End Select
         ' SelectedItem.ToString raises when no font is selected. The whole assignment is then
         ' skipped.
@@ -291,6 +303,8 @@ Public Class CalendarSet
                 selectedStyle = FontStyle.Underline
             Case 4
                 selectedStyle = FontStyle.Strikeout
+            Case Else
+                selectedStyle = planDraw.CalendarYearMonth_font.Style
         End Select
         planDraw.CalendarYearMonth_font = New Font(CalendarYearMonth_font_CB.SelectedItem.ToString, CSng(CalendarYearMonth_font_size_CB.SelectedItem), selectedStyle)
         planDraw.CalendarYearMonth_fontcolor = CalendarYearMonth_font_color_CB.SelectedColor
@@ -307,6 +321,8 @@ Public Class CalendarSet
                 selectedStyle = FontStyle.Underline
             Case 4
                 selectedStyle = FontStyle.Strikeout
+            Case Else
+                selectedStyle = planDraw.Calendarweek_font.Style
         End Select
         planDraw.Calendarweek_font = New Font(Calendarweek_font_CB.SelectedItem.ToString, CSng(Calendarweek_font_size_CB.SelectedItem), selectedStyle)
         planDraw.Calendarweek_fontcolor = Calendarweek_font_color_CB.SelectedColor
@@ -324,6 +340,8 @@ Public Class CalendarSet
                 selectedStyle = FontStyle.Underline
             Case 4
                 selectedStyle = FontStyle.Strikeout
+            Case Else
+                selectedStyle = planDraw.Calendarday_font.Style
         End Select
         planDraw.Calendarday_font = New Font(Calendarday_font_CB.SelectedItem.ToString, CSng(Calendarday_font_size_CB.SelectedItem), selectedStyle)
         planDraw.Calendarday_fontcolor = Calendarday_font_color_CB.SelectedColor
@@ -345,6 +363,8 @@ Public Class CalendarSet
                 selectedStyle = FontStyle.Underline
             Case 4
                 selectedStyle = FontStyle.Strikeout
+            Case Else
+                selectedStyle = planDraw.CalendarBarText_font.Style
         End Select
         planDraw.CalendarBarText_font = New Font(CalendarBarText_font_CB.SelectedItem.ToString, CSng(CalendarBarText_font_size_CB.SelectedItem), selectedStyle)
         planDraw.CalendarBarText_color = CalendarBarText_font_color_CB.SelectedColor
