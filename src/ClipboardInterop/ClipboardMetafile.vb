@@ -13,6 +13,8 @@ Friend Module ClipboardMetafile
 
     Private Declare Function CloseClipboard Lib "user32.dll" () As Integer
 
+    Private Declare Function CopyEnhMetaFile Lib "gdi32.dll" (ByVal hemfSrc As IntPtr, ByVal lpszFile As String) As IntPtr
+
     Private Const CF_ENHMETAFILE As Integer = 14
 
     Public Function GetEnhancedMetafile(ByVal ownerHandle As IntPtr) As Metafile
@@ -25,7 +27,9 @@ Friend Module ClipboardMetafile
                 ' The result stays Nothing when the clipboard holds no enhanced metafile.
                 If IsClipboardFormatAvailable(CF_ENHMETAFILE) <> 0 Then
                     Dim handle As IntPtr = GetClipboardData(CF_ENHMETAFILE)
-                    result = New System.Drawing.Imaging.Metafile(handle, True)
+                    ' The clipboard owns its handle, so the Metafile takes a private copy.
+                    Dim copyHandle As IntPtr = CopyEnhMetaFile(handle, Nothing)
+                    result = New System.Drawing.Imaging.Metafile(copyHandle, True)
                 End If
             Finally
                 ' The clipboard is released even when building the Metafile throws.
