@@ -479,21 +479,21 @@ Public Class DateScaler
             t2 = New DateTime(time.Ticks)
         End If
 
-        Dim yearShift As Integer = CInt(Math.Round(CType(14 - t2.Month, Double) / 12))
+        Dim yearShift As Integer = (14 - t2.Month) \ 12
         Dim y As Integer = t2.Year + 4800 - yearShift
         Dim m As Integer = t2.Month + 12 * yearShift - 3
 
         'Compute Julian date.
-        Dim jd As Long = CLng(t2.Day + (153 * m + 2) / 5 + 365 * y + y / 4 - y / 100 + y / 400 - 32045)
+        Dim jd As Long = CLng(t2.Day + (153 * m + 2) \ 5 + 365 * y + y \ 4 - y \ 100 + y \ 400 - 32045)
 
         'Start with converting Julian to Gregorian day of week base value.
         Dim i As Long = (jd + 31741 - (jd Mod 7)) Mod 146097 Mod 36524 Mod 1461
 
         'Correct the leap year value.
-        Dim j As Long = CLng(Math.Round(i / 1460))
+        Dim j As Long = i \ 1460
         Dim d As Integer = CInt((i - j) Mod 365 + j)
 
-        Return CInt(Math.Round(d / 7 + 1))
+        Return d \ 7 + 1
     End Function
 
     ''' <summary>
