@@ -1364,7 +1364,7 @@ Namespace Global.DeviceCrypto
                     If Not y = 0 Then
                         ReleaseSemaphore(hLock, 1, 0)
                         CloseHandle(hLock)
-                        Return WriteBlockBytesSingly(buffer, address, count, pinHigh, pinLow, devicePath)
+                        Return WriteBlockBytesSingly(buffer, address - firstCount, count + firstCount, pinHigh, pinLow, devicePath)
                     End If
                 Next
                 If (count - (PinLen * k) > 0) Then
@@ -1372,7 +1372,7 @@ Namespace Global.DeviceCrypto
                     If Not y = 0 Then
                         ReleaseSemaphore(hLock, 1, 0)
                         CloseHandle(hLock)
-                        Return WriteBlockBytesSingly(buffer, address, count, pinHigh, pinLow, devicePath)
+                        Return WriteBlockBytesSingly(buffer, address - firstCount, count + firstCount, pinHigh, pinLow, devicePath)
                     End If
                 End If
             End If
@@ -1744,7 +1744,7 @@ Namespace Global.DeviceCrypto
                     If Not PinResult = 0 Then
                         ReleaseSemaphore(hLock, 1, 0)
                         CloseHandle(hLock)
-                        Return WriteStringBytesSingly(text, address, pinHigh, pinLow, devicePath)
+                        Return WriteStringBytesSingly(text, address - tmppos, pinHigh, pinLow, devicePath)
                     End If
                 Next
                 If (DataLen - (My_PinLen * k) > 0) Then
@@ -1752,7 +1752,7 @@ Namespace Global.DeviceCrypto
                     If Not PinResult = 0 Then
                         ReleaseSemaphore(hLock, 1, 0)
                         CloseHandle(hLock)
-                        Return WriteStringBytesSingly(text, address, pinHigh, pinLow, devicePath)
+                        Return WriteStringBytesSingly(text, address - tmppos, pinHigh, pinLow, devicePath)
                     End If
                 End If
             End If
@@ -2722,7 +2722,7 @@ Namespace Global.DeviceCrypto
             CopyStringToBytes(Temp3, text1, 16)
             CopyStringToBytes(Temp4, text2, 16)
 
-            For i = 0 To CInt(i < 15)
+            For i = 0 To 15
                 Temp1(2 + i) = Temp3(i)
                 Temp1(18 + i) = Temp4(i)
             Next i
@@ -3036,8 +3036,8 @@ Namespace Global.DeviceCrypto
             HexToBytes(key1Hex, tmpKey1)
             HexToBytes(key2Hex, tmpKey2)
             HexToBytes(key3Hex, tmpKey3)
-            ' 80 bytes of the ANSI form of extraText are sent.
-            CopyStringToBytes(tmpExtra, extraText, 80)
+            ' At most 80 bytes of the ANSI form of extraText are copied; the rest of the 80 sent stay 0.
+            CopyStringToBytes(tmpExtra, extraText, Math.Min(lstrlenA(extraText) + 1, 80))
             Dim hLock As IntPtr
             hLock = CreateSemaphore(0, 1, 1, ResourceStrings3.StringTable.Get(&H8AD0))
             WaitForSingleObject(hLock, -1)
