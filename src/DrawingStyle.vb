@@ -98,7 +98,7 @@ Public Class DrawingStyle
         '实际条
         xdraw.DrawActualBar = DrawActualBarCK.Checked
         '实际条样式
-        xdraw.DrawActualBarStyleName = BarStyleComboBox.SelectedItem.ToString
+        If BarStyleComboBox.SelectedItem IsNot Nothing Then xdraw.DrawActualBarStyleName = BarStyleComboBox.SelectedItem.ToString
         '甘特图
         xdraw.GanttDrawingBili = CSng(BarBiliNUD.Value)
 
@@ -155,9 +155,9 @@ Public Class DrawingStyle
         xdraw.DefineTodayLine = Me.DefineTodayLineCB.Checked
         '是否设置今天线时间
         If DefineTodayLineCB.Checked Then
-            xdraw.DefineTodayTime = Date.Now
-        Else
             xdraw.DefineTodayTime = Me.DefineTodayTimeDP.Value
+        Else
+            xdraw.DefineTodayTime = Date.Now
         End If
 
 
