@@ -96,7 +96,7 @@ Public Class DxfFileOut
     End Sub
 
     ''' <summary>
-    ''' OutBT has DialogResult OK, so a modal dialog closes after this handler even when the name is
+    ''' OutBT has DialogResult OK, so a modal dialog closes after this handler unless the name is
     ''' empty.
     ''' </summary>
     Private Sub OKButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles OutBT.Click
@@ -104,6 +104,7 @@ Public Class DxfFileOut
             Case ""
                 MessageBox.Show("Cadファイルを保存するファイル名をバリデートしてクダサイ！", "ファイル名設定が必要です",
                                 MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Me.DialogResult = DialogResult.None
             Case Else
                 WriteDxffile()
                 MessageBox.Show("Cadファイル［" + FileNameTextBox.Text + "］が作成されました。", "実行完了", MessageBoxButtons.OK, MessageBoxIcon.None)
