@@ -29,7 +29,7 @@ Partial Public Class DxfFileReadWrite
             dxfline.Lineweight = _baseLayer2.Lineweight
             _document.AddEntity(dxfline)
 
-            textsize = Canvas.MeasureString(_planDrawer.GanttworkSheet.Range(RowColToExcelRange(_planDrawer.startganttrownum, _planDrawer.outcadcol(outcol) + Me._planDrawer.hidecol, 0, 0)).Value, ExcelFont2Font(_planDrawer.GanttworkSheet.Range(RowColToExcelRange(_planDrawer.startganttrownum, Me._planDrawer.outcadcol(outcol) + Me._planDrawer.hidecol, 0, 0)).Font))
+            textsize = Canvas.MeasureString(_planDrawer.GanttworkSheet.Range(RowColToExcelRange(_planDrawer.startganttrownum, _planDrawer.outcadcol(outcol) + Me._planDrawer.hidecol, 0, 0)).Text.ToString, ExcelFont2Font(_planDrawer.GanttworkSheet.Range(RowColToExcelRange(_planDrawer.startganttrownum, Me._planDrawer.outcadcol(outcol) + Me._planDrawer.hidecol, 0, 0)).Font))
             textsize = New System.Drawing.SizeF(textsize.Width * Me._textWidthRatio * Me._scale, textsize.Height * Me._textHeightRatio * Me._scale)
             Dim excelfont As netDxf.Tables.TextStyle
             excelfont = New netDxf.Tables.TextStyle(ResourceStrings3.StringTable.Get(34040), Me._planDrawer.GanttworkSheet.Range(RowColToExcelRange(_planDrawer.startganttrownum, Me._planDrawer.outcadcol(outcol) + Me._planDrawer.hidecol, 0, 0)).Font.Name)
