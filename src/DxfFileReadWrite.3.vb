@@ -81,7 +81,7 @@ Partial Public Class DxfFileReadWrite
                         ' The label joins the year 100 years back and the current year with a
                         ' middle dot.
                         TopLablel = GetDateTimeLable(RunDate.AddYears(-100), TimeResolution.years20, _planDrawer.DateScaler) & ChrW(183) & GetDateTimeLable(RunDate, TimeResolution.years20, _planDrawer.DateScaler)
-                        Call DrawAlignedText(PlanLeft + M * _classSpacing * _scale, TimeUnitHeightCalendar, PlanLeft + N * _classSpacing * _scale, TimeUnitHeightCalendar2, StringAlignment.Center, StringAlignment.Center, TopLablel, _planDrawer.DateScaler.MarkerTextFont, _planDrawer.DateScaler.MarkerTextColor, CalendarLayer)
+                        Call DrawAlignedText(PlanLeft + M * _classSpacing * _scale, TimeUnitHeightCalendar, PlanLeft + (N + 1) * _classSpacing * _scale, TimeUnitHeightCalendar2, StringAlignment.Center, StringAlignment.Center, TopLablel, _planDrawer.DateScaler.MarkerTextFont, _planDrawer.DateScaler.MarkerTextColor, CalendarLayer)
 
                         ' The divider is placed after column N, so the century cell ends with
                         ' the decade being drawn.
@@ -130,7 +130,7 @@ Partial Public Class DxfFileReadWrite
                         Call DrawLine((PlanLeft + (N + 1) * _classSpacing * _scale), TimeUnitHeightCalendar, (PlanLeft + (N + 1) * _classSpacing * _scale), TimeUnitHeightCalendar2, DashStyle.Solid, BlackLayer)
                         M = N + 1
                     End If
-                    If RunDate.Year Mod 10 >= 9 Or RunDate.AddMonths(3) >= _endDate Then
+                    If RunDate.Year Mod 10 = 9 And RunDate.Month >= 10 Or RunDate.AddMonths(3) >= _endDate Then
                         TopLablel = GetDateTimeLable(RunDate, _resolution2 + 2, _planDrawer.DateScaler)
                         Call DrawAlignedText(PlanLeft + P * _classSpacing * _scale, _originY, PlanLeft + (N + 1) * _classSpacing * _scale, TimeUnitHeightCalendar, StringAlignment.Center, StringAlignment.Center, TopLablel, _planDrawer.DateScaler.MarkerTextFont, _planDrawer.DateScaler.MarkerTextColor, CalendarLayer)
                         Call DrawLine((PlanLeft + (N + 1) * _classSpacing * _scale), _originY, (PlanLeft + (N + 1) * _classSpacing * _scale), TimeUnitHeightCalendar, DashStyle.Solid, BlackLayer)
@@ -355,7 +355,7 @@ Partial Public Class DxfFileReadWrite
                         End If
                     End If
                     If _planDrawer.DateScaler.VisibleDays.Contains(RunDate.DayOfWeek) Then
-                        If ((RunDate.Hour = 30 Or RunDate.Hour = 0) And RunDate.Minute = 0) Or RunDate.AddMinutes(10) >= _endDate Then
+                        If ((RunDate.Hour = 12 Or RunDate.Hour = 0) And RunDate.Minute = 0) Or RunDate.AddMinutes(10) >= _endDate Then
                             ' The label comes straight from RunDate with a fixed custom
                             ' format, not from GetDateTimeLable.
                             TopLablel = RunDate.ToString("d.M.yy HH:mm")
