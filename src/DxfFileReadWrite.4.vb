@@ -60,7 +60,7 @@ Partial Public Class DxfFileReadWrite
                 End If
                 Dim strs As System.Drawing.SizeF = Me.Canvas.MeasureString(rngcell.Text.ToString, ExcelPlanModule.ExcelFont2Font(rngcell.Font))
                 strs = New System.Drawing.SizeF((strs.Width * Me._textWidthRatio), (strs.Height * Me._textHeightRatio))
-                Dim style As New netDxf.Tables.TextStyle("当前实体", rngcell.Text.ToString)
+                Dim style As New netDxf.Tables.TextStyle("当前实体", rngcell.Font.Name)
                 Select Case rngcell.HorizontalAlignment
                     Case Microsoft.Office.Interop.Excel.XlHAlign.xlHAlignLeft, Microsoft.Office.Interop.Excel.XlHAlign.xlHAlignGeneral, Microsoft.Office.Interop.Excel.XlHAlign.xlHAlignJustify
                         nAnchorX = Me._currentX
