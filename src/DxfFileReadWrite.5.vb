@@ -107,6 +107,7 @@ Partial Public Class DxfFileReadWrite
         For i As Integer = 0 To _classWidths.Length - 1
             If _classWidths(i) > 0 Then pTimeItems = pTimeItems + 1
         Next
+        If pTimeItems = 0 Then pTimeItems = 1
         ' Items per row, rounded up to whole rows over the rows with nonzero height. For example,
         ' 7 items over 3 rows gives Int(2.323)+1 = 3, and 6 over 3 gives Int(1.99)+1 = 2. With no
         ' items, Int(-0.01) is -1 and Abs makes it 1, so listcount is 2 and the loops draw
@@ -257,6 +258,9 @@ Partial Public Class DxfFileReadWrite
             ytotal = ytotal + _classWidths(i - 1)
         Next
 
+        itemFont.Dispose()
+        startFont.Dispose()
+        finishFont.Dispose()
     End Sub
 #End Region
 
