@@ -295,7 +295,7 @@ Partial Public Class DxfFileReadWrite
                 frontLine.LineType = LineType.Continuous
         End Select
         frontLine.Color = New AciColor(_planDrawer.FrontLineStyle.linecolor)
-        frontLine.Thickness = _planDrawer.FrontLineStyle.linewidth
+        frontLine.Lineweight = New Lineweight(GetLineWeightFromIndex(_planDrawer.FrontLineStyle.linewidth))
         frontLine.Layer = New Layer(ResourceStrings3.StringTable.Get(34318))
         _document.AddEntity(frontLine)
     End Sub

@@ -293,7 +293,7 @@ Partial Public Class DxfFileReadWrite
                                         l1.LineType = netDxf.Tables.LineType.Continuous
                                 End Select
                                 l1.Color = New netDxf.AciColor(astyle.LineColor)
-                                l1.Thickness = astyle.LineWidth
+                                l1.Lineweight = New netDxf.Lineweight(GetLineWeightFromIndex(astyle.LineWidth))
                                 l1.Layer = Me._activityLayer
                                 _document.AddEntity(l1)
                             End If
