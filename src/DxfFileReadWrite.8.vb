@@ -162,7 +162,7 @@ Partial Public Class DxfFileReadWrite
                                 lwpFFloat.Vertexes.Add(New LwPolylineVertex(pWaveLines(intLine).X / 10, pWaveLines(intLine).Y / 10))
                             Next
                             lwpFFloat.Color = New AciColor(winTitleStyle.LineColor)
-                            lwpFFloat.Thickness = winTitleStyle.LineWidth
+                            lwpFFloat.Lineweight = New Lineweight(GetLineWeightFromIndex(winTitleStyle.LineWidth))
                             lwpFFloat.Layer = _activityLayer
 
                             _document.AddEntity(lwpFFloat)
@@ -401,7 +401,7 @@ Partial Public Class DxfFileReadWrite
                             lwpFFloat.Vertexes.Add(New LwPolylineVertex(pWaveLines(intLine).X / 10, pWaveLines(intLine).Y / 10))
                         Next
                         lwpFFloat.Color = New AciColor(winTitleStyle.LineColor)
-                        lwpFFloat.Thickness = winTitleStyle.LineWidth
+                        lwpFFloat.Lineweight = New Lineweight(GetLineWeightFromIndex(winTitleStyle.LineWidth))
                         lwpFFloat.Layer = _activityLayer
 
                         _document.AddEntity(lwpFFloat)

@@ -371,7 +371,6 @@ Namespace Global.netDxf
                     G(100, "AcDbPolyline")
                     G(90, p.Vertexes.Count)
                     G(70, If(p.IsClosed, 1, 0))
-                    If p.Thickness <> 0 Then G(39, p.Thickness)
                     For Each v As LwPolylineVertex In p.Vertexes
                         G(10, v.X) : G(20, v.Y)
                         If v.Bulge <> 0 Then G(42, v.Bulge)

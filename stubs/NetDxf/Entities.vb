@@ -171,9 +171,6 @@ Namespace Global.netDxf.Entities
 
         Public Property IsClosed As Boolean
 
-        ''' <summary>Extrusion thickness along Z (DXF group 39).</summary>
-        Public Property Thickness As Double
-
         Friend Overrides ReadOnly Property DxfName As String
             Get
                 Return "LWPOLYLINE"
