@@ -275,6 +275,7 @@ Partial Public Class DxfFileReadWrite
         _activityLayer.Color = New AciColor(_planDrawer.AOAPlan.AOATimeItemStyles(0).LineColor)
         _dottedLayer.Color = New AciColor(_planDrawer.AOAPlan.AOATimeItemStyles(1).LineColor)
         _timeItem2Layer.Color = New AciColor(_planDrawer.AOAPlan.AOATimeItemStyles(2).LineColor)
+        _timeItem3Layer.Color = New AciColor(_planDrawer.AOAPlan.AOATimeItemStyles(3).LineColor)
         _textLayer.Color = New AciColor(_planDrawer.AOAPlan.AOATimeItemStyles(0).TextFontColor)
         _gridLayer.Color = New AciColor(Color.Gray)
 
