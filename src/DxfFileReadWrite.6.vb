@@ -76,9 +76,9 @@ Partial Public Class DxfFileReadWrite
                         Result += (24 - _ganttStartDate.Hour) / 6
                     End If
                 End If
-                ' Offsets 1 to (whole elapsed days - 1) stand for the full days between the two
+                ' Offsets 1 to (calendar days apart - 1) stand for the full days between the two
                 ' partial days. Only visible weekdays add to the position.
-                For Days = 1 To CInt(Int(Pr_Date.Subtract(_ganttStartDate).TotalDays) - 1)
+                For Days = 1 To CInt(Int(Pr_Date.Date.Subtract(_ganttStartDate.Date).TotalDays) - 1)
                     If _planDrawer.DateScaler.VisibleDays.Contains(_ganttStartDate.AddDays(Days).DayOfWeek) = True Then
                         Result += 4
                     End If
@@ -98,7 +98,7 @@ Partial Public Class DxfFileReadWrite
                         Result += (24 - _ganttStartDate.Hour) / 3
                     End If
                 End If
-                For Days = 1 To CInt(Int(Pr_Date.Subtract(_ganttStartDate).TotalDays) - 1)
+                For Days = 1 To CInt(Int(Pr_Date.Date.Subtract(_ganttStartDate.Date).TotalDays) - 1)
                     If _planDrawer.DateScaler.VisibleDays.Contains(_ganttStartDate.AddDays(Days).DayOfWeek) = True Then
                         Result += 8
                     End If
@@ -124,7 +124,7 @@ Partial Public Class DxfFileReadWrite
                         Next
                     End If
                 End If
-                For Days = 1 To CInt(Int(Pr_Date.Subtract(_ganttStartDate).TotalDays) - 1)
+                For Days = 1 To CInt(Int(Pr_Date.Date.Subtract(_ganttStartDate.Date).TotalDays) - 1)
                     If _planDrawer.DateScaler.VisibleDays.Contains(_ganttStartDate.AddDays(Days).DayOfWeek) = True Then
                         ' Each visible day in between adds as many units as there are visible
                         ' hours, so hidden hours take no width.
@@ -160,7 +160,7 @@ Partial Public Class DxfFileReadWrite
                         Next
                     End If
                 End If
-                For Days = 1 To CInt(Int(Pr_Date.Subtract(_ganttStartDate).TotalDays - 0.0001) - 1)
+                For Days = 1 To CInt(Int(Pr_Date.Date.Subtract(_ganttStartDate.Date).TotalDays) - 1)
                     If _planDrawer.DateScaler.VisibleDays.Contains(_ganttStartDate.AddDays(Days).DayOfWeek) = True Then
                         Result += _planDrawer.DateScaler.VisibleHours.Count * 6
                     End If
@@ -194,7 +194,7 @@ Partial Public Class DxfFileReadWrite
                         Next
                     End If
                 End If
-                For Days = 1 To CInt(Int(Pr_Date.Subtract(_ganttStartDate).TotalDays - 0.0001) - 1)
+                For Days = 1 To CInt(Int(Pr_Date.Date.Subtract(_ganttStartDate.Date).TotalDays) - 1)
                     If _planDrawer.DateScaler.VisibleDays.Contains(_ganttStartDate.AddDays(Days).DayOfWeek) = True Then
                         Result += _planDrawer.DateScaler.VisibleHours.Count * 60
                     End If

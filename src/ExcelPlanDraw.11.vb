@@ -137,7 +137,7 @@ Partial Public Class ExcelPlanDraw
                     End If
 
                     Dim i As Integer
-                    Dim tmpDateEnd As Integer = Int(ByCheckDate.Subtract(intStartDate).TotalDays) - 1
+                    Dim tmpDateEnd As Integer = Int(ByCheckDate.Date.Subtract(intStartDate.Date).TotalDays) - 1
                     ' The loop starts at i = 1 because the first day was counted above, and each
                     ' visible day adds 4 six-hour units. Example with every day visible: Mon 00:00
                     ' to Wed 12:00 gives 24/6 = 4, plus 4 for Tue, plus 12/6 = 2, for a total of
@@ -176,7 +176,7 @@ Partial Public Class ExcelPlanDraw
                     End If
 
                     Dim i As Integer
-                    Dim tmpDateEnd As Integer = Int(ByCheckDate.Subtract(intStartDate).TotalDays) - 1
+                    Dim tmpDateEnd As Integer = Int(ByCheckDate.Date.Subtract(intStartDate.Date).TotalDays) - 1
                     For i = 1 To tmpDateEnd
                         Dim tmpDate As DateTime = intStartDate.AddDays(i)
                         If _dateScaler.VisibleDays.Contains(tmpDate.DayOfWeek) Then
@@ -224,7 +224,7 @@ Partial Public Class ExcelPlanDraw
                     End If
 
                     Dim i As Integer
-                    Dim tmpDateEnd As Integer = Int(ByCheckDate.Subtract(intStartDate).TotalDays) - 1
+                    Dim tmpDateEnd As Integer = Int(ByCheckDate.Date.Subtract(intStartDate.Date).TotalDays) - 1
                     For i = 1 To tmpDateEnd
                         Dim tmpDate As DateTime = intStartDate.AddDays(i)
                         If _dateScaler.VisibleDays.Contains(tmpDate.DayOfWeek) Then
@@ -284,10 +284,10 @@ Partial Public Class ExcelPlanDraw
                         End If
                     End If
 
-                    ' Subtracting 0.0001 day (about 8.6 seconds) makes an exact whole-day span
-                    ' count one day fewer. For example, 2.0 days gives Int 1 and tmpDateEnd 0,
-                    ' where the hour modes would give 1.
-                    Dim tmpDateEnd As Integer = Int(ByCheckDate.Subtract(intStartDate).TotalDays - 0.0001) - 1
+                    ' Middle days are counted from calendar dates, so every day between the start
+                    ' day and the check day is included. For example, midnight to midnight two
+                    ' days later gives tmpDateEnd 1.
+                    Dim tmpDateEnd As Integer = Int(ByCheckDate.Date.Subtract(intStartDate.Date).TotalDays) - 1
                     For i = 1 To tmpDateEnd
                         Dim tmpDate As DateTime = intStartDate.AddDays(i)
                         If _dateScaler.VisibleDays.Contains(tmpDate.DayOfWeek) Then
@@ -339,8 +339,8 @@ Partial Public Class ExcelPlanDraw
                         End If
                     End If
 
-                    ' This uses the same 0.0001 day offset as the ten-minute mode.
-                    Dim tmpDateEnd As Integer = Int(ByCheckDate.Subtract(intStartDate).TotalDays - 0.0001) - 1
+                    ' This counts middle days from calendar dates, as in the ten-minute mode.
+                    Dim tmpDateEnd As Integer = Int(ByCheckDate.Date.Subtract(intStartDate.Date).TotalDays) - 1
                     For i = 1 To tmpDateEnd
                         Dim tmpDate As DateTime = intStartDate.AddDays(i)
                         If _dateScaler.VisibleDays.Contains(tmpDate.DayOfWeek) Then

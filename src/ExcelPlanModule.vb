@@ -1398,7 +1398,7 @@ Public Module ExcelPlanModule
                     End If
 
                 End If
-                f = PTime.Subtract(Starttime)
+                f = PTime.Date.Subtract(Starttime.Date)
                 e = Int(f.TotalDays) - 1
                 For d = 1 To e
                     If owner.DateScaler.VisibleDays.Contains(Starttime.AddDays(d).DayOfWeek) Then
@@ -1421,7 +1421,7 @@ Public Module ExcelPlanModule
                     End If
 
                 End If
-                f = PTime.Subtract(Starttime)
+                f = PTime.Date.Subtract(Starttime.Date)
                 e = Int(f.TotalDays) - 1
                 For d = 1 To e
                     If owner.DateScaler.VisibleDays.Contains(Starttime.AddDays(d).DayOfWeek) Then
@@ -1461,7 +1461,7 @@ Public Module ExcelPlanModule
                     End If
 
                 End If
-                f = PTime.Subtract(Starttime)
+                f = PTime.Date.Subtract(Starttime.Date)
                 e = Int(f.TotalDays) - 1
                 For d = 1 To e
                     If owner.DateScaler.VisibleDays.Contains(Starttime.AddDays(d).DayOfWeek) Then
@@ -1516,8 +1516,8 @@ Public Module ExcelPlanModule
                     End If
 
                 End If
-                f = PTime.Subtract(Starttime)
-                e = Int(f.TotalDays - 0.0001) - 1
+                f = PTime.Date.Subtract(Starttime.Date)
+                e = Int(f.TotalDays) - 1
                 For d = 1 To e
                     If owner.DateScaler.VisibleDays.Contains(Starttime.AddDays(d).DayOfWeek) Then
 
@@ -1575,8 +1575,8 @@ Public Module ExcelPlanModule
                     End If
 
                 End If
-                f = PTime.Subtract(Starttime)
-                e = Int(f.TotalDays - 0.0001) - 1
+                f = PTime.Date.Subtract(Starttime.Date)
+                e = Int(f.TotalDays) - 1
                 For d = 1 To e
                     If owner.DateScaler.VisibleDays.Contains(Starttime.AddDays(d).DayOfWeek) Then
 
