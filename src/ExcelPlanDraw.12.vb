@@ -335,7 +335,9 @@ Partial Public Class ExcelPlanDraw
                         For x As Integer = 0 To dW / (layout.UseImage.Width * zf)
                             g.DrawImage(layout.UseImage, x * (layout.UseImage.Width * zf), 0, layout.UseImage.Width * zf, dH)
                         Next
+                        g.Dispose()
                         bm.Save(sTempPath)
+                        bm.Dispose()
                     End If
                     shp = oSheet.Shapes.AddPicture(sTempPath, Microsoft.Office.Core.MsoTriState.msoFalse, Microsoft.Office.Core.MsoTriState.msoTrue, dX, dY, dW, dH)
                     shp.Placement = 1
