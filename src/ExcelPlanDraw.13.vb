@@ -160,6 +160,7 @@ Partial Public Class ExcelPlanDraw
             Try
                 AddTextBox(sheet, rect.X, rect.Y, rect.Width, rect.Height, text, textFont, textColor)
             Catch ex As Exception
+                _errorLog &= ex.Message & vbCrLf
             End Try
         End If
     End Sub
@@ -278,7 +279,7 @@ Partial Public Class ExcelPlanDraw
             End If
             Dim col As Integer
             For col = 1 To _aoaCode.AOAItems.MaxLayer
-                Me.AOAworkSheet.Range(GetColName(col) & ":" & GetColName(col), ).ColumnWidth = Me.LayerColumnWidth
+                Me.AOAworkSheet.Range(GetColName(Me.startaoacolnum + col - 1) & ":" & GetColName(Me.startaoacolnum + col - 1), ).ColumnWidth = Me.LayerColumnWidth
             Next
             ' The header area is merged by WriteAoaHeader, so it is unmerged before clearing. The
             ' range spans three header rows plus TotalRows data rows in the layer columns.
