@@ -193,6 +193,7 @@ Partial Public Class ExcelPlanDraw
                             ' default encoding. 8 bytes, ColumnUnitWidth 10 and font size 12 give
                             ' 8/2*10*2 = 80 points, rounded to Integer.
                             Dim oneColself As Integer = lenthbytestr.Length / 2 * ColumnUnitWidth * (textFont.Size / 6)
+                            textFont.Dispose()
                             Dim shapeleft As Integer
                             ' When the line is shorter than the text, the text is left-aligned at
                             ' the start and capped at the total end. Otherwise it is centred over
@@ -267,6 +268,7 @@ Partial Public Class ExcelPlanDraw
                             Dim textFont As System.Drawing.Font = New System.Drawing.Font(thisitemstyle.TextFont.FontFamily, thisitemstyle.TextFont.Size, thisitemstyle.TextFont.Style, thisitemstyle.TextFont.Unit)
                             Dim lenthbytestr() As Byte = System.Text.Encoding.Default.GetBytes(.Item(i).AOATimeItems.Item(i0).TimeItem.TimeItemName)
                             Dim oneColself As Integer = lenthbytestr.Length / 2 * ColumnUnitWidth * (textFont.Size / 6)
+                            textFont.Dispose()
                             ' The name is placed to the right of the node, starting at its edge,
                             ' and always uses style 0.
                             Dim pointtext1 As Microsoft.Office.Interop.Excel.Shape = AOAworkSheet.Shapes.AddTextbox(MsoTextOrientation.msoTextOrientationHorizontal, CInt(rigstarttime + _aoaCode.ItemPointStyle.Region.X / 2), drawy - thisitemstyle.TextFont.Size / 2, oneColself, thisitemstyle.TextFont.Size)
