@@ -291,6 +291,7 @@ Partial Public Class ExcelPlanDraw
 
 
             Catch ex As Exception
+                MsgBox(ex.Message)
             End Try
             ' Recalculation runs even after an exception, but not after the user declines.
             ReCaculateAll()
