@@ -19,14 +19,18 @@ Partial Public Class ExcelPlanDraw
 
             Try
                 ' Old breaks are removed before new ones are added. Any failure here is ignored.
-                For Each pb As Microsoft.Office.Interop.Excel.HPageBreak In CalendarworkSheet.HPageBreaks
-                    pb.Delete()
+                For j As Integer = CalendarworkSheet.HPageBreaks.Count To 1 Step -1
+                    Try
+                        CalendarworkSheet.HPageBreaks.Item(j).Delete()
+                    Catch exBreak As Exception
+                    End Try
                 Next
             Catch ex As Exception
             End Try
 
             Try
-                For Each shp As Microsoft.Office.Interop.Excel.Shape In CalendarworkSheet.Shapes
+                For j As Integer = CalendarworkSheet.Shapes.Count To 1 Step -1
+                    Dim shp As Microsoft.Office.Interop.Excel.Shape = CalendarworkSheet.Shapes.Item(j)
                     If shp.Name = ResourceStrings3.StringTable.Get(1992) Then
                         shp.Delete()
                     End If

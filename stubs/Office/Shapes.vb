@@ -28,6 +28,12 @@ Namespace Microsoft.Office.Interop.Excel
             End Get
         End Property
 
+        Public ReadOnly Property Count As Integer
+            Get
+                Return _sheet.ShapeList.Count
+            End Get
+        End Property
+
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
             Return New List(Of Shape)(_sheet.ShapeList).GetEnumerator()
         End Function

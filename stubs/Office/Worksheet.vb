@@ -500,18 +500,24 @@ Namespace Microsoft.Office.Interop.Excel
         End Sub
     End Class
 
-    ''' <summary>Manual horizontal page breaks: Add, For Each and Delete keep the list (where a break lies is not kept).</summary>
+    ''' <summary>Manual horizontal page breaks: Add, Count, Item (1-based) and Delete keep the list (where a break lies is not kept).</summary>
     Public Class HPageBreaks
-        Implements IEnumerable
         Friend ReadOnly List As New List(Of HPageBreak)
         Public Function Add(Before As Object) As HPageBreak
             Dim b As New HPageBreak(Me)
             List.Add(b)
             Return b
         End Function
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return New List(Of HPageBreak)(List).GetEnumerator()
-        End Function
+        Public ReadOnly Property Count As Integer
+            Get
+                Return List.Count
+            End Get
+        End Property
+        Public ReadOnly Property Item(Index As Integer) As HPageBreak
+            Get
+                Return List(Index - 1)
+            End Get
+        End Property
     End Class
 
     ''' <summary>The sheet's outline: rows grouped with Range.Rows.Group are hidden by ShowLevels.</summary>
