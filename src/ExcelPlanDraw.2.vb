@@ -44,7 +44,7 @@ Partial Public Class ExcelPlanDraw
     Private Const _LAYOUT_TIMEITEM_STYLEDETAIL_C As Integer = 20
 
     ''' <summary>
-    ''' Every value is looked up by the key in the first column of D:G. WorksheetFunction.VLookup
+    ''' Every value is looked up by the key in column D. WorksheetFunction.VLookup
     ''' throws when no match is found, so one failed lookup skips all later assignments and shows
     ''' the error, and fields set before it keep their new values.
     ''' </summary>
@@ -57,18 +57,18 @@ Partial Public Class ExcelPlanDraw
             Me._dateScaler.SuffixQuarter = ExcelApp.WorksheetFunction.VLookup("Year", InteropSheet.Range("D:g"), 3, False)
             Me._dateScaler.PrefixMonth = ExcelApp.WorksheetFunction.VLookup("Year", InteropSheet.Range("D:g"), 4, False)
             Me._dateScaler.SuffixMonth = ExcelApp.WorksheetFunction.VLookup("Year", InteropSheet.Range("D:g"), 4, False)
-            Me._dateScaler.PrefixWeek = ExcelApp.WorksheetFunction.VLookup("Year", InteropSheet.Range("D:g"), 5, False)
-            Me._dateScaler.SuffixWeek = ExcelApp.WorksheetFunction.VLookup("Year", InteropSheet.Range("D:g"), 5, False)
-            Me._dateScaler.PrefixDay = ExcelApp.WorksheetFunction.VLookup("Year", InteropSheet.Range("D:g"), 6, False)
-            Me._dateScaler.SuffixDay = ExcelApp.WorksheetFunction.VLookup("Year", InteropSheet.Range("D:g"), 6, False)
-            Me._dateScaler.PrefixHour = ExcelApp.WorksheetFunction.VLookup("Year", InteropSheet.Range("D:g"), 7, False)
-            Me._dateScaler.SuffixHour = ExcelApp.WorksheetFunction.VLookup("Year", InteropSheet.Range("D:g"), 7, False)
-            Me._dateScaler.PrefixMinute = ExcelApp.WorksheetFunction.VLookup("Year", InteropSheet.Range("D:g"), 8, False)
-            Me._dateScaler.SuffixMinute = ExcelApp.WorksheetFunction.VLookup("Year", InteropSheet.Range("D:g"), 8, False)
+            Me._dateScaler.PrefixWeek = ExcelApp.WorksheetFunction.VLookup("Year", InteropSheet.Range("D:P"), 5, False)
+            Me._dateScaler.SuffixWeek = ExcelApp.WorksheetFunction.VLookup("Year", InteropSheet.Range("D:P"), 5, False)
+            Me._dateScaler.PrefixDay = ExcelApp.WorksheetFunction.VLookup("Year", InteropSheet.Range("D:P"), 6, False)
+            Me._dateScaler.SuffixDay = ExcelApp.WorksheetFunction.VLookup("Year", InteropSheet.Range("D:P"), 6, False)
+            Me._dateScaler.PrefixHour = ExcelApp.WorksheetFunction.VLookup("Year", InteropSheet.Range("D:P"), 7, False)
+            Me._dateScaler.SuffixHour = ExcelApp.WorksheetFunction.VLookup("Year", InteropSheet.Range("D:P"), 7, False)
+            Me._dateScaler.PrefixMinute = ExcelApp.WorksheetFunction.VLookup("Year", InteropSheet.Range("D:P"), 8, False)
+            Me._dateScaler.SuffixMinute = ExcelApp.WorksheetFunction.VLookup("Year", InteropSheet.Range("D:P"), 8, False)
 
-            Me._dateScaler.MonthShowStyle = CInt(ExcelApp.WorksheetFunction.VLookup("Year", InteropSheet.Range("D:g"), 11, False))
-            Me._dateScaler.WeekShowStyle = CInt(ExcelApp.WorksheetFunction.VLookup("Year", InteropSheet.Range("D:g"), 12, False))
-            Me._dateScaler.DayShowStyle = CInt(ExcelApp.WorksheetFunction.VLookup("Year", InteropSheet.Range("D:g"), 13, False))
+            Me._dateScaler.MonthShowStyle = CInt(ExcelApp.WorksheetFunction.VLookup("Year", InteropSheet.Range("D:P"), 11, False))
+            Me._dateScaler.WeekShowStyle = CInt(ExcelApp.WorksheetFunction.VLookup("Year", InteropSheet.Range("D:P"), 12, False))
+            Me._dateScaler.DayShowStyle = CInt(ExcelApp.WorksheetFunction.VLookup("Year", InteropSheet.Range("D:P"), 13, False))
 
             ' Empty results are replaced with empty strings, so every prefix and suffix can be
             ' used as a string afterwards.
