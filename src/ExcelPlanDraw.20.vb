@@ -54,9 +54,8 @@ Partial Public Class ExcelPlanDraw
                 ' n whole days makes n + 1 buckets.
                 n = _endDate.Subtract(_projectStartTime).TotalDays
                 For i = 0 To n
-                    ' These keys keep the time of day of _projectStartTime. The Day case truncates
-                    ' its keys to midnight.
-                    _periodCounts.Add(_projectStartTime.AddDays(i), 1)
+                    ' These keys are truncated to midnight, as in the Day case.
+                    _periodCounts.Add(_projectStartTime.Date.AddDays(i), 1)
                 Next
             Case ExcelPlanModule.TimeResolution.days
                 Dim i, n As Integer
