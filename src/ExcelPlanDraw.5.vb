@@ -20,9 +20,10 @@ Partial Public Class ExcelPlanDraw
             eRowFound = ExcelApp.WorksheetFunction.Match("字型设定", InteropSheet.Range(DefineColumnName), 0)
             eColFound = ExcelApp.WorksheetFunction.Match("起始列", InteropSheet.Range(DefineColumnName), 0)
 
-            ' The loop stops at the 起始列 row or at the last layout, whichever comes first, so no
-            ' layout is written at or past that row. Example: 字型设定 on row 10, 起始列 on row 20 and 4
-            ' layouts write rows 10 to 13.
+            ' The loop stops at the 起始列 row or at the last layout, whichever comes first. Like the
+            ' layout readers, it counts both label rows in the block, so the 起始列 row can take the
+            ' last layout. Example: 字型设定 on row 10, 起始列 on row 20 and 4 layouts write rows 10
+            ' to 13.
             For i = eRowFound To Math.Min(eColFound, eRowFound + TextLayouts.Count - 1)
                 InteropSheet.Range(RowColToExcelRange(i, 2)).Value = TextLayouts.Item(i - eRowFound).Name
                 InteropSheet.Range(RowColToExcelRange(i, 3)).Value = TextLayouts.Item(i - eRowFound).Font.Name
@@ -232,11 +233,11 @@ Partial Public Class ExcelPlanDraw
             Me.GanttworkSheet.Range(RowColToExcelRange(row, 1)).Value = creatnewcode()
             Me.GanttworkSheet.Range(RowColToExcelRange(row, 3)).Value = 0
             Me.GanttworkSheet.Range(RowColToExcelRange(row, 4)).Value = 0
-            ' If the ProjectEnd lookup in TaskType fails, the Catch ends the writes silently.
-            ' Cells already written stay, and column 6 is left unset.
+            ' If the ProjectEnd lookup in TaskType fails, the Catch ends the writes.
+            ' Cells already written stay, and column 6 gets the config-error text.
             Me.GanttworkSheet.Range(RowColToExcelRange(row, 5)).Value = ExcelApp.WorksheetFunction.VLookup("ProjectEnd", InteropSheet.Range("TaskType"), 2, False)
-            Me.GanttworkSheet.Range(RowColToExcelRange(row, 6)).Value = "配置文件错"
         Catch exp As Exception
+            Me.GanttworkSheet.Range(RowColToExcelRange(row, 6)).Value = "配置文件错"
         End Try
     End Sub
     Public Function creatnewcode() As String
