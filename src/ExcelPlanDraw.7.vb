@@ -80,7 +80,7 @@ Partial Public Class ExcelPlanDraw
                         ' from that year to year + 99.
                         If curTime.Year Mod 100 = 0 Then
                             beginCol = startCol + colOffset
-                            endCol = beginCol + 99
+                            endCol = beginCol + 9
                             If endCol > _rowOffset Then endCol = _rowOffset
                             ' The label goes into beginCol before merging, because Merge keeps
                             ' only the upper-left cell's value.
@@ -228,10 +228,10 @@ Partial Public Class ExcelPlanDraw
                     ' label in that row is the one written before the loop, so it is merged
                     ' across the drawn row.
                     If Not quarterStarted Then
-                        DrawSheet.Range(GetColName(startCol) & DataRowStart.ToString() & ResourceStrings3.StringTable.Get(1814) & GetColName(startCol + colOffset - 2) & DataRowStart.ToString()).Merge()
+                        DrawSheet.Range(GetColName(startCol) & DataRowStart.ToString() & ResourceStrings3.StringTable.Get(1814) & GetColName(startCol + colOffset - 1) & DataRowStart.ToString()).Merge()
                     End If
                     If Not monthStarted Then
-                        DrawSheet.Range(GetColName(startCol) & (DataRowStart + 1).ToString() & ResourceStrings3.StringTable.Get(1814) & GetColName(startCol + colOffset - 2) & (DataRowStart + 1).ToString()).Merge()
+                        DrawSheet.Range(GetColName(startCol) & (DataRowStart + 1).ToString() & ResourceStrings3.StringTable.Get(1814) & GetColName(startCol + colOffset - 1) & (DataRowStart + 1).ToString()).Merge()
                     End If
 
                 Case 8
@@ -365,7 +365,7 @@ Partial Public Class ExcelPlanDraw
                             End If
                         End If
                         If curTime.DayOfWeek = _dateScaler.StartOfWeek And curTime.Hour = 0 Then
-                            If curTime.Subtract(_projectStartTime).TotalDays < 7 Then
+                            If curTime.Subtract(_projectStartTime).TotalDays < 7 And colOffset > 0 Then
                                 DrawSheet.Range(GetColName(startCol) & DataRowStart.ToString() & ResourceStrings3.StringTable.Get(1814) & GetColName(startCol + colOffset - 1) & DataRowStart.ToString()).Merge()
                             End If
                             beginCol = startCol + colOffset

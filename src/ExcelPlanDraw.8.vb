@@ -69,8 +69,8 @@ Partial Public Class ExcelPlanDraw
 
       Try
          Select Case _timeResolution
-            ' Each column is one decade here. The middle row groups 100 columns, and the top row
-            ' gets no labels from this case.
+            ' Each column is one decade here. The middle row groups 10 columns into a century, and
+            ' the top row gets no labels from this case.
             Case 13, 15, 16
                ' kk starts at 0 because it is declared without a value. The first loop pass
                ' overwrites this first-column label, since 0 Mod any group size is 0. The label
@@ -85,15 +85,15 @@ Partial Public Class ExcelPlanDraw
                   DrawSheet.Cells(DataRowStart + 2, ColStart + kk).Value = _dateScaler.PrefixYear & ((kk + 1) * 10).ToString & _dateScaler.SuffixYear
                   ' Each group is written and merged only when kk is a multiple of the group size.
                   ' So every merged range starts on its own labelled cell, and the rest of the
-                  ' range is still empty from the Clear above. Example: kk = 100 writes 200 at
-                  ' ColStart + 100 and merges through ColStart + 199.
-                  If kk Mod 100 = 0 Then
+                  ' range is still empty from the Clear above. Example: kk = 10 writes 200 at
+                  ' ColStart + 10 and merges through ColStart + 19.
+                  If kk Mod 10 = 0 Then
                      col = ColStart + kk
-                     toCol = col + 99
+                     toCol = col + 9
                      ' The last group is cut at _rowOffset so no merge reaches past the drawn
                      ' header.
                      If toCol > _rowOffset Then toCol = _rowOffset
-                     DrawSheet.Cells(DataRowStart + 1, col).Value = _dateScaler.PrefixYear & ((Int(kk / 100) + 1) * 100).ToString & _dateScaler.SuffixYear
+                     DrawSheet.Cells(DataRowStart + 1, col).Value = _dateScaler.PrefixYear & ((Int(kk / 10) + 1) * 100).ToString & _dateScaler.SuffixYear
                      DrawSheet.Range(GetColName(col) & (DataRowStart + 1).ToString & ResourceStrings3.StringTable.[Get](1814) & GetColName(toCol) & (DataRowStart + 1).ToString).Merge()
                   End If
                   kk = kk + 1
