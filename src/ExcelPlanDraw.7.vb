@@ -20,7 +20,7 @@ Partial Public Class ExcelPlanDraw
         Dim endCol, beginCol As Integer
         Dim curTime As Date
         ' The calculation style is zeroed while drawing and restored at the end of the Try
-        ' block. After a caught error it stays 0.
+        ' block, or in the Catch after an error.
         Dim oldStyle As Integer = _caculatestyle
         _caculatestyle = 0
         ' These are working copies, so the rounding below leaves _startTime and _endTime
@@ -227,10 +227,10 @@ Partial Public Class ExcelPlanDraw
                     ' No quarter or month boundary was crossed inside the range. The only
                     ' label in that row is the one written before the loop, so it is merged
                     ' across the drawn row.
-                    If Not quarterStarted Then
+                    If Not quarterStarted And colOffset > 0 Then
                         DrawSheet.Range(GetColName(startCol) & DataRowStart.ToString() & ResourceStrings3.StringTable.Get(1814) & GetColName(startCol + colOffset - 1) & DataRowStart.ToString()).Merge()
                     End If
-                    If Not monthStarted Then
+                    If Not monthStarted And colOffset > 0 Then
                         DrawSheet.Range(GetColName(startCol) & (DataRowStart + 1).ToString() & ResourceStrings3.StringTable.Get(1814) & GetColName(startCol + colOffset - 1) & (DataRowStart + 1).ToString()).Merge()
                     End If
 
@@ -526,6 +526,7 @@ Partial Public Class ExcelPlanDraw
                     Loop
             End Select
 
+            If colOffset > 0 Then
             rangeStart = GetColName(startCol) & DataRowStart.ToString()
             ' After Exit Do, startCol + colOffset is one past the last header column, so this
             ' end cell is exactly that column. After the loop condition fails, it is the last
@@ -539,9 +540,11 @@ Partial Public Class ExcelPlanDraw
             ' The medium outer border starts at the column named by the string table, not at
             ' startCol, and ends at the same end cell.
             DrawSheet.Range(ResourceStrings3.StringTable.Get(1946) & DataRowStart.ToString() & ResourceStrings3.StringTable.Get(1814) & rangeEnd).BorderAround(Excel.XlLineStyle.xlContinuous, Excel.XlBorderWeight.xlMedium, Excel.XlColorIndex.xlColorIndexAutomatic)
+            End If
             _caculatestyle = oldStyle
         Catch ex As Exception
             MsgBox(ResourceStrings3.StringTable.Get(1952))
+            _caculatestyle = oldStyle
         End Try
 
         ExcelApp.EnableEvents = True

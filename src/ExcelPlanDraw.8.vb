@@ -395,6 +395,7 @@ Partial Public Class ExcelPlanDraw
 
          End Select
 
+         If kk > 0 Then
          strStartCol = GetColName(ColStart) & DataRowStart.ToString
          ' kk counts the drawn columns, so the last one is ColStart + kk - 1: 12 columns from
          ' column 5 end at column 16. All formatting below covers this range across the three
@@ -417,11 +418,14 @@ Partial Public Class ExcelPlanDraw
          'Draw Borders
          DrawSheet.Range(ResourceStrings3.StringTable.[Get](1946) & DataRowStart.ToString & ResourceStrings3.StringTable.[Get](1814) & strEndCol).BorderAround(XlLineStyle.xlContinuous, XlBorderWeight.xlMedium, XlColorIndex.xlColorIndexAutomatic)
 
+         End If
+
          _caculatestyle = oldcalclevel
       Catch ex As Exception
          ' The message replaces the exception, and execution falls through to the lines that turn
          ' events and alerts back on.
          MsgBox(ResourceStrings3.StringTable.[Get](1952))
+         _caculatestyle = oldcalclevel
       End Try
 
       ' These lines sit outside the Try, so they run after a caught exception as well as after a
