@@ -320,7 +320,8 @@ Partial Public Class ExcelPlanDraw
 
             ' This removes text boxes AddTextBox put on the AOA sheet earlier. It runs before
             ' DrawAoaNetwork and DrawAoaLines add new shapes.
-            For Each item In Me.AOAworkSheet.Shapes
+            For j As Integer = Me.AOAworkSheet.Shapes.Count To 1 Step -1
+                item = Me.AOAworkSheet.Shapes.Item(j)
                 If item.Name = "Line" Then
                     item.Delete()
                 End If

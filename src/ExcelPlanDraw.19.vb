@@ -281,7 +281,8 @@ Partial Public Class ExcelPlanDraw
                                 MsgBox("试用版限制，", MsgBoxStyle.OkOnly, "系统消息")
                             Else
                                 '先删除重新画日历
-                                For Each tmpsh As Microsoft.Office.Interop.Excel.Shape In CalendarworkSheet.Shapes
+                                For j As Integer = CalendarworkSheet.Shapes.Count To 1 Step -1
+                                    Dim tmpsh As Microsoft.Office.Interop.Excel.Shape = CalendarworkSheet.Shapes.Item(j)
                                     ' Only shapes named "calendarday&rect" whose top lies strictly
                                     ' between the year/month row and row +15 are removed before
                                     ' redrawing.

@@ -23,7 +23,8 @@ Partial Public Class ExcelPlanDraw
         maxx = GanttworkSheet.Range(RowColToExcelRange(1, GanttworkSheet.Columns.Count, 0, 0)).Left + GanttworkSheet.Range(RowColToExcelRange(1, GanttworkSheet.Columns.Count, 0, 0)).Width - 1
         ' Progress fills carry this name, so each redraw removes the previous ones. Other shapes
         ' remain.
-        For Each _shape In GanttworkSheet.Shapes
+        For j = GanttworkSheet.Shapes.Count To 1 Step -1
+            _shape = GanttworkSheet.Shapes.Item(j)
             If _shape.Name = ResourceStrings3.StringTable.Get(1992) Then
                 _shape.Delete()
             End If
@@ -119,6 +120,9 @@ Partial Public Class ExcelPlanDraw
                     If actualrowheight < 1 Then
                         actualrowheight = 1
                     End If
+                    ' From here on, the progress fill and the front-line points use the
+                    ' planned bar's reduced height, not the full bar height.
+                    RowHeightHalf = CInt(actualrowheight)
                     DrawTimeItem(GanttworkSheet, TimeItemLayout, Xoffset, Rowheight, Xwidth, actualrowheight)
                     ' Rows with no actual span draw only the planned bar, still at the reduced
                     ' height.
@@ -133,9 +137,6 @@ Partial Public Class ExcelPlanDraw
                             actualbarlength = (maxx - actualbarstartXoffset - 1)
                         End If
                         DrawTimeItem(GanttworkSheet, FirstRowTimeItemLayout, actualbarstartXoffset, actualbarYoffset, actualbarlength, actualrowheight)
-                        ' From here on, the progress fill and the front-line points use the
-                        ' planned bar's reduced height, not the full bar height.
-                        RowHeightHalf = CInt(actualrowheight)
                     End If
                 End If
             Catch ex As Exception
@@ -186,7 +187,7 @@ Partial Public Class ExcelPlanDraw
                     End Try
                     DrawCellText(GanttworkSheet, Xoffset, Rowheight, Xwidth, textrowheight, TimeItemLayout.LayoutTexts(j), GanttworkSheet.Range(RowColToExcelRange(_ganttRows(i).TimeItemRowNum, TextClolNum, 0, 0)))
                 Next
-                If DrawActualBar Then
+                If DrawActualBar AndAlso _ganttRows(i).TimeItemActualStarttime < _ganttRows(i).TimeItemActualEndtime Then
                     For j = 0 To FirstRowTimeItemLayout.LayoutTexts.Count - 1 '画文本
                         Try
                             TextClolNum = CInt(FirstRowTimeItemLayout.LayoutTexts(j).Text) + hidecol
