@@ -122,7 +122,7 @@ Partial Public Class ExcelPlanDraw
                             End If
                         Next
                         If Not target Is Nothing Then
-                            Select Case fields(1)
+                            Select Case If(fields.Count > 1, fields(1), "")
                                 Case Global.ResourceStrings3.StringTable.Get(1608)
                                     linkStyle = ExcelPlanModule.TimeItemLinkStyle.StartToStart
                                 Case Global.ResourceStrings3.StringTable.Get(796)
