@@ -51,6 +51,7 @@ Partial Public Class ExcelPlanDraw
                         If licright < 1 Then KeyMaker.EvalDialog.ShowIt(ResourceStrings2.StringResources.StringValue24)
                     End If
                 Catch eb As Exception
+                    MsgBox(eb.Message)
                 End Try
 
             Case 1
