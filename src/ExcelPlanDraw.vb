@@ -305,6 +305,7 @@ Partial Public Class ExcelPlanDraw
 				If CallByName(ctrl, ResourceStrings4.ResourceLookup.Get(598), CallType.Get) = ResourceStrings4.ResourceLookup.Get(608) Then
 					If TypeOf ctrl Is Microsoft.Office.Tools.Excel.Controls.MonthCalendar Then
 						_calendarPicker = CType(ctrl, Microsoft.Office.Tools.Excel.Controls.MonthCalendar)
+						AddHandler _calendarPicker.DateSelected, AddressOf OnCalendarDateSelected
 						Return
 					End If
 				End If
