@@ -185,12 +185,12 @@ Partial Public Class ExcelPlanDraw
             In_worksheet = ExcelApp.WorksheetFunction.Match("NewSheetRow", InteropSheet.Range(ResourceStrings4.ResourceLookup.Get(826)), 0)
 
             ' After this loop i is Length - 1, so the next line appends the last name without a
-            ' trailing comma; for {"A","B","C"} the cell gets "A,B,C". An empty array makes that
-            ' index throw, and the catch then skips the second list as well.
+            ' trailing comma; for {"A","B","C"} the cell gets "A,B,C". An empty array writes an
+            ' empty string.
             For i = 0 To outwordcol.Length - 2
                 NewSheetName = NewSheetName & outwordcol(i).ToString & ","
             Next
-            NewSheetName = NewSheetName & outwordcol(i).ToString
+            If outwordcol.Length > 0 Then NewSheetName = NewSheetName & outwordcol(i).ToString
             InteropSheet.Range(RowColToExcelRange(In_worksheet, 2)).Value = NewSheetName
 
             NewSheetName = ""
@@ -198,7 +198,7 @@ Partial Public Class ExcelPlanDraw
             For i = 0 To outcadcol.Length - 2
                 NewSheetName = NewSheetName & outcadcol(i).ToString & ","
             Next
-            NewSheetName = NewSheetName & outcadcol(i).ToString
+            If outcadcol.Length > 0 Then NewSheetName = NewSheetName & outcadcol(i).ToString
             InteropSheet.Range(RowColToExcelRange(In_worksheet, 3)).Value = NewSheetName
 
         Catch ex2 As System.Exception
