@@ -13,8 +13,8 @@ Partial Public Class ExcelPlanFileWriter
         Try
             ' WorksheetFunction.Match throws when the label is absent, so a missing header lands
             ' in the Catch below and nothing is written.
-            staff_startrow = _planDraw.ExcelApp.WorksheetFunction.Match("Время", _planDraw.InteropSheet.Range("A1:L1"), 0)
-            staff_endrow = _planDraw.ExcelApp.WorksheetFunction.Match("Объект", _planDraw.InteropSheet.Range("A1:L1"), 0)
+            staff_startrow = _planDraw.ExcelApp.WorksheetFunction.Match("Время", _planDraw.InteropSheet.Range("A:A"), 0)
+            staff_endrow = _planDraw.ExcelApp.WorksheetFunction.Match("Объект", _planDraw.InteropSheet.Range("A:A"), 0)
             ' The loop stops at the "Объект" match or at the last layout, whichever is smaller;
             ' e.g. start 3, end 10, five layouts gives 3..7. With no layouts the loop does not
             ' run.
@@ -48,7 +48,7 @@ Partial Public Class ExcelPlanFileWriter
         Dim irow As Integer
 
         Try
-            irow = _planDraw.ExcelApp.WorksheetFunction.Match("Календарь", _planDraw.InteropSheet.Range("A1:L1"), 0)
+            irow = _planDraw.ExcelApp.WorksheetFunction.Match("Календарь", _planDraw.InteropSheet.Range("A:A"), 0)
         Catch ex As Exception
             ' If the label is missing, a new section is appended after the last used cell in
             ' column A. On an empty column, End(xlUp) stops at row 1, so the section starts at row
@@ -121,7 +121,7 @@ Partial Public Class ExcelPlanFileWriter
         Dim irow As Integer
         Dim myrange As Excel.Range
         Try
-            irow = _planDraw.ExcelApp.WorksheetFunction.Match("Легенда (ресурсы)", _planDraw.InteropSheet.Range("A1:L1"), 0)
+            irow = _planDraw.ExcelApp.WorksheetFunction.Match("Легенда (ресурсы)", _planDraw.InteropSheet.Range("A:A"), 0)
         Catch ex As Exception
             irow = _planDraw.InteropSheet.Range("A1048576").End(Excel.XlDirection.xlUp).Row
             irow += 1
@@ -140,7 +140,7 @@ Partial Public Class ExcelPlanFileWriter
         Next
 
         Try
-            irow = _planDraw.ExcelApp.WorksheetFunction.Match("Легенда (мероприятия)", _planDraw.InteropSheet.Range("A1:L1"), 0)
+            irow = _planDraw.ExcelApp.WorksheetFunction.Match("Легенда (мероприятия)", _planDraw.InteropSheet.Range("A:A"), 0)
         Catch ex As Exception
             irow = _planDraw.InteropSheet.Range("A1048576").End(Excel.XlDirection.xlUp).Row
             irow += 1
