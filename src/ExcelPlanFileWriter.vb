@@ -123,14 +123,14 @@ Partial Public Class ExcelPlanFileWriter
         Dim i As Integer
 
         ' Cells equal to the marker go to ShowDays or ShowHours, and every other cell goes to
-        ' HideDays or HideHours. An empty cell has a Nothing value, so ToString throws and ends
-        ' this whole block, leaving the remaining days and hours unapplied.
+        ' HideDays or HideHours. An empty cell reads as an empty string, so it counts as not
+        ' equal to the marker.
         Try
 
-            startrow = _planDraw.ExcelApp.WorksheetFunction.Match("配置方式", _planDraw.InteropSheet.Range("D3:D100"), 0)
+            startrow = _planDraw.ExcelApp.WorksheetFunction.Match("配置方式", _planDraw.InteropSheet.Range("D3:D100"), 0) + 2
             ' Days use columns 2 to 8 and map to indices 0 to 6.
             For i = 1 To 7
-                If (_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(startrow, i + 1)).Value).ToString = "连接时间" Then
+                If Convert.ToString(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(startrow, i + 1)).Value) = "连接时间" Then
                     ' ReDim Preserve grows the array by one slot, and the new index is written
                     ' into the last slot.
                     ReDim Preserve offdayc(offdayc.Count)
@@ -146,7 +146,7 @@ Partial Public Class ExcelPlanFileWriter
             offdayc = {} : ondayc = {}
             ' Hours use columns 9 to 32 and map to indices 0 to 23.
             For i = 1 To 24
-                If (_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(startrow, i + 8)).Value).ToString = "连接时间" Then
+                If Convert.ToString(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(startrow, i + 8)).Value) = "连接时间" Then
                     ReDim Preserve offdayc(offdayc.Count)
                     offdayc(offdayc.Count - 1) = i - 1
                 Else
@@ -161,7 +161,7 @@ Partial Public Class ExcelPlanFileWriter
         End Try
 
         Try
-            startrow = _planDraw.ExcelApp.WorksheetFunction.Match("背景设置", _planDraw.InteropSheet.Range("D3:D100"), 0)
+            startrow = _planDraw.ExcelApp.WorksheetFunction.Match("背景设置", _planDraw.InteropSheet.Range("D3:D100"), 0) + 2
             If _planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(startrow, 2)).Value = "连接时间" Then
                 _planDraw.DateScaler.IsDrawBackcolor = True
             Else
@@ -176,7 +176,7 @@ Partial Public Class ExcelPlanFileWriter
             ' Day flags are in columns 4 to 10, and each day's colour sits 7 columns to the right,
             ' in columns 11 to 17.
             For i = 1 To 7
-                If (_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(startrow, i + 3)).Value).ToString = "连接时间" Then
+                If Convert.ToString(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(startrow, i + 3)).Value) = "连接时间" Then
                     _planDraw(i - 1) = True
                     Try
                         _planDraw.Scalerdaycolor(i - 1) = Color.FromName(CType(CType(_planDraw.InteropSheet.Cells(startrow, i + 3 + 7), Range).Value, String))

@@ -105,10 +105,10 @@ Partial Public Class ExcelPlanFileWriter2
             Dim dayrownum As Integer = _planDraw.ExcelApp.WorksheetFunction.Match(StringTable.Get(802), _planDraw.InteropSheet.Range(StringTable.Get(826)), 0)
 
             ' Columns 2 to 8 map to day indices 0 to 6, so column 2 gives index 0. A cell
-            ' matching StringTable 796 shows that day and any other value hides it. An empty
-            ' cell throws on ToString, which leaves the remaining days and all hours unset.
+            ' matching StringTable 796 shows that day and any other value hides it, an empty
+            ' cell too.
             For i = 1 To 7
-                If _planDraw.InteropSheet.Range(RowColToExcelRange(dayrownum, i + 1)).Value.ToString = StringTable.Get(796) Then
+                If Convert.ToString(_planDraw.InteropSheet.Range(RowColToExcelRange(dayrownum, i + 1)).Value) = StringTable.Get(796) Then
                     ' Grows the array by one and stores the index in the new last slot.
                     ReDim Preserve dayofweekstoshow(dayofweekstoshow.Count)
                     dayofweekstoshow(dayofweekstoshow.Count - 1) = i - 1
@@ -127,7 +127,7 @@ Partial Public Class ExcelPlanFileWriter2
 
             ' Columns 9 to 32 map to hours 0 to 23, so column 9 gives hour 0.
             For i = 1 To 24
-                If _planDraw.InteropSheet.Range(RowColToExcelRange(dayrownum, i + 8)).Value.ToString = StringTable.Get(796) Then
+                If Convert.ToString(_planDraw.InteropSheet.Range(RowColToExcelRange(dayrownum, i + 8)).Value) = StringTable.Get(796) Then
                     ReDim Preserve dayofweekstoshow(dayofweekstoshow.Count)
                     dayofweekstoshow(dayofweekstoshow.Count - 1) = i - 1
                 Else
@@ -154,7 +154,7 @@ Partial Public Class ExcelPlanFileWriter2
             Catch ex As Exception
             End Try
             For i = 1 To 7
-                If _planDraw.InteropSheet.Range(RowColToExcelRange(startcol, i + 3)).Value.ToString = StringTable.Get(796) Then
+                If Convert.ToString(_planDraw.InteropSheet.Range(RowColToExcelRange(startcol, i + 3)).Value) = StringTable.Get(796) Then
                     _planDraw(i - 1) = True
                     Try
                         ' Each colour sits 7 columns right of its flag. For i = 1 the flag is
