@@ -18,21 +18,21 @@ Partial Public Class ExcelPlanFileWriter2
         Try
             _planDraw.DateScaler.PrefixYear = _planDraw.ExcelApp.WorksheetFunction.VLookup("Prefix Year", _planDraw.InteropSheet.Range("A:B"), 2, 0)
             _planDraw.DateScaler.SuffixYear = _planDraw.ExcelApp.WorksheetFunction.VLookup("Suffix Year", _planDraw.InteropSheet.Range("A:B"), 2, 0)
-            _planDraw.DateScaler.PrefixQuarter = _planDraw.ExcelApp.WorksheetFunction.VLookup("Prefix Quarter", _planDraw.InteropSheet.Range("A:B"), 3, 0)
-            _planDraw.DateScaler.SuffixQuarter = _planDraw.ExcelApp.WorksheetFunction.VLookup("Suffix Quarter", _planDraw.InteropSheet.Range("A:B"), 3, 0)
-            _planDraw.DateScaler.PrefixMonth = _planDraw.ExcelApp.WorksheetFunction.VLookup("Prefix Month", _planDraw.InteropSheet.Range("A:B"), 4, 0)
-            _planDraw.DateScaler.SuffixMonth = _planDraw.ExcelApp.WorksheetFunction.VLookup("Suffix Month", _planDraw.InteropSheet.Range("A:B"), 4, 0)
-            _planDraw.DateScaler.PrefixWeek = _planDraw.ExcelApp.WorksheetFunction.VLookup("Prefix Week", _planDraw.InteropSheet.Range("A:B"), 5, 0)
-            _planDraw.DateScaler.SuffixWeek = _planDraw.ExcelApp.WorksheetFunction.VLookup("Suffix Week", _planDraw.InteropSheet.Range("A:B"), 5, 0)
-            _planDraw.DateScaler.PrefixDay = _planDraw.ExcelApp.WorksheetFunction.VLookup("Prefix Day", _planDraw.InteropSheet.Range("A:B"), 6, 0)
-            _planDraw.DateScaler.SuffixDay = _planDraw.ExcelApp.WorksheetFunction.VLookup("Suffix Day", _planDraw.InteropSheet.Range("A:B"), 6, 0)
-            _planDraw.DateScaler.PrefixHour = _planDraw.ExcelApp.WorksheetFunction.VLookup("Prefix Hour", _planDraw.InteropSheet.Range("A:B"), 7, 0)
-            _planDraw.DateScaler.SuffixHour = _planDraw.ExcelApp.WorksheetFunction.VLookup("Suffix Hour", _planDraw.InteropSheet.Range("A:B"), 7, 0)
-            _planDraw.DateScaler.PrefixMinute = _planDraw.ExcelApp.WorksheetFunction.VLookup("Prefix Minute", _planDraw.InteropSheet.Range("A:B"), 8, 0)
-            _planDraw.DateScaler.SuffixMinute = _planDraw.ExcelApp.WorksheetFunction.VLookup("Suffix Minute", _planDraw.InteropSheet.Range("A:B"), 8, 0)
-            _planDraw.DateScaler.MonthShowStyle = _planDraw.ExcelApp.WorksheetFunction.VLookup("Suffix Month", _planDraw.InteropSheet.Range("A:B"), 11, 0)
-            _planDraw.DateScaler.WeekShowStyle = _planDraw.ExcelApp.WorksheetFunction.VLookup("Suffix Month", _planDraw.InteropSheet.Range("A:B"), 12, 0)
-            _planDraw.DateScaler.DayShowStyle = _planDraw.ExcelApp.WorksheetFunction.VLookup("Suffix Month", _planDraw.InteropSheet.Range("A:B"), 13, 0)
+            _planDraw.DateScaler.PrefixQuarter = _planDraw.ExcelApp.WorksheetFunction.VLookup("Prefix Quarter", _planDraw.InteropSheet.Range("A:M"), 3, 0)
+            _planDraw.DateScaler.SuffixQuarter = _planDraw.ExcelApp.WorksheetFunction.VLookup("Suffix Quarter", _planDraw.InteropSheet.Range("A:M"), 3, 0)
+            _planDraw.DateScaler.PrefixMonth = _planDraw.ExcelApp.WorksheetFunction.VLookup("Prefix Month", _planDraw.InteropSheet.Range("A:M"), 4, 0)
+            _planDraw.DateScaler.SuffixMonth = _planDraw.ExcelApp.WorksheetFunction.VLookup("Suffix Month", _planDraw.InteropSheet.Range("A:M"), 4, 0)
+            _planDraw.DateScaler.PrefixWeek = _planDraw.ExcelApp.WorksheetFunction.VLookup("Prefix Week", _planDraw.InteropSheet.Range("A:M"), 5, 0)
+            _planDraw.DateScaler.SuffixWeek = _planDraw.ExcelApp.WorksheetFunction.VLookup("Suffix Week", _planDraw.InteropSheet.Range("A:M"), 5, 0)
+            _planDraw.DateScaler.PrefixDay = _planDraw.ExcelApp.WorksheetFunction.VLookup("Prefix Day", _planDraw.InteropSheet.Range("A:M"), 6, 0)
+            _planDraw.DateScaler.SuffixDay = _planDraw.ExcelApp.WorksheetFunction.VLookup("Suffix Day", _planDraw.InteropSheet.Range("A:M"), 6, 0)
+            _planDraw.DateScaler.PrefixHour = _planDraw.ExcelApp.WorksheetFunction.VLookup("Prefix Hour", _planDraw.InteropSheet.Range("A:M"), 7, 0)
+            _planDraw.DateScaler.SuffixHour = _planDraw.ExcelApp.WorksheetFunction.VLookup("Suffix Hour", _planDraw.InteropSheet.Range("A:M"), 7, 0)
+            _planDraw.DateScaler.PrefixMinute = _planDraw.ExcelApp.WorksheetFunction.VLookup("Prefix Minute", _planDraw.InteropSheet.Range("A:M"), 8, 0)
+            _planDraw.DateScaler.SuffixMinute = _planDraw.ExcelApp.WorksheetFunction.VLookup("Suffix Minute", _planDraw.InteropSheet.Range("A:M"), 8, 0)
+            _planDraw.DateScaler.MonthShowStyle = _planDraw.ExcelApp.WorksheetFunction.VLookup("Suffix Month", _planDraw.InteropSheet.Range("A:M"), 11, 0)
+            _planDraw.DateScaler.WeekShowStyle = _planDraw.ExcelApp.WorksheetFunction.VLookup("Suffix Month", _planDraw.InteropSheet.Range("A:M"), 12, 0)
+            _planDraw.DateScaler.DayShowStyle = _planDraw.ExcelApp.WorksheetFunction.VLookup("Suffix Month", _planDraw.InteropSheet.Range("A:M"), 13, 0)
 
             ' Labels that come back as Nothing become empty strings, so later code always gets a
             ' string for every unit. The ShowStyle values are not normalised here.
@@ -109,7 +109,7 @@ Partial Public Class ExcelPlanFileWriter2
                             tdrawstyle._timeItemStyleDetail = _planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(i, 20, 0, 0)).Value
                             If tdrawstyle._timeItemStyleDetail Is Nothing Then tdrawstyle._timeItemStyleDetail = ""
                             tdrawstyle.ExcelDrawingName = _planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(i, 21, 0, 0)).Value
-                            Dim tStrs As String()
+                            Dim tStrs As String() = New String() {}
                             Try
                                 ' Column 22 holds ";"-separated entries of "layoutName,text,flag".
                                 ' For example, "Top,Task,TRUE;Bottom,Owner,FALSE" gives two
