@@ -20,10 +20,10 @@ Partial Public Class ExcelPlanFileWriter
                 tmp1 = _planDraw.InteropSheet.Range(RowColToExcelRange(row, 2, 0, 0)).Value
                 If Not tmp1 Is Nothing Then
                     If tmp1 <> "" Then
-                        ' The layout is added before its fields are read, so if a later cell
-                        ' fails, a partly filled layout stays in the collection and the
-                        ' remaining rows are not read.
-                        Dim t As TimeItemTextLayout = _planDraw.TimeItemTextLayouts.Add()
+                        ' The layout is added only after all its fields are read, so if a cell
+                        ' fails, no partly filled layout stays in the collection; the remaining
+                        ' rows are not read.
+                        Dim t As New TimeItemTextLayout
                         t.Name = tmp1 'text of layoutname
                         tmp1 = _planDraw.InteropSheet.Range(RowColToExcelRange(row, 3, 0, 0)).Value
                         Dim tmp4 As Integer
@@ -44,6 +44,7 @@ Partial Public Class ExcelPlanFileWriter
                         t.OutsideText = IIf(CInt(_planDraw.InteropSheet.Range(RowColToExcelRange(row, 10, 0, 0)).Value) = 0, False, True) 'textoutside
                         ' Columns 11 to 14 fill the Rectangle as x, y, width and height.
                         t.Padding = New Rectangle(_planDraw.InteropSheet.Range(RowColToExcelRange(row, 11, 0, 0)).Value, _planDraw.InteropSheet.Range(RowColToExcelRange(row, 12, 0, 0)).Value, _planDraw.InteropSheet.Range(RowColToExcelRange(row, 13, 0, 0)).Value, _planDraw.InteropSheet.Range(RowColToExcelRange(row, 14, 0, 0)).Value)
+                        _planDraw.TimeItemTextLayouts.Add(t)
                     End If
                 End If
             Next
