@@ -53,7 +53,7 @@ Partial Public Class ExcelPlanFileWriter2
                 iRow = .ExcelApp.WorksheetFunction.Match("カレンダー", .InteropSheet.Range("A:A"), 0)
             Catch e As Exception
                 '無ければ「書き込み行をcellsの一番最後の行」とする
-                iRow = .InteropSheet.Range("A1").End(XlDirection.xlUp).Row
+                iRow = .InteropSheet.Range("A" & .InteropSheet.Rows.Count).End(XlDirection.xlUp).Row
                 iRow += 1
                 rngVStart = .InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(iRow, 1, 0, 0))
                 rngVStart.Value = "カレンダー"
@@ -123,7 +123,7 @@ Partial Public Class ExcelPlanFileWriter2
         Try
             iRow = _planDraw.ExcelApp.WorksheetFunction.Match("ふきだし場所と凡例文字", _planDraw.InteropSheet.Range("A:A"), 0)
         Catch e As Exception
-            iRow = _planDraw.InteropSheet.Range("A1").End(XlDirection.xlUp).Row
+            iRow = _planDraw.InteropSheet.Range("A" & _planDraw.InteropSheet.Rows.Count).End(XlDirection.xlUp).Row
             iRow += 1
             rngVStart = _planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(iRow, 1, 0, 0))
             rngVStart.Value = "ふきだし場所と凡例文字"
@@ -143,7 +143,7 @@ Partial Public Class ExcelPlanFileWriter2
         Try
             iRow = _planDraw.ExcelApp.WorksheetFunction.Match("凡例文字の内容", _planDraw.InteropSheet.Range("A:A"), 0)
         Catch e As Exception
-            iRow = _planDraw.InteropSheet.Range("A1").End(XlDirection.xlUp).Row
+            iRow = _planDraw.InteropSheet.Range("A" & _planDraw.InteropSheet.Rows.Count).End(XlDirection.xlUp).Row
             iRow += 1
             rngVStart = _planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(iRow, 1, 0, 0))
             rngVStart.Value = "凡例文字の内容"
