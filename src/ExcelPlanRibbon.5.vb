@@ -46,7 +46,7 @@ Partial Public Class ExcelPlanRibbon
             End If
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -66,7 +66,7 @@ Partial Public Class ExcelPlanRibbon
                 End If
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
         ' Recalculation runs outside the Try, so it still happens if the delete failed, as long as
         ' a plan is active.
