@@ -73,16 +73,18 @@ Partial Public Class ExcelPlanRibbon
                                 End If
                             End If
                             ' This runs after both the write and the clear, so the recalculation
-                            ' sees the final layout. Any exception here ends silently, with no
+                            ' sees the final layout. Any exception here is shown in a
                             ' message.
                             Call ExcelPlan1.ReCaculateAll()
                         Catch ex As Exception
+                            MsgBox(ex.Message)
                         End Try
                     End If
 
                 End If
             End If
         Catch ex1 As Exception
+            MsgBox(ex1.Message)
         End Try
         If ExcelPlan1 IsNot Nothing Then
             ExcelPlan1.ExcelWorkBook.Application.EnableEvents = True
