@@ -114,12 +114,12 @@ Partial Public Class ExcelPlanRibbon
         Dim myacGanttDraw As ExcelPlanDraw = GetActiveExcelPlanDraw()
         Dim myPictureFileOut As PictureFileOut = New PictureFileOut(myacGanttDraw)
 
-        ' An exception from the dialog is dropped here so that screen updating, turned off above,
-        ' is still restored.
+        ' An exception from the dialog is shown rather than rethrown, so screen updating, turned
+        ' off above, is still restored.
         Try
             myPictureFileOut.ShowDialog()
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 
         AddInAccessor.ThisAddIn.Application.ScreenUpdating = True
