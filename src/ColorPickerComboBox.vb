@@ -15,12 +15,22 @@ Public Class ColorPickerComboBox
         Me.m_ItemFont = New Font(My.Resources.Resources.FONT_TAHOMA, 9.0F)
 
         Me.DrawMode = Windows.Forms.DrawMode.OwnerDrawFixed
+        Me.ItemHeight = 16
         ' DropDownList limits the user to listed names, so every pick parses back through
         ' Color.FromName.
         Me.DropDownStyle = Windows.Forms.ComboBoxStyle.DropDownList
 
         AddHandler MeasureItem, AddressOf Me.ColorBox_Measureitem
         AddHandler SelectedIndexChanged, AddressOf Me.ColorBox_SelectedIndexChanged
+    End Sub
+
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            m_BorderPen.Dispose()
+            m_ItemFont.Dispose()
+            m_BrushText.Dispose()
+        End If
+        MyBase.Dispose(disposing)
     End Sub
 #End Region
 

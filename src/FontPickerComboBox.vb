@@ -22,6 +22,15 @@ Partial Public Class FontPickerComboBox
         AddHandler Me.DrawItem, AddressOf PaintItem
     End Sub
 
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            myBrush.Dispose()
+            myPen.Dispose()
+            myFont.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
     ''' <summary>
     ''' Returns a copy, so the caller may dispose or change it without touching the stored font.
     ''' Returns Nothing when no font is stored.

@@ -15,9 +15,19 @@ Public Class GanttBarComboBox
     Public Sub New()
         MyBase.New()
         Me.DrawMode = DrawMode.OwnerDrawFixed
+        Me.ItemHeight = 32
         Me.DropDownStyle = ComboBoxStyle.DropDownList
         AddHandler Me.MeasureItem, AddressOf ganttBarcomboBox_MeasureItem
         AddHandler Me.SelectedIndexChanged, AddressOf ganttBarcomboBox_SelectedIndexChanged
+    End Sub
+
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            myBrush.Dispose()
+            myPen.Dispose()
+            myFont.Dispose()
+        End If
+        MyBase.Dispose(disposing)
     End Sub
 
 #End Region

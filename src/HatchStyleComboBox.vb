@@ -14,6 +14,7 @@ Public Class HatchStyleComboBox
     Public Sub New()
         MyBase.New()
         Me.DrawMode = DrawMode.OwnerDrawFixed
+        Me.ItemHeight = 16
         Me.DropDownStyle = ComboBoxStyle.DropDownList
 
         '' setup all HatchStyles.
@@ -23,6 +24,15 @@ Public Class HatchStyleComboBox
         Me.Values = CType([System].Enum.GetValues(GetType(HatchStyle)), Integer())
         AddHandler Me.MeasureItem, AddressOf HatchStyleComboBox_MeasureItem
         AddHandler Me.SelectedIndexChanged, AddressOf HatchStyleComboBox_SelectedIndexChanged
+    End Sub
+
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            myBrush.Dispose()
+            myPen.Dispose()
+            myFont.Dispose()
+        End If
+        MyBase.Dispose(disposing)
     End Sub
 
     ''' <summary>the currently selected Hatchstyle.</summary>

@@ -33,6 +33,7 @@ Public Class LineStyleComboBox
         pn = New Pen(Color.Black)
         fntTmp = New Font("MS Sans Serif", 9)
         MyBase.DrawMode = System.Windows.Forms.DrawMode.OwnerDrawFixed
+        MyBase.ItemHeight = 16
         MyBase.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         AddHandler Me.MeasureItem, AddressOf cmb1_MeasureItem
         AddHandler Me.SelectedIndexChanged, AddressOf Me.cmb1_SelectedIndexChanged

@@ -49,9 +49,19 @@ Public Class ShapeComboBox
         mPointShapeFont = New Font(ResourceStrings3.StringTable.Get(282), 9)
 
         Me.DrawMode = Windows.Forms.DrawMode.OwnerDrawFixed
+        Me.ItemHeight = 32
         Me.DropDownStyle = ComboBoxStyle.DropDownList
         AddHandler MeasureItem, AddressOf ComboBox1_MeasureItem
         AddHandler SelectedIndexChanged, AddressOf ComboBox1_SelectedIndexChanged
+    End Sub
+
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            brush.Dispose()
+            mPointShapePen.Dispose()
+            mPointShapeFont.Dispose()
+        End If
+        MyBase.Dispose(disposing)
     End Sub
 
     ''' <summary>
