@@ -153,7 +153,7 @@ Partial Public Class INIFile
             Else
                 ' Names compare without regard to case. A Nothing name matches only the unnamed
                 ' leading section.
-                If S.Name.ToLower() = SectionName.ToLower Then
+                If SectionName IsNot Nothing AndAlso S.Name.ToLower() = SectionName.ToLower Then
                     Return S
                 End If
             End If
@@ -193,9 +193,14 @@ Partial Public Class INIFile
             S = FindSection(SectionName)
         Catch ex As INIFile.SectionNotFoundException
             ' Missing sections and keys are created and appended at the end, so new lines are
-            ' written after existing ones.
+            ' written after existing ones. A new unnamed section goes first instead, because it has
+            ' no header and its lines would otherwise reload into the section above.
             S = New Section(SectionName)
-            Sections.Add(S)
+            If SectionName Is Nothing Then
+                Sections.Insert(0, S)
+            Else
+                Sections.Add(S)
+            End If
         End Try
         Try
             K = S.FindKey(KeyName)
