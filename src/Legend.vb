@@ -137,9 +137,8 @@ Public Class Legend
             ExcelPlanDraw.LegendRef(0, 4) = RightWidthNU4.Value.ToString()
 
             ExcelPlanDraw.LegendRef(0, 6) = LegendFontPick.SelectFontName
-            ' A size must be selected. Otherwise ToString fails, and the catch skips every setting
-            ' after this one in the block.
-            ExcelPlanDraw.LegendRef(0, 7) = LegendFontSize.SelectedItem.ToString
+            ' With no size selected, the stored size is kept.
+            If LegendFontSize.SelectedItem IsNot Nothing Then ExcelPlanDraw.LegendRef(0, 7) = LegendFontSize.SelectedItem.ToString
             If LegendBold.Checked = True Then
                 ExcelPlanDraw.LegendRef(0, 8) = "T"
             Else
@@ -152,7 +151,7 @@ Public Class Legend
             End If
 
             ExcelPlanDraw.LegendRef(0, 10) = MidFontPick.SelectFontName
-            ExcelPlanDraw.LegendRef(0, 11) = MidFontSize.SelectedItem.ToString
+            If MidFontSize.SelectedItem IsNot Nothing Then ExcelPlanDraw.LegendRef(0, 11) = MidFontSize.SelectedItem.ToString
             If MidBold.Checked = True Then
                 ExcelPlanDraw.LegendRef(0, 12) = "T"
             Else
@@ -165,7 +164,7 @@ Public Class Legend
             End If
 
             ExcelPlanDraw.LegendRef(0, 14) = RightFontPick.SelectFontName
-            ExcelPlanDraw.LegendRef(0, 15) = RightFontSize.SelectedItem.ToString
+            If RightFontSize.SelectedItem IsNot Nothing Then ExcelPlanDraw.LegendRef(0, 15) = RightFontSize.SelectedItem.ToString
             If RightBold.Checked = True Then
                 ExcelPlanDraw.LegendRef(0, 16) = "T"
             Else
