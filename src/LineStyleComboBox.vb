@@ -37,6 +37,7 @@ Public Class LineStyleComboBox
         MyBase.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         AddHandler Me.MeasureItem, AddressOf cmb1_MeasureItem
         AddHandler Me.SelectedIndexChanged, AddressOf Me.cmb1_SelectedIndexChanged
+        AddHandler Me.Disposed, AddressOf Me.cmb1_Disposed
     End Sub
     Public Property Selectedline() As Drawing2D.DashStyle
         Get
@@ -98,6 +99,11 @@ Public Class LineStyleComboBox
             Case 4
                 m_Selectedline = Drawing2D.DashStyle.DashDotDot
         End Select
+    End Sub
+    Private Sub cmb1_Disposed(ByVal sender As Object, ByVal e As EventArgs)
+        solBrushTmp.Dispose()
+        pn.Dispose()
+        fntTmp.Dispose()
     End Sub
 
 End Class
