@@ -11,6 +11,7 @@ Public Class PictureFileOut
     Private OutBottomColumn As String   '出力コピー  終了列
 
     Private opPictureSize As Double   '出力倍率
+    Private OutSucceeded As Boolean   '出力結果
 
 
     Private OutPicFileName As String  'ファイル名
@@ -103,8 +104,7 @@ Public Class PictureFileOut
 
     Private Sub FileNameButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FileNameButton.Click
         Dim dlg As New System.Windows.Forms.SaveFileDialog()
-        dlg.InitialDirectory = System.IO.Path.GetDirectoryName _
-        (System.Environment.GetFolderPath(Environment.SpecialFolder.MyPictures))
+        dlg.InitialDirectory = System.Environment.GetFolderPath(Environment.SpecialFolder.MyPictures)
         dlg.Filter = "すべてのファイル(*.*)|*.*"
         If dlg.ShowDialog() = DialogResult.OK Then
             FileNameTextBox.Text = dlg.FileName
@@ -130,11 +130,13 @@ Public Class PictureFileOut
         OutTopColumn = ExcelPlanModule.GetColName(StartColCB.SelectedIndex + 1) '出力開始列セット
         OutBottomRow = EndRowCB.SelectedItem                      '出力終了行セット
         OutBottomColumn = ExcelPlanModule.GetColName(EndColCB.SelectedIndex + 1) '出力終了列セット
-        opPictureSize = CSng(PictureSizeCB.SelectedItem)   '出力倍率
+        opPictureSize = CSng(PictureSizeCB.SelectedItem.ToString.TrimEnd("%"c)) / 100   '出力倍率
 
         PictureFileOutProc()   '出力処理
 
-        MessageBox.Show("ファイル（" & FileNameTextBox.Text & "）に出力しました。", "ファイル出力", MessageBoxButtons.OK, MessageBoxIcon.None)
+        If OutSucceeded Then
+            MessageBox.Show("ファイル（" & FileNameTextBox.Text & "）に出力しました。", "ファイル出力", MessageBoxButtons.OK, MessageBoxIcon.None)
+        End If
 
 
     End Sub
@@ -160,6 +162,7 @@ Public Class PictureFileOut
         Dim dispZoom As Integer = ExcelSheet.Application.ActiveWindow.Zoom
 
         Dim hWnd As IntPtr
+        OutSucceeded = False
 
         Try
 
@@ -173,14 +176,21 @@ Public Class PictureFileOut
             ' xlScreen copies the range as displayed, so the zoom and hidden gridlines set above
             ' shape the image.
             ExcelSheet.Range(OutTopColumn & OutTopRow, OutBottomColumn & OutBottomRow).CopyPicture _
-                     (Excel.XlPictureAppearance.xlScreen, Excel.XlCopyPictureFormat.xlBitmap)
+                     (Excel.XlPictureAppearance.xlScreen, Excel.XlCopyPictureFormat.xlPicture)
 
             Dim pastedImg As System.Drawing.Imaging.Metafile
 
             pastedImg = ClipboardMetafile.GetEnhancedMetafile(hWnd)
 
             ' Nothing means no metafile came from the clipboard, and no file is written.
-            If pastedImg IsNot Nothing Then pastedImg.Save(FileNameTextBox.Text, Wmf)
+            If pastedImg IsNot Nothing Then
+                Try
+                    pastedImg.Save(FileNameTextBox.Text, Wmf)
+                    OutSucceeded = True
+                Finally
+                    pastedImg.Dispose()
+                End Try
+            End If
 
         Catch ex As Exception
             MsgBox(ex.Message)

@@ -66,6 +66,7 @@ Namespace Microsoft.Office.Interop.Excel
 
     Public Enum XlCopyPictureFormat
         xlBitmap = 2
+        xlPicture = -4147
     End Enum
 
     Public Enum XlPictureAppearance
