@@ -25,11 +25,11 @@ Public Class PositionForm
             ' Each branch that finds two equal columns shows the same message and leaves the
             ' layout unchanged; only the final Else writes.
             If CInt(ItemCodeColCB.SelectedItem) = CInt(ItemNameColCB.SelectedItem) _
-             Or CInt(ItemNameColCB.SelectedItem) = CInt(StartTimeColCB.SelectedItem) _
-             Or CInt(ItemNameColCB.SelectedItem) = CInt(EndTimeColCB.SelectedItem) _
-             Or CInt(ItemNameColCB.SelectedItem) = CInt(PeriodColCB.SelectedItem) _
-             Or CInt(ItemNameColCB.SelectedItem) = CInt(FinishPercentColCB.SelectedItem) _
-             Or CInt(ItemNameColCB.SelectedItem) = CInt(GanttColCB.SelectedItem) Then
+             Or CInt(ItemCodeColCB.SelectedItem) = CInt(StartTimeColCB.SelectedItem) _
+             Or CInt(ItemCodeColCB.SelectedItem) = CInt(EndTimeColCB.SelectedItem) _
+             Or CInt(ItemCodeColCB.SelectedItem) = CInt(PeriodColCB.SelectedItem) _
+             Or CInt(ItemCodeColCB.SelectedItem) = CInt(FinishPercentColCB.SelectedItem) _
+             Or CInt(ItemCodeColCB.SelectedItem) = CInt(GanttColCB.SelectedItem) Then
                 MsgBox("选定列有重复", , "ERROR")
             ElseIf CInt(ItemNameColCB.SelectedItem) = CInt(StartTimeColCB.SelectedItem) _
              Or CInt(ItemNameColCB.SelectedItem) = CInt(EndTimeColCB.SelectedItem) _
