@@ -67,6 +67,10 @@ Public Class PrimaveraDatabase
         Catch ex As Exception
 
             MsgBox(ex.Message)
+        Finally
+            If cn IsNot Nothing Then
+                cn.close()
+            End If
         End Try
     End Sub
 
@@ -79,6 +83,11 @@ Public Class PrimaveraDatabase
             MsgBox("请选择连接！", , "提示")
             ' OKBT closes the dialog with OK by default. Resetting to None keeps it open so the
             ' user can pick a project.
+            Me.DialogResult = Windows.Forms.DialogResult.None
+            Exit Sub
+        End If
+        If CStr(DataBaseTypeCB.SelectedItem) = "SQLite" And FileNameTextBox.Text = "" Then
+            MsgBox("数据库名不能为空！")
             Me.DialogResult = Windows.Forms.DialogResult.None
             Exit Sub
         End If
@@ -96,9 +105,6 @@ Public Class PrimaveraDatabase
                     projectMpxjWriter.DataServerType = ExcelPlanAddin.ProjectMpxjReadWrite.EnumDataServerType.ORACLE
                     projectMpxjWriter.ProjectType = ExcelPlanAddin.ProjectMpxjReadWrite.EnumProjectType.PrimaveraNet
                 Case "SQLite"
-                    If (FileNameTextBox.Text = "") Then
-                        MsgBox("数据库名不能为空！")
-                    End If
                     projectMpxjWriter.ProjectType = ExcelPlanAddin.ProjectMpxjReadWrite.EnumProjectType.PrimaveraSqlite
                 ' Exit Sub here skips saving the settings.
                 Case Else
@@ -209,7 +215,7 @@ Public Class PrimaveraDatabase
                 End If
             End Try
         End If
-        settingFile = New ReadWriteINIFile
+        settingFile = New ReadWriteINIFile(ExcelAddinPath + "ExcelAdd.ini")
         Try
 
             ' A missing section or key shows up as an exception, and the Catch adds it before the

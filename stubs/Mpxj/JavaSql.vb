@@ -23,6 +23,9 @@ Namespace java.sql
         Friend Sub New(db As System.Data.Common.DbConnection)
             Me.Db = db
         End Sub
+        Public Sub close()
+            Db.Dispose()
+        End Sub
     End Class
 
     Public NotInheritable Class DriverManager
