@@ -135,7 +135,7 @@ Partial Public Class ProjectMpxjReadWrite
                     If susexp = "mpp" Then
                         mojibunway = enstojibunaka.mpp
                     ElseIf susexp = "mpt" Then
-                        mojibunway = enstojibunaka.XML
+                        mojibunway = enstojibunaka.mpp
                     ElseIf susexp = "mpx" Then
                         mojibunway = enstojibunaka.MPX
                     ElseIf susexp = "xml" Then
@@ -290,11 +290,14 @@ Partial Public Class ProjectMpxjReadWrite
         props.setProperty("password", "YOUR_DB_PASSWORD")
         ' Here _filename carries the server part of the JDBC URL, not a file path.
         cn = java.sql.DriverManager.getConnection("jdbc:sqlserver://" + _filename, props)
-
-        PrimaveraNetReader.setProjectID(selectedProjectID)
-        PrimaveraNetReader.setConnection(cn)
-        mpxjfile = PrimaveraNetReader.readAll().get(selectedProjectID)
-        plane = mpxjfile.getAllTasks()
+        Try
+            PrimaveraNetReader.setProjectID(selectedProjectID)
+            PrimaveraNetReader.setConnection(cn)
+            mpxjfile = PrimaveraNetReader.readAll().get(selectedProjectID)
+            plane = mpxjfile.getAllTasks()
+        Finally
+            cn.close()
+        End Try
     End Sub
     Private Sub ReadprimaveraNet()
         Dim cn As java.sql.Connection
@@ -308,12 +311,18 @@ Partial Public Class ProjectMpxjReadWrite
                 ' The Oracle thin URL is the server value, a colon, then PrimaverDataBaseName.
                 cn = java.sql.DriverManager.getConnection("jdbc:oracle:thin:@" + PrimaveraServer + ":" + PrimaverDataBaseName, PrimaveraUser, PrimaveraPass)
         End Select
-        PrimaveraNetReader.setConnection(cn)
-        PrimaveraNetReader.setProjectID(selectedProjectID)
-        If Not PrimaveraNetReader Is Nothing Then
-            mpxjfile = PrimaveraNetReader.readAll().get(selectedProjectID)
-            plane = mpxjfile.getAllTasks()
-        End If
+        Try
+            PrimaveraNetReader.setConnection(cn)
+            PrimaveraNetReader.setProjectID(selectedProjectID)
+            If Not PrimaveraNetReader Is Nothing Then
+                mpxjfile = PrimaveraNetReader.readAll().get(selectedProjectID)
+                plane = mpxjfile.getAllTasks()
+            End If
+        Finally
+            If Not cn Is Nothing Then
+                cn.close()
+            End If
+        End Try
     End Sub
     Private Sub ReadAstadb()
         AstaReader = New net.sf.mpxj.asta.AstaFileReader()
@@ -721,7 +730,11 @@ Partial Public Class ProjectMpxjReadWrite
         mppReader = New net.sf.mpxj.mpp.MPPReader
         pepairproject()
         Dim devnull As java.io.OutputStream = New java.io.FileOutputStream(_filename)
-        SDEFwriter.write(mpxjfile, devnull)
+        Try
+            SDEFwriter.write(mpxjfile, devnull)
+        Finally
+            devnull.close()
+        End Try
     End Sub
     ''' <summary>
     ''' Rebuilds the MPXJ task tree from each row's TimeItemJibie. Slot k of mpxjtask holds the most
@@ -739,7 +752,7 @@ Partial Public Class ProjectMpxjReadWrite
         mpxjfile.getProjectProperties().setFinishDate(datetimce4ms(planOwner.ExcelGanttRows.ProjectEndTime))
         mpxjfile.getProjectProperties().setDaysPerMonth(java.lang.Integer.valueOf(30))
         ' This minutes-per-day value is written into the project properties of every export.
-        mpxjfile.getProjectProperties().setMinutesPerDay(java.lang.Integer.valueOf(10080))
+        mpxjfile.getProjectProperties().setMinutesPerDay(java.lang.Integer.valueOf(1440))
         mpxjfile.getProjectProperties().setWeekStartDay(PlanerDayOfWeek(planOwner.DateScaler.StartOfWeek))
         mpxjfile.getProjectProperties().setName("")
         chukoukanekeyhou(planOwner.DateScaler.BackGroundScale)
@@ -937,7 +950,7 @@ Partial Public Class ProjectMpxjReadWrite
             ' getHours is 8 and the time becomes −8 h.
             dat1.setTime((0 - dat1.getHours()) * 60 * 60 * 1000)
             Dim dat2 As New java.util.Date(24L * 60 * 60 * 1000)
-            dat2.setTime((0 - dat2.getHours()) * 60 * 60 * 1000)
+            dat2.setTime((24 - dat2.getHours()) * 60 * 60 * 1000)
             hours.addRange(New net.sf.mpxj.DateRange(dat1, dat2))
         Next
     End Sub
