@@ -228,7 +228,7 @@ Partial Public Class ReadWriteINIFile
             If s.Name Is Nothing Then
                 If SectionName Is Nothing Then Return s
             Else
-                If s.Name.ToLower = SectionName.ToLower Then Return s
+                If SectionName IsNot Nothing AndAlso s.Name.ToLower = SectionName.ToLower Then Return s
             End If
         Next
         'We did not find a matching section
@@ -241,7 +241,7 @@ Partial Public Class ReadWriteINIFile
         Catch ex As Exception
             'We did not find a matching section
             Dim newSection As New Section(SectionName)
-            Sections.Add(newSection)
+            If SectionName Is Nothing Then Sections.Insert(0, newSection) Else Sections.Add(newSection)
             Return newSection
         End Try
     End Function
@@ -307,7 +307,7 @@ Partial Public Class ReadWriteINIFile
             s = FindSection(SectionName)
         Catch ex As SectionNotFoundException
             s = New Section(SectionName)
-            Sections.Add(s)
+            If SectionName Is Nothing Then Sections.Insert(0, s) Else Sections.Add(s)
         End Try
         Try
             v = s.FindKey(KeyName)
