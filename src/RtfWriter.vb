@@ -534,7 +534,7 @@ Public Class RtfWriter
 
                     If ouinextyr.Year Mod 100 = 0 Then
                         Dim extcola As Integer = startgantt2 + r - ganttline
-                        Dim extrowb As Integer = extcola + 99
+                        Dim extrowb As Integer = extcola + 9
                         If extrowb > Me.frozencol - 1 Then extrowb = Me.frozencol - 1
                         ' At a year divisible by 100 the upper row gets a range label starting
                         ' at this cell, and the merge is clipped to the last column.
@@ -611,9 +611,9 @@ Public Class RtfWriter
 
                     ' Each January starts an upper-row year group of 4 quarterly cells.
                     If ouinextyr.Month = 1 Then
-                        ' When the first January comes after exactly one leading cell, that
-                        ' cell is merged under the opening label written before the loop.
-                        If r < 2 And r > 0 Then addrowtxt.merge(startgantt, startgantt2, 1, r)
+                        ' When the first January comes after one to three leading cells, those
+                        ' cells are merged under the opening label written before the loop.
+                        If r < 4 And r > 0 Then addrowtxt.merge(startgantt, startgantt2, 1, r)
 
                         Dim extcola As Integer = startgantt2 + r - ganttline
                         Dim extrowb As Integer = extcola + 3
@@ -991,7 +991,7 @@ Public Class RtfWriter
                         Dim ouirectstart = GetGridNumAccordTime(masspe, Me.starttime1, Me.EndTime1, masspe.ExcelGanttRows(i).TimeItemActualStarttime, Me.TimeResL)
                         If Not (ouirectstart > frozencol - masspe.outwordcol.Length) Then
                             Dim ganttw = GetGridNumAccordTime(masspe, Me.starttime1, Me.EndTime1, masspe.ExcelGanttRows(i).TimeItemActualEndtime, Me.TimeResL) - ouirectstart
-                            If ouirectstart + ganttw > frozencol - masspe.outwordcol.Length Then ganttw = frozencol - masspe.outwordcol.Length
+                            If ouirectstart + ganttw > frozencol - masspe.outwordcol.Length Then ganttw = frozencol - masspe.outwordcol.Length - ouirectstart
 
                             Dim longganttbarhigh As Single = fuvr
                             ganttw *= Me.columnwidth
