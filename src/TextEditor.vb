@@ -121,7 +121,9 @@ Public Class TextEditor
 
     Private Sub UpdateValues()
         ' get the latest settings
-        Dim NewFont As New Font(FontTB.Text, CInt(FontSizeTB.Text), FontStyle.Regular)
+        Dim NewSize As Single
+        If Not Single.TryParse(FontSizeTB.Text, NewSize) Then NewSize = mFont.Size
+        Dim NewFont As New Font(FontTB.Text, NewSize, FontStyle.Regular)
         ' Only one style name can be in the box, so at most one of these lines applies, and the
         ' new font carries that single style.
         If FontStyleTB.Text = "Italic" Then NewFont = New Font(NewFont, NewFont.Style Or FontStyle.Italic)

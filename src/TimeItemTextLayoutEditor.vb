@@ -126,9 +126,10 @@ Public Class TimeItemTextLayoutEditor
     Private Sub SaveTextLayout()
 
         ' Style starts as Regular and each ticked option is ORed in; every New Font(aFont, style)
-        ' keeps the family and size. CInt rounds the size, so a stored 10.5 comes back as 10 and
-        ' 11.5 as 12.
-        Dim aFont As Font = New Font(TextBox1.Text, CInt(TextBox3.Text), FontStyle.Regular)
+        ' keeps the family and size.
+        Dim aSize As Single
+        If Not Single.TryParse(TextBox3.Text, aSize) Then aSize = TimeItemTextLayout_.Font.Size
+        Dim aFont As Font = New Font(TextBox1.Text, aSize, FontStyle.Regular)
         ' Italic is detected by comparing against string 17282, the same entry put into ListBox2
         ' and written by ReadTextLayout; all three must stay on one id.
         If TextBox2.Text = ResourceStrings3.StringTable.Get(17282) Then
