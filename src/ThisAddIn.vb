@@ -18,7 +18,7 @@ Inherits Microsoft.Office.Tools.AddIn
         ChangeExcelMenu.newCellMenu.Visible = False
 
         ' Application.Version looks like "14.0", so only the part before the first dot is used,
-        ' e.g. "14.0" gives 14, mapped to "2014". A non-numeric major part leaves ExcelVersion
+        ' e.g. "14.0" gives 14, mapped to "2010". A non-numeric major part leaves ExcelVersion
         ' unchanged.
         Dim v As String() = Application.Version.Split("."c)
 
@@ -30,10 +30,10 @@ Inherits Microsoft.Office.Tools.AddIn
                 ExcelVersion = "2003"
             ElseIf i = 12 Then
                 ExcelVersion = "2007"
-            ElseIf i = 13 Then
-                ExcelVersion = "2010"
             ElseIf i = 14 Then
-                ExcelVersion = "2014"
+                ExcelVersion = "2010"
+            ElseIf i = 15 Then
+                ExcelVersion = "2013"
             Else
                 ExcelVersion = "2016"
             End If
@@ -121,7 +121,7 @@ Inherits Microsoft.Office.Tools.AddIn
     Private Sub Me_ExcelPlanSheetChange(ByVal Sh As Object) Handles Application.SheetActivate
 
         ' Code names stay fixed when a user renames a tab.
-        If DirectCast(Sh, Worksheet).CodeName = "Sheet2" Then
+        If TypeOf Sh Is Worksheet AndAlso DirectCast(Sh, Worksheet).CodeName = "Sheet2" Then
             ChangeExcelMenu.newCellMenu.Visible = True
             ChangeExcelMenu.DelSht()
         Else
@@ -145,7 +145,7 @@ Inherits Microsoft.Office.Tools.AddIn
 
                 ' With an empty ExcelPlanDraws the loop never assigns, so the variable stays
                 ' Nothing.
-                If ExcelPlanDraw Is Nothing Then Exit Sub
+                If ExcelPlanDraw Is Nothing OrElse ExcelPlanDraw.ExcelWorkBook IsNot Target.Application.ActiveWorkbook Then Exit Sub
 
 
                 ' Sheet2 edits reach SheetChange only when _caculatestyle is above zero. Otherwise
@@ -218,12 +218,16 @@ Inherits Microsoft.Office.Tools.AddIn
 
 
             ' Only calendars tagged "Planpai" are deleted. Other controls on Sheet2 are kept.
+            Dim toDelete As New ArrayList
             For Each ms In Microsoft.Office.Tools.Excel.Worksheet.GetVstoObject(month).Controls
                 If TypeOf (ms) Is Microsoft.Office.Tools.Excel.Controls.MonthCalendar Then
                     If DirectCast(ms, Microsoft.Office.Tools.Excel.Controls.MonthCalendar).Tag = "Planpai" Then
-                        DirectCast(ms, Microsoft.Office.Tools.Excel.Controls.MonthCalendar).Delete()
+                        toDelete.Add(ms)
                     End If
                 End If
+            Next
+            For Each ms In toDelete
+                DirectCast(ms, Microsoft.Office.Tools.Excel.Controls.MonthCalendar).Delete()
             Next
 
         End If
