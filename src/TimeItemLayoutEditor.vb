@@ -130,9 +130,11 @@ Public Class TimeItemLayoutEditor
         Next
 
         Dim layoutIndex As Integer
-        For layoutIndex = 0 To _excelPlanDraw.TimeItemTextLayouts.Count - 1
-            WZPositionCB.Items.Add(_excelPlanDraw.TimeItemTextLayouts(layoutIndex).Name)
-        Next
+        If _excelPlanDraw IsNot Nothing Then
+            For layoutIndex = 0 To _excelPlanDraw.TimeItemTextLayouts.Count - 1
+                WZPositionCB.Items.Add(_excelPlanDraw.TimeItemTextLayouts(layoutIndex).Name)
+            Next
+        End If
 
         Dim textIndex As Integer
         ' Only as many labels as there are rows are shown. With the ten rows made above, any saved
@@ -266,7 +268,12 @@ Public Class TimeItemLayoutEditor
             ' The picture is replaced before the size checks, so a rejected file also removes the
             ' picture shown before. Image.FromFile keeps the file open until the image is
             ' disposed.
-            TimeItemPicture.Image = Image.FromFile(openDialog.FileName)
+            Dim previousImage As Image = TimeItemPicture.Image
+            Dim loadedImage As Image = Image.FromFile(openDialog.FileName)
+            TimeItemPicture.Image = loadedImage
+            If previousImage IsNot Nothing AndAlso previousImage IsNot _timeItemLayout._imageIndex Then
+                previousImage.Dispose()
+            End If
             ' The folder is remembered even when the picture is then rejected.
             ExcelPlanModule.SetRegistValue("ImagePath", System.IO.Path.GetDirectoryName(openDialog.FileName))
             ' Both limits apply. A file under 10,000 bytes is still rejected if its Base64 form is
@@ -275,11 +282,13 @@ Public Class TimeItemLayoutEditor
                 If ExcelPlanModule.ToBase64String(TimeItemPicture.Image).Length > 32000 Then
                     MsgBox("强制禁用一张存储后长度为超过32000的图片.请减少颜色或图片尺寸")
                     TimeItemPicture.Image = Nothing
+                    loadedImage.Dispose()
                     Return
                 End If
             Else
                 MsgBox("强制禁用一张原文件长度超过10K的图片")
                 TimeItemPicture.Image = Nothing
+                loadedImage.Dispose()
                 Return
             End If
         End If
