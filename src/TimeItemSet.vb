@@ -262,11 +262,11 @@ Public Class TimeItemSet
         Dim open As OpenFileDialog
         open = New OpenFileDialog
         open.InitialDirectory = str_Path
-        open.Filter = "*.bmp|*.gif|*.jpg|*.jpeg|*.ico|*.png|*.bmp|*.tif|*.wmf|*.*"
+        open.Filter = "*.bmp|*.bmp|*.gif|*.gif|*.jpg|*.jpg|*.jpeg|*.jpeg|*.ico|*.ico|*.png|*.png|*.bmp|*.bmp|*.tif|*.tif|*.wmf|*.wmf|*.*|*.*"
         If open.ShowDialog = Windows.Forms.DialogResult.OK Then
             Dim topic As System.IO.FileInfo
             topic = New System.IO.FileInfo(open.FileName)
-            Me.TimeItemPicture.Image = Image.FromFile(open.FileName)
+            Me.TimeItemPicture.Image = Image.FromStream(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(open.FileName)))
             ExcelPlanModule.SetRegistValue("LastImagesPath", System.IO.Path.GetDirectoryName(open.FileName))
             ' Two limits apply: the file must be under 10000 bytes, and its Base64 text must not
             ' exceed 32000 characters. The image is loaded before the checks, and the folder is
@@ -274,12 +274,14 @@ Public Class TimeItemSet
             If topic.Length < 10000 Then
                 If ToBase64String(Me.TimeItemPicture.Image).Length > 32000 Then
                     MsgBox("图片太大，不能装入！")
+                    Me.TimeItemPicture.Image.Dispose()
                     Me.TimeItemPicture.Image = Nothing
                 Else
 
                 End If
             Else
                 MsgBox("图片太大，不能装入！")
+                Me.TimeItemPicture.Image.Dispose()
                 Me.TimeItemPicture.Image = Nothing
             End If
 
@@ -375,6 +377,7 @@ Public Class TimeItemSet
             Case AppInfo.StringResources.StringValue08
                 Me.TimeItem.TimeItemType = 3
             Case AppInfo.StringResources.StringValue09
+                Me.TimeItem.TimeItemType = 4
                 Exceldraw.changeworkproperty(1)
         End Select
         '工作性质列表
