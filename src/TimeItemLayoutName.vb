@@ -43,6 +43,7 @@ Private Sub AddButton_Click(ByVal sender As System.Object, ByVal e As System.Eve
         If skeditor.ShowDialog() = DialogResult.OK Then
 
         End If
+        skeditor.Dispose()
     End If
 End Sub
 
@@ -118,6 +119,7 @@ Private Sub ModifyButton_Click(ByVal sender As System.Object, ByVal e As System.
             Dim skintype_editer As TimeItemLayoutEditor = New TimeItemLayoutEditor(ExcelPlanDraw.TimeItemLayouts(i))
             If skintype_editer.ShowDialog() = DialogResult.OK Then
             End If
+            skintype_editer.Dispose()
             Exit For
         End If
     Next

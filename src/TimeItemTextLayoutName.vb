@@ -59,6 +59,7 @@ Public Class TimeItemTextLayoutName
                 Dim myEditor As New TimeItemTextLayoutEditor(myNewLayout)
                 If (myEditor.ShowDialog = Windows.Forms.DialogResult.OK) Then
                 End If
+                myEditor.Dispose()
             End If
         End If
     End Sub
@@ -116,7 +117,7 @@ Public Class TimeItemTextLayoutName
                                 Me.ListBox1.Items.Add(myNewLayoutName)
                                 Me.ListBox1.SelectedItem = myNewLayoutName
                                 mTimeItemTextLayouts(l).Name = myNewLayoutName
-                                UpdateLayoutOptionName(mTimeItemTextLayouts(l).Name, myNewLayoutName)
+                                UpdateLayoutOptionName(oldLayoutName, myNewLayoutName)
                             End If
                         Next
                     End If
@@ -134,6 +135,7 @@ Public Class TimeItemTextLayoutName
                 Dim myEditor As New TimeItemTextLayoutEditor(Me.mTimeItemTextLayouts(i))
                 If (myEditor.ShowDialog = Windows.Forms.DialogResult.OK) Then
                 End If
+                myEditor.Dispose()
                 Exit For
             End If
         Next
