@@ -78,4 +78,29 @@ Public Class LibraryTests
             Assert.Single(d.Messages)
         End Using
     End Sub
+
+    ''' <summary>
+    ''' OK in the Primavera database dialog saves its settings into the add-in's ini file and keeps
+    ''' the other sections stored there.
+    ''' </summary>
+    <Fact>
+    Public Sub PrimaveraDatabase_OkKeepsTheOtherIniSettings()
+        Dim dir As String = Path.GetDirectoryName(TempFile("ExcelAdd.ini")) & Path.DirectorySeparatorChar
+        IO.File.WriteAllText(dir & "ExcelAdd.ini", "[Other]" & vbCrLf & "Key=kept" & vbCrLf)
+        Dim oldPath As String = ExcelPlanModule.ExcelAddinPath
+        ExcelPlanModule.ExcelAddinPath = dir
+        Try
+            Using form As New PrimaveraDatabase(), d As New DialogCloser()
+                form.DataBaseTypeCB.SelectedItem = "MSSQLServer"
+                form.LinkCB.Items.Add("Bridge")
+                form.LinkCB.SelectedIndex = 0
+                RaiseClick(form.OKBT)
+            End Using
+        Finally
+            ExcelPlanModule.ExcelAddinPath = oldPath
+        End Try
+        Dim ini As String = IO.File.ReadAllText(dir & "ExcelAdd.ini")
+        Assert.Contains("Key=kept", ini)
+        Assert.Contains("DatabaseType=MSSQLServer", ini)
+    End Sub
 End Class
