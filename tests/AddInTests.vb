@@ -131,4 +131,25 @@ Public Class AddInTests
             SwapRegistryValue(valueName, old)
         End Try
     End Sub
+
+    ''' <summary>
+    ''' A relation cell holding only a task key ("A", no style field) links to that task with the
+    ''' default finish-to-start style. The draw is one that refused a plain workbook; its rows are
+    ''' filled here, as ReadGanttrows fills them, before it builds the links.
+    ''' </summary>
+    <Fact>
+    Public Sub RelationWithOnlyAKey_LinksFinishToStart()
+        Dim draw As ExcelPlanDraw
+        Using d As New DialogCloser()
+            draw = New ExcelPlanDraw(fx.App.Workbooks.Add())
+        End Using
+        Dim a As TimeItem = draw.ExcelGanttRows.AddNewTimeItem()
+        a.TimeItemKey = "A"
+        Dim b As TimeItem = draw.ExcelGanttRows.AddNewTimeItem()
+        b.TimeItemKey = "B"
+        b.TimeItemRelation = "A"
+        GetType(ExcelPlanDraw).GetMethod("BuildTimeItemLinks", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(draw, Nothing)
+        Assert.Equal(1, draw.ExcelGanttRows.TimeItemLinks.Count)
+        Assert.Equal(TimeItemLinkStyle.StopToStart, draw.ExcelGanttRows.TimeItemLinks.GetTimeItemLinkStyle(b, a))
+    End Sub
 End Class
