@@ -71,6 +71,24 @@ Public Class RulesTests
         Assert.Equal(count, TicksToTime(TimeSpan.FromDays(days).Ticks, unit), 3)
     End Sub
 
+    ''' <summary>
+    ''' Non-scale hour and minute scales: a calendar day between the start day and the checked day
+    ''' counts whole, also when the checked clock time is earlier than the start's.
+    ''' </summary>
+    <Theory>
+    <InlineData(TimeResolution.hours6, "2024-05-13 18:00", "2024-05-15 06:00", 6.0F)>
+    <InlineData(TimeResolution.hours, "2024-05-13 20:00", "2024-05-15 08:00", 36.0F)>
+    <InlineData(TimeResolution.minutes10, "2024-05-13", "2024-05-15", 288.0F)>
+    Public Sub ScaledPosition_CountsTheDayInBetween(unit As TimeResolution, start As String, at As String, position As Single)
+        Dim draw As ExcelPlanDraw = Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(ExcelPlanDraw))
+        Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+        draw.DateScaler = New DateScaler()
+        GetType(ExcelPlanDraw).GetField("_startTime", flags).SetValue(draw, D(start))
+        GetType(ExcelPlanDraw).GetField("_endTime", flags).SetValue(draw, D("2024-05-20"))
+        GetType(ExcelPlanDraw).GetField("_timeResolution", flags).SetValue(draw, unit)
+        Assert.Equal(position, CSng(GetType(ExcelPlanDraw).GetMethod("CalculateScaledPosition", flags).Invoke(draw, {D(at)})), 3)
+    End Sub
+
     Private Shared Function Row(rows As GanttRows, start As String, [stop] As String, Optional type As TimeItemTypeEnum = TimeItemTypeEnum.NormalTimeItem) As TimeItem
         Dim t As TimeItem = rows.AddNewTimeItem()
         t.TimeItemType = type
