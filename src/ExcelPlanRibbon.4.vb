@@ -1,4 +1,0 @@
-Partial Public Class ExcelPlanRibbon
-    Inherits Microsoft.Office.Tools.Ribbon.OfficeRibbon
-
-End Class
