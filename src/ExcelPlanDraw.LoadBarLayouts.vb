@@ -19,7 +19,7 @@ Imports Microsoft.VisualStudio.Tools.Applications.Runtime
 Partial Public Class ExcelPlanDraw
 
     ' Where LoadTimeItems finds the bar layouts on the settings sheet, as
-    ' ExcelPlanFileWriter.2.LoadTimeItemLayouts reads them: the heading column searched, the
+    ' ExcelPlanFileWriter.LoadTimeItemLayouts reads them: the heading column searched, the
     ' headings of the first and last rows, and one column per layout field.
     Private ReadOnly HEAD_TIMEITEM_RC As String = Global.ResourceStrings3.StringTable.Get(826)
     Private ReadOnly _LAYOUT_TIMEITEM As String = Global.ResourceStrings3.StringTable.Get(944)

@@ -15,7 +15,7 @@ Partial Public Module ExcelPlanModule
 
     ''' <summary>
     ''' The two texts of the "use column format" column in the AOA style editor's label list
-    ''' (AOALinesStyle.2 writes Get(16828) for True and Get(16822) for False); the value is the
+    ''' (AOALinesStyle writes Get(16828) for True and Get(16822) for False); the value is the
     ''' string id, and GetColname(ColNameLookList) gives the text. A class rather than an enum,
     ''' so that no numeric argument of GetColName(Integer) can select that overload.
     ''' </summary>
@@ -47,7 +47,7 @@ Partial Public Module ExcelPlanModule
 
     ''' <summary>
     ''' One-argument form for a range that is already an address, such as the settings sheet's
-    ''' heading column that ExcelPlanFileWriter.2 passes to Range directly; it is returned as it is.
+    ''' heading column that ExcelPlanDraw.LoadTimeItems passes to Range directly; it is returned as it is.
     ''' </summary>
     Public Function RowColToExcelRange(ByVal address As String) As String
         Return address

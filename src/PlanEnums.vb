@@ -24,7 +24,7 @@ End Enum
 
 ''' <summary>
 ''' Line kind of an AOA activity style (AOATimeItemStyle.LineType), stored as its index:
-''' ExcelPlanDraw.16 draws the activity as a plain line, a picture, an AutoShape or a wave.
+''' ExcelPlanDraw.DrawLineItem draws the activity as a plain line, a picture, an AutoShape or a wave.
 ''' </summary>
 Public Enum AOALineShape As Integer
     Line = 0
@@ -53,7 +53,7 @@ Public Enum DrawStyle As Integer
 End Enum
 
 ''' <summary>
-''' DateScaler.UnitDrawStyle under the name ExcelPlanDraw.15 uses: Figured (0) is the date header,
+''' DateScaler.UnitDrawStyle under the name ExcelPlanDraw.DrawAoaNetwork uses: Figured (0) is the date header,
 ''' so node labels show dates; the timeline counts elapsed units instead.
 ''' </summary>
 Public Enum UnitDrawStyles As Integer
@@ -62,7 +62,7 @@ End Enum
 
 ''' <summary>
 ''' TimeItemLayout.WhichImageUse: 0 takes the layout's own image, any other value the row's
-''' picture (see ExcelPlanDraw.9).
+''' picture (see ExcelPlanDraw.DrawTimeItems).
 ''' </summary>
 Public Enum WhichImage As Integer
     UseTemplets = 0
