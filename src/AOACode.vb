@@ -626,12 +626,12 @@ l:
                     ' start item's early start to the target's early start, then links
                     ' finish-to-start into the target.
                     Dim _thetimeitem As New TimeItem(GanttPlan.ExcelGanttRows)
-                    Dim thenaoatimeitem As New AOATimeItem(_thetimeitem, _aOATimeItemLink.TatgetAOA.AOATimeItems)
+                    Dim thenaoatimeitem As New AOATimeItem(_thetimeitem, _aOATimeItemLink.TargetAOA.AOATimeItems)
                     _thetimeitem.AOATimeItem = thenaoatimeitem
-                    _aOATimeItemLink.TatgetAOA.AOATimeItems.AddItem(thenaoatimeitem)
+                    _aOATimeItemLink.TargetAOA.AOATimeItems.AddItem(thenaoatimeitem)
                     thenaoatimeitem.TimeItemProperty = AOATimeItemProperty.TimeActivity
                     thenaoatimeitem.TimeItem.TimeItemEStarTime = _aOATimeItemLink.StartAOA.TimeItem.TimeItemEStarTime
-                    thenaoatimeitem.TimeItem.TimeItemEEndTime = _aOATimeItemLink.TatgetAOA.TimeItem.TimeItemEStarTime
+                    thenaoatimeitem.TimeItem.TimeItemEEndTime = _aOATimeItemLink.TargetAOA.TimeItem.TimeItemEStarTime
                     ' Equal times are pulled apart by one tick, so the time activity gets a period
                     ' of 1 tick rather than zero.
                     If thenaoatimeitem.TimeItem.TimeItemEStarTime = thenaoatimeitem.TimeItem.TimeItemEEndTime Then _
@@ -644,7 +644,7 @@ l:
 
                     ' _aOATimeItemLink has been removed from the library but is still held by the
                     ' local, so its ends can be read below.
-                    Dim AThisLink As AOATimeItemLink = AOATimeItemLinkLib.AddLink(New AOATimeItemLink(thenaoatimeitem, _aOATimeItemLink.TatgetAOA, TimeItemLinkStyle.StopToStart))
+                    Dim AThisLink As AOATimeItemLink = AOATimeItemLinkLib.AddLink(New AOATimeItemLink(thenaoatimeitem, _aOATimeItemLink.TargetAOA, TimeItemLinkStyle.StopToStart))
 
                     '将所有原来紧前到_aOATimeItemLink.StartAOA的AOA连接到thenaoatimeitem
                     Dim CLinks As ArrayList = AOATimeItemLinkLib.GetAOATimeItemsFromTarget(_aOATimeItemLink.StartAOA)
@@ -672,7 +672,7 @@ l:
                     _aOATimeItemLink.StartAOA.AOATimeItems.AddItem(thenaoatimeitem)
                     thenaoatimeitem.TimeItemProperty = AOATimeItemProperty.TimeActivity
                     thenaoatimeitem.TimeItem.TimeItemEStarTime = _aOATimeItemLink.StartAOA.TimeItem.TimeItemEStarTime
-                    thenaoatimeitem.TimeItem.TimeItemEEndTime = _aOATimeItemLink.TatgetAOA.TimeItem.TimeItemEEndTime.AddTicks(_aOATimeItemLink.TatgetAOA.TimeItem.TimeItemFFloat)
+                    thenaoatimeitem.TimeItem.TimeItemEEndTime = _aOATimeItemLink.TargetAOA.TimeItem.TimeItemEEndTime.AddTicks(_aOATimeItemLink.TargetAOA.TimeItem.TimeItemFFloat)
                     thenaoatimeitem.TimeItem.TimeItemPeriod = thenaoatimeitem.TimeItem.TimeItemEEndTime.Subtract(thenaoatimeitem.TimeItem.TimeItemEStarTime).Ticks
                     thenaoatimeitem.TimeItem.TimeItemLStarTime = thenaoatimeitem.TimeItem.TimeItemEStarTime
                     thenaoatimeitem.TimeItem.TimeItemLEndTime = thenaoatimeitem.TimeItem.TimeItemEEndTime
@@ -686,13 +686,13 @@ l:
                         Next k
                     End If
 
-                    CLinks = AOATimeItemLinkLib.GetAOATimeItemsFromStart(_aOATimeItemLink.TatgetAOA)
+                    CLinks = AOATimeItemLinkLib.GetAOATimeItemsFromStart(_aOATimeItemLink.TargetAOA)
                     If CLinks.Count > 0 Then
                         For k As Integer = 0 To CLinks.Count - 1
                             AOATimeItemLinkLib.AddLink(New AOATimeItemLink(thenaoatimeitem, DirectCast(CLinks.Item(k), AOATimeItem), TimeItemLinkStyle.StopToStart))
                         Next k
                     Else
-                        thenaoatimeitem.NextMe = _aOATimeItemLink.TatgetAOA
+                        thenaoatimeitem.NextMe = _aOATimeItemLink.TargetAOA
                     End If
 
                     j = j - 1
@@ -705,15 +705,15 @@ l:
                     ' ticks. That is above the 11,000,000-tick (1.1 s) threshold, so a time
                     ' activity from 10:30 to 12:00 is chained between the two. A gap from just
                     ' over -0.1 s up to 1.1 s leaves the link unchanged.
-                    Dim ts As Long = _aOATimeItemLink.TatgetAOA.TimeItem.TimeItemEStarTime.Subtract(_aOATimeItemLink.StartAOA.TimeItem.TimeItemEEndTime.AddTicks(_aOATimeItemLink.StartAOA.TimeItem.TimeItemFFloat)).Ticks
+                    Dim ts As Long = _aOATimeItemLink.TargetAOA.TimeItem.TimeItemEStarTime.Subtract(_aOATimeItemLink.StartAOA.TimeItem.TimeItemEEndTime.AddTicks(_aOATimeItemLink.StartAOA.TimeItem.TimeItemFFloat)).Ticks
                     If ts > 11000000 Then
                         Dim _thetimeitem As New TimeItem(GanttPlan.ExcelGanttRows)
-                        Dim thenaoatimeitem As New AOATimeItem(_thetimeitem, _aOATimeItemLink.TatgetAOA.AOATimeItems)
+                        Dim thenaoatimeitem As New AOATimeItem(_thetimeitem, _aOATimeItemLink.TargetAOA.AOATimeItems)
                         _thetimeitem.AOATimeItem = thenaoatimeitem
-                        _aOATimeItemLink.TatgetAOA.AOATimeItems.AddItem(thenaoatimeitem)
+                        _aOATimeItemLink.TargetAOA.AOATimeItems.AddItem(thenaoatimeitem)
                         thenaoatimeitem.TimeItemProperty = AOATimeItemProperty.TimeActivity
                         thenaoatimeitem.TimeItem.TimeItemEStarTime = _aOATimeItemLink.StartAOA.TimeItem.TimeItemEEndTime.AddTicks(_aOATimeItemLink.StartAOA.TimeItem.TimeItemFFloat)
-                        thenaoatimeitem.TimeItem.TimeItemEEndTime = _aOATimeItemLink.TatgetAOA.TimeItem.TimeItemEStarTime
+                        thenaoatimeitem.TimeItem.TimeItemEEndTime = _aOATimeItemLink.TargetAOA.TimeItem.TimeItemEStarTime
                         thenaoatimeitem.TimeItem.TimeItemPeriod = thenaoatimeitem.TimeItem.TimeItemEEndTime.Subtract(thenaoatimeitem.TimeItem.TimeItemEStarTime).Ticks
                         thenaoatimeitem.TimeItem.TimeItemLStarTime = thenaoatimeitem.TimeItem.TimeItemEStarTime
                         thenaoatimeitem.TimeItem.TimeItemLEndTime = thenaoatimeitem.TimeItem.TimeItemEEndTime
@@ -721,16 +721,16 @@ l:
 
                         AOATimeItemLinkLib.Remove(_aOATimeItemLink)
                         Dim AThisLink As AOATimeItemLink = AOATimeItemLinkLib.AddLink(New AOATimeItemLink(_aOATimeItemLink.StartAOA, thenaoatimeitem, TimeItemLinkStyle.StopToStart))
-                        AThisLink = AOATimeItemLinkLib.AddLink(New AOATimeItemLink(thenaoatimeitem, _aOATimeItemLink.TatgetAOA, TimeItemLinkStyle.StopToStart))
+                        AThisLink = AOATimeItemLinkLib.AddLink(New AOATimeItemLink(thenaoatimeitem, _aOATimeItemLink.TargetAOA, TimeItemLinkStyle.StopToStart))
                         Dim CLinks As ArrayList = AOATimeItemLinkLib.GetAOATimeItemsFromTarget(_aOATimeItemLink.StartAOA)
                         j = j - 1
                         i = i - 1
                     ElseIf _aOATimeItemLink.Tag <= -1000000 Then
-                        If _aOATimeItemLink.TatgetAOA.TimeItem.TimeItemEStarTime >= _aOATimeItemLink.StartAOA.TimeItem.TimeItemLEndTime Then
+                        If _aOATimeItemLink.TargetAOA.TimeItem.TimeItemEStarTime >= _aOATimeItemLink.StartAOA.TimeItem.TimeItemLEndTime Then
                             Exit Select
                         End If
                         _aOATimeItemLink.LinkStyle = TimeItemLinkStyle.StartToStart
-                        _aOATimeItemLink.Tag = _aOATimeItemLink.StartAOA.TimeItem.TimeItemEStarTime.Subtract(_aOATimeItemLink.TatgetAOA.TimeItem.TimeItemEStarTime).Ticks
+                        _aOATimeItemLink.Tag = _aOATimeItemLink.StartAOA.TimeItem.TimeItemEStarTime.Subtract(_aOATimeItemLink.TargetAOA.TimeItem.TimeItemEStarTime).Ticks
                         j = j - 1
                         i = i - 1
                     End If
@@ -746,7 +746,7 @@ l:
                     _aOATimeItemLink.StartAOA.AOATimeItems.AddItem(thenaoatimeitem)
                     thenaoatimeitem.TimeItemProperty = AOATimeItemProperty.TimeActivity
                     thenaoatimeitem.TimeItem.TimeItemEStarTime = _aOATimeItemLink.StartAOA.TimeItem.TimeItemEEndTime.AddTicks(_aOATimeItemLink.StartAOA.TimeItem.TimeItemFFloat)
-                    thenaoatimeitem.TimeItem.TimeItemEEndTime = _aOATimeItemLink.TatgetAOA.TimeItem.TimeItemEEndTime.AddTicks(_aOATimeItemLink.TatgetAOA.TimeItem.TimeItemFFloat)
+                    thenaoatimeitem.TimeItem.TimeItemEEndTime = _aOATimeItemLink.TargetAOA.TimeItem.TimeItemEEndTime.AddTicks(_aOATimeItemLink.TargetAOA.TimeItem.TimeItemFFloat)
                     thenaoatimeitem.TimeItem.TimeItemPeriod = thenaoatimeitem.TimeItem.TimeItemEEndTime.Subtract(thenaoatimeitem.TimeItem.TimeItemEStarTime).Ticks
                     thenaoatimeitem.TimeItem.TimeItemLStarTime = thenaoatimeitem.TimeItem.TimeItemEStarTime
                     thenaoatimeitem.TimeItem.TimeItemLEndTime = thenaoatimeitem.TimeItem.TimeItemEEndTime
@@ -754,13 +754,13 @@ l:
                     AOATimeItemLinkLib.Remove(_aOATimeItemLink)
                     AOATimeItemLinkLib.AddLink(New AOATimeItemLink(_aOATimeItemLink.StartAOA, thenaoatimeitem, TimeItemLinkStyle.StopToStart))
 
-                    Dim CLinks As ArrayList = AOATimeItemLinkLib.GetAOATimeItemsFromStart(_aOATimeItemLink.TatgetAOA)
+                    Dim CLinks As ArrayList = AOATimeItemLinkLib.GetAOATimeItemsFromStart(_aOATimeItemLink.TargetAOA)
                     If CLinks.Count > 0 Then
                         For k As Integer = 0 To CLinks.Count - 1
                             AOATimeItemLinkLib.AddLink(New AOATimeItemLink(thenaoatimeitem, DirectCast(CLinks.Item(k), AOATimeItem), TimeItemLinkStyle.StopToStart))
                         Next k
                     Else
-                        thenaoatimeitem.NextMe = _aOATimeItemLink.TatgetAOA
+                        thenaoatimeitem.NextMe = _aOATimeItemLink.TargetAOA
                     End If
 
                     j = j - 1
@@ -790,7 +790,7 @@ l:
         For j As Integer = 0 To i
             If j > i Then Exit For
             sAOATimeItemLink = AOATimeItemLinkLib.Item(j)
-            ts = sAOATimeItemLink.TatgetAOA.TimeItem.TimeItemEStarTime.Subtract(sAOATimeItemLink.StartAOA.TimeItem.TimeItemEEndTime.AddTicks(sAOATimeItemLink.StartAOA.TimeItem.TimeItemFFloat)).Ticks
+            ts = sAOATimeItemLink.TargetAOA.TimeItem.TimeItemEStarTime.Subtract(sAOATimeItemLink.StartAOA.TimeItem.TimeItemEEndTime.AddTicks(sAOATimeItemLink.StartAOA.TimeItem.TimeItemFFloat)).Ticks
 
             ' When SortDummyLink removes the link, j and i are rolled back and the same slot is
             ' read again.
@@ -821,16 +821,16 @@ l:
                 ' Tag made positive before use.
                 If sAOATimeItemLink.Tag < 0 Then
                     Dim Aoa As AOATimeItem = sAOATimeItemLink.StartAOA
-                    sAOATimeItemLink.StartAOA = sAOATimeItemLink.TatgetAOA
-                    sAOATimeItemLink.TatgetAOA = Aoa
+                    sAOATimeItemLink.StartAOA = sAOATimeItemLink.TargetAOA
+                    sAOATimeItemLink.TargetAOA = Aoa
                     sAOATimeItemLink.Tag = System.Math.Abs(sAOATimeItemLink.Tag)
                 End If
                 Dim theTimeItem As New TimeItem(GanttPlan.ExcelGanttRows)
-                Dim IsoAOATimeItem As New AOATimeItem(theTimeItem, sAOATimeItemLink.TatgetAOA.AOATimeItems)
+                Dim IsoAOATimeItem As New AOATimeItem(theTimeItem, sAOATimeItemLink.TargetAOA.AOATimeItems)
                 theTimeItem.AOATimeItem = IsoAOATimeItem
                 IsoAOATimeItem.TimeItemProperty = AOATimeItemProperty.TimeActivity
                 IsoAOATimeItem.TimeItem.TimeItemEStarTime = sAOATimeItemLink.StartAOA.TimeItem.TimeItemEStarTime
-                IsoAOATimeItem.TimeItem.TimeItemEEndTime = sAOATimeItemLink.TatgetAOA.TimeItem.TimeItemEStarTime
+                IsoAOATimeItem.TimeItem.TimeItemEEndTime = sAOATimeItemLink.TargetAOA.TimeItem.TimeItemEStarTime
                 IsoAOATimeItem.TimeItem.TimeItemPeriod = IsoAOATimeItem.TimeItem.TimeItemEEndTime.Subtract(IsoAOATimeItem.TimeItem.TimeItemEStarTime).Ticks
                 IsoAOATimeItem.TimeItem.TimeItemLStarTime = IsoAOATimeItem.TimeItem.TimeItemEStarTime
                 IsoAOATimeItem.TimeItem.TimeItemLEndTime = IsoAOATimeItem.TimeItem.TimeItemEEndTime
@@ -839,10 +839,10 @@ l:
                 ' A span of one second (10,000,000 ticks) or less gets no time activity. The
                 ' target itself stands in, so the point owners set below apply to the target.
                 If IsoAOATimeItem.TimeItem.TimeItemPeriod <= 10000000 Then
-                    IsoAOATimeItem = sAOATimeItemLink.TatgetAOA
+                    IsoAOATimeItem = sAOATimeItemLink.TargetAOA
                 Else
-                    sAOATimeItemLink.TatgetAOA.AOATimeItems.AddItem(IsoAOATimeItem)
-                    AOATimeItemLinkLib.AddLink(New AOATimeItemLink(IsoAOATimeItem, sAOATimeItemLink.TatgetAOA, TimeItemLinkStyle.StopToStart))
+                    sAOATimeItemLink.TargetAOA.AOATimeItems.AddItem(IsoAOATimeItem)
+                    AOATimeItemLinkLib.AddLink(New AOATimeItemLink(IsoAOATimeItem, sAOATimeItemLink.TargetAOA, TimeItemLinkStyle.StopToStart))
                 End If
                 AOATimeItemLinkLib.Remove(sAOATimeItemLink)
                 ' This is checked after Remove. An item whose only link was this one now has none
@@ -850,13 +850,13 @@ l:
                 If Not AOATimeItemLinkLib.isExistTimeItem(sAOATimeItemLink.StartAOA) Then
                     EndHeadPoints.Add(sAOATimeItemLink.StartAOA)
                 End If
-                If Not AOATimeItemLinkLib.isExistTimeItem(sAOATimeItemLink.TatgetAOA) Then EndHeadPoints.Add(sAOATimeItemLink.TatgetAOA)
+                If Not AOATimeItemLinkLib.isExistTimeItem(sAOATimeItemLink.TargetAOA) Then EndHeadPoints.Add(sAOATimeItemLink.TargetAOA)
                 ' The item is queued so that LinkFrontHeadPoint later copies to it the
                 ' predecessors of the item named in HeadPoint.AOATimeItem, which the next line
                 ' sets to the start item.
                 FrontHeadPoints.Add(IsoAOATimeItem)
                 IsoAOATimeItem.HeadPoint.AOATimeItem = sAOATimeItemLink.StartAOA
-                IsoAOATimeItem.EndPoint.AOATimeItem = sAOATimeItemLink.TatgetAOA
+                IsoAOATimeItem.EndPoint.AOATimeItem = sAOATimeItemLink.TargetAOA
 
             Case TimeItemLinkStyle.StartToStart
                 Dim __thetimeitem As TimeItem = New TimeItem(GanttPlan.ExcelGanttRows)
@@ -864,7 +864,7 @@ l:
                 __thetimeitem.AOATimeItem = Naoatimeitem
                 Naoatimeitem.TimeItemProperty = AOATimeItemProperty.TimeActivity
                 Naoatimeitem.TimeItem.TimeItemEStarTime = sAOATimeItemLink.StartAOA.TimeItem.TimeItemEStarTime
-                Naoatimeitem.TimeItem.TimeItemEEndTime = sAOATimeItemLink.TatgetAOA.TimeItem.TimeItemEEndTime.AddTicks(sAOATimeItemLink.TatgetAOA.TimeItem.TimeItemFFloat)
+                Naoatimeitem.TimeItem.TimeItemEEndTime = sAOATimeItemLink.TargetAOA.TimeItem.TimeItemEEndTime.AddTicks(sAOATimeItemLink.TargetAOA.TimeItem.TimeItemFFloat)
                 Naoatimeitem.TimeItem.TimeItemPeriod = Naoatimeitem.TimeItem.TimeItemEEndTime.Subtract(Naoatimeitem.TimeItem.TimeItemEStarTime).Ticks
                 Naoatimeitem.TimeItem.TimeItemLStarTime = Naoatimeitem.TimeItem.TimeItemEStarTime
                 Naoatimeitem.TimeItem.TimeItemLEndTime = Naoatimeitem.TimeItem.TimeItemEEndTime
@@ -874,9 +874,9 @@ l:
                 ' free float to the former start's early start, and the link is handled again.
                 If Naoatimeitem.TimeItem.TimeItemPeriod <= 10000000 Then
                     Dim tAOA As AOATimeItem = sAOATimeItemLink.StartAOA
-                    sAOATimeItemLink.StartAOA = sAOATimeItemLink.TatgetAOA
-                    sAOATimeItemLink.TatgetAOA = tAOA
-                    sAOATimeItemLink.Tag = sAOATimeItemLink.TatgetAOA.TimeItem.TimeItemEStarTime.Subtract(sAOATimeItemLink.StartAOA.TimeItem.TimeItemEEndTime.AddTicks(sAOATimeItemLink.StartAOA.TimeItem.TimeItemFFloat)).Ticks
+                    sAOATimeItemLink.StartAOA = sAOATimeItemLink.TargetAOA
+                    sAOATimeItemLink.TargetAOA = tAOA
+                    sAOATimeItemLink.Tag = sAOATimeItemLink.TargetAOA.TimeItem.TimeItemEStarTime.Subtract(sAOATimeItemLink.StartAOA.TimeItem.TimeItemEEndTime.AddTicks(sAOATimeItemLink.StartAOA.TimeItem.TimeItemFFloat)).Ticks
                     sAOATimeItemLink.LinkStyle = TimeItemLinkStyle.StopToStart
                     Call SortDummyLink(sAOATimeItemLink)
                     Exit Select
@@ -889,7 +889,7 @@ l:
                 If Not AOATimeItemLinkLib.isExistTimeItem(sAOATimeItemLink.StartAOA) Then
                     EndHeadPoints.Add(sAOATimeItemLink.StartAOA)
                 End If
-                If Not AOATimeItemLinkLib.isExistTimeItem(sAOATimeItemLink.TatgetAOA) Then EndHeadPoints.Add(sAOATimeItemLink.TatgetAOA)
+                If Not AOATimeItemLinkLib.isExistTimeItem(sAOATimeItemLink.TargetAOA) Then EndHeadPoints.Add(sAOATimeItemLink.TargetAOA)
 
                 FrontHeadPoints.Add(Naoatimeitem)
 
@@ -900,22 +900,22 @@ l:
                 Naoatimeitem.HeadPoint.AOATimeItem = sAOATimeItemLink.StartAOA
 
                 FrontEndPoints.Add(Naoatimeitem)
-                Naoatimeitem.EndPoint = sAOATimeItemLink.TatgetAOA.EndPoint
-                Naoatimeitem.EndPoint.AOATimeItem = sAOATimeItemLink.TatgetAOA
+                Naoatimeitem.EndPoint = sAOATimeItemLink.TargetAOA.EndPoint
+                Naoatimeitem.EndPoint.AOATimeItem = sAOATimeItemLink.TargetAOA
 
             Case TimeItemLinkStyle.StopToStart
                 ' The same gap rule applies as in SortAOATimeItemLinks. Above 1.1 s a bridging
                 ' time activity is chained in; an overlap of 0.1 s or more is recast below;
                 ' anything in between leaves the link unchanged.
-                Dim ts As Long = sAOATimeItemLink.TatgetAOA.TimeItem.TimeItemEStarTime.Subtract(sAOATimeItemLink.StartAOA.TimeItem.TimeItemEEndTime.AddTicks(sAOATimeItemLink.StartAOA.TimeItem.TimeItemFFloat)).Ticks
+                Dim ts As Long = sAOATimeItemLink.TargetAOA.TimeItem.TimeItemEStarTime.Subtract(sAOATimeItemLink.StartAOA.TimeItem.TimeItemEEndTime.AddTicks(sAOATimeItemLink.StartAOA.TimeItem.TimeItemFFloat)).Ticks
                 If ts > 11000000 Then
                     Dim _thetimeitem As New TimeItem(GanttPlan.ExcelGanttRows)
-                    Dim thenaoatimeitem As New AOATimeItem(_thetimeitem, sAOATimeItemLink.TatgetAOA.AOATimeItems)
+                    Dim thenaoatimeitem As New AOATimeItem(_thetimeitem, sAOATimeItemLink.TargetAOA.AOATimeItems)
                     _thetimeitem.AOATimeItem = thenaoatimeitem
-                    sAOATimeItemLink.TatgetAOA.AOATimeItems.AddItem(thenaoatimeitem)
+                    sAOATimeItemLink.TargetAOA.AOATimeItems.AddItem(thenaoatimeitem)
                     thenaoatimeitem.TimeItemProperty = AOATimeItemProperty.TimeActivity
                     thenaoatimeitem.TimeItem.TimeItemEStarTime = sAOATimeItemLink.StartAOA.TimeItem.TimeItemEEndTime.AddTicks(sAOATimeItemLink.StartAOA.TimeItem.TimeItemFFloat)
-                    thenaoatimeitem.TimeItem.TimeItemEEndTime = sAOATimeItemLink.TatgetAOA.TimeItem.TimeItemEStarTime
+                    thenaoatimeitem.TimeItem.TimeItemEEndTime = sAOATimeItemLink.TargetAOA.TimeItem.TimeItemEStarTime
                     thenaoatimeitem.TimeItem.TimeItemPeriod = thenaoatimeitem.TimeItem.TimeItemEEndTime.Subtract(thenaoatimeitem.TimeItem.TimeItemEStarTime).Ticks
                     thenaoatimeitem.TimeItem.TimeItemLStarTime = thenaoatimeitem.TimeItem.TimeItemEStarTime
                     thenaoatimeitem.TimeItem.TimeItemLEndTime = thenaoatimeitem.TimeItem.TimeItemEEndTime
@@ -924,16 +924,16 @@ l:
 
                     AOATimeItemLinkLib.Remove(sAOATimeItemLink)
                     AOATimeItemLinkLib.AddLink(New AOATimeItemLink(sAOATimeItemLink.StartAOA, thenaoatimeitem, TimeItemLinkStyle.StopToStart))
-                    AOATimeItemLinkLib.AddLink(New AOATimeItemLink(thenaoatimeitem, sAOATimeItemLink.TatgetAOA, TimeItemLinkStyle.StopToStart))
+                    AOATimeItemLinkLib.AddLink(New AOATimeItemLink(thenaoatimeitem, sAOATimeItemLink.TargetAOA, TimeItemLinkStyle.StopToStart))
                 ElseIf ts <= -1000000 Then
-                    If sAOATimeItemLink.TatgetAOA.TimeItem.TimeItemEStarTime >= sAOATimeItemLink.StartAOA.TimeItem.TimeItemEEndTime.AddTicks(sAOATimeItemLink.StartAOA.TimeItem.TimeItemFFloat) Then
-                        sAOATimeItemLink.Tag = sAOATimeItemLink.TatgetAOA.TimeItem.TimeItemEStarTime.Subtract(sAOATimeItemLink.StartAOA.TimeItem.TimeItemLEndTime.AddTicks(sAOATimeItemLink.StartAOA.TimeItem.TimeItemFFloat)).Ticks
+                    If sAOATimeItemLink.TargetAOA.TimeItem.TimeItemEStarTime >= sAOATimeItemLink.StartAOA.TimeItem.TimeItemEEndTime.AddTicks(sAOATimeItemLink.StartAOA.TimeItem.TimeItemFFloat) Then
+                        sAOATimeItemLink.Tag = sAOATimeItemLink.TargetAOA.TimeItem.TimeItemEStarTime.Subtract(sAOATimeItemLink.StartAOA.TimeItem.TimeItemLEndTime.AddTicks(sAOATimeItemLink.StartAOA.TimeItem.TimeItemFFloat)).Ticks
                         Call SortDummyLink(sAOATimeItemLink)
                     Else
                         ' The overlap is recast as start-to-start, with Tag set to the start's
                         ' early start minus the target's early start, and processed again.
                         sAOATimeItemLink.LinkStyle = TimeItemLinkStyle.StartToStart
-                        sAOATimeItemLink.Tag = sAOATimeItemLink.StartAOA.TimeItem.TimeItemEStarTime.Subtract(sAOATimeItemLink.TatgetAOA.TimeItem.TimeItemEStarTime).Ticks
+                        sAOATimeItemLink.Tag = sAOATimeItemLink.StartAOA.TimeItem.TimeItemEStarTime.Subtract(sAOATimeItemLink.TargetAOA.TimeItem.TimeItemEStarTime).Ticks
                         Call SortDummyLink(sAOATimeItemLink)
                     End If
                 End If
@@ -947,7 +947,7 @@ l:
                 __thetimeitem.AOATimeItem = Naoatimeitem
                 Naoatimeitem.TimeItemProperty = AOATimeItemProperty.TimeActivity
                 Naoatimeitem.TimeItem.TimeItemEStarTime = sAOATimeItemLink.StartAOA.TimeItem.TimeItemEEndTime.AddTicks(sAOATimeItemLink.StartAOA.TimeItem.TimeItemFFloat)
-                Naoatimeitem.TimeItem.TimeItemEEndTime = sAOATimeItemLink.TatgetAOA.TimeItem.TimeItemEEndTime.AddTicks(sAOATimeItemLink.TatgetAOA.TimeItem.TimeItemFFloat)
+                Naoatimeitem.TimeItem.TimeItemEEndTime = sAOATimeItemLink.TargetAOA.TimeItem.TimeItemEEndTime.AddTicks(sAOATimeItemLink.TargetAOA.TimeItem.TimeItemFFloat)
                 Naoatimeitem.TimeItem.TimeItemPeriod = Naoatimeitem.TimeItem.TimeItemEEndTime.Subtract(Naoatimeitem.TimeItem.TimeItemEStarTime).Ticks
                 Naoatimeitem.TimeItem.TimeItemLStarTime = Naoatimeitem.TimeItem.TimeItemEStarTime
                 Naoatimeitem.TimeItem.TimeItemLEndTime = Naoatimeitem.TimeItem.TimeItemEEndTime
@@ -959,8 +959,8 @@ l:
                 ' 15:00 to 17:00 from the former target.
                 If Naoatimeitem.TimeItem.TimeItemPeriod < 0 Then
                     Dim tAOA As AOATimeItem = sAOATimeItemLink.StartAOA
-                    sAOATimeItemLink.StartAOA = sAOATimeItemLink.TatgetAOA
-                    sAOATimeItemLink.TatgetAOA = tAOA
+                    sAOATimeItemLink.StartAOA = sAOATimeItemLink.TargetAOA
+                    sAOATimeItemLink.TargetAOA = tAOA
                     sAOATimeItemLink.Tag = System.Math.Abs(sAOATimeItemLink.Tag)
 
                     Dim t As Date = Naoatimeitem.TimeItem.TimeItemEStarTime
@@ -976,7 +976,7 @@ l:
 
                 '还要建立连接的连表
                 If Not AOATimeItemLinkLib.isExistTimeItem(sAOATimeItemLink.StartAOA) Then EndHeadPoints.Add(sAOATimeItemLink.StartAOA)
-                If Not AOATimeItemLinkLib.isExistTimeItem(sAOATimeItemLink.TatgetAOA) Then EndHeadPoints.Add(sAOATimeItemLink.TatgetAOA)
+                If Not AOATimeItemLinkLib.isExistTimeItem(sAOATimeItemLink.TargetAOA) Then EndHeadPoints.Add(sAOATimeItemLink.TargetAOA)
 
                 ' A zero period gets no time activity. The start item itself is then queued in
                 ' FrontEndPoints and is linked to the target's successors later.
@@ -989,10 +989,10 @@ l:
                     FrontEndPoints.Add(Naoatimeitem)
                     ' EndPoint.AOATimeItem names the item whose successors LinkFrontEndPoint will
                     ' copy.
-                    Naoatimeitem.EndPoint.AOATimeItem = sAOATimeItemLink.TatgetAOA
+                    Naoatimeitem.EndPoint.AOATimeItem = sAOATimeItemLink.TargetAOA
                 Else
                     FrontEndPoints.Add(sAOATimeItemLink.StartAOA)
-                    sAOATimeItemLink.StartAOA.EndPoint.AOATimeItem = sAOATimeItemLink.TatgetAOA
+                    sAOATimeItemLink.StartAOA.EndPoint.AOATimeItem = sAOATimeItemLink.TargetAOA
                 End If
 
         End Select
@@ -1059,7 +1059,7 @@ l:
 
         Dim CLinks As ArrayList = AOATimeItemLinkLib.GetLinksFromStart(a.EndPoint.AOATimeItem)
         For i As Integer = 0 To CLinks.Count - 1
-            AOATimeItemLinkLib.AddLink(New AOATimeItemLink(a, DirectCast(CLinks.Item(i), AOATimeItemLink).TatgetAOA, TimeItemLinkStyle.StopToStart))
+            AOATimeItemLinkLib.AddLink(New AOATimeItemLink(a, DirectCast(CLinks.Item(i), AOATimeItemLink).TargetAOA, TimeItemLinkStyle.StopToStart))
         Next i
 
         FrontEndPoints.Remove(a)
@@ -1083,18 +1083,18 @@ l:
 
                 If a.Tag < 0 Then
                     Dim __Ti As AOATimeItem = a.StartAOA
-                    a.StartAOA = a.TatgetAOA
-                    a.TatgetAOA = __Ti
+                    a.StartAOA = a.TargetAOA
+                    a.TargetAOA = __Ti
                     a.Tag = System.Math.Abs(a.Tag)
                 End If
 
                 __thetimeitem = New TimeItem(GanttPlan.ExcelGanttRows)
-                Nnaoatimeitem = New AOATimeItem(__thetimeitem, a.TatgetAOA.AOATimeItems)
+                Nnaoatimeitem = New AOATimeItem(__thetimeitem, a.TargetAOA.AOATimeItems)
                 __thetimeitem.AOATimeItem = Nnaoatimeitem
 
                 Nnaoatimeitem.TimeItemProperty = AOATimeItemProperty.TimeActivity
                 Nnaoatimeitem.TimeItem.TimeItemEStarTime = a.StartAOA.TimeItem.TimeItemEStarTime
-                Nnaoatimeitem.TimeItem.TimeItemEEndTime = a.TatgetAOA.TimeItem.TimeItemEStarTime
+                Nnaoatimeitem.TimeItem.TimeItemEEndTime = a.TargetAOA.TimeItem.TimeItemEStarTime
                 Nnaoatimeitem.TimeItem.TimeItemPeriod = Nnaoatimeitem.TimeItem.TimeItemEEndTime.Subtract(Nnaoatimeitem.TimeItem.TimeItemEStarTime).Ticks
                 Nnaoatimeitem.TimeItem.TimeItemLStarTime = Nnaoatimeitem.TimeItem.TimeItemEStarTime
                 Nnaoatimeitem.TimeItem.TimeItemLEndTime = Nnaoatimeitem.TimeItem.TimeItemEEndTime
@@ -1102,10 +1102,10 @@ l:
 
                 ' With equal times no time activity is made, and the target stands in for it.
                 If Nnaoatimeitem.TimeItem.TimeItemEStarTime = Nnaoatimeitem.TimeItem.TimeItemEEndTime Then
-                    Nnaoatimeitem = a.TatgetAOA
+                    Nnaoatimeitem = a.TargetAOA
                 Else
-                    a.TatgetAOA.AOATimeItems.AddItem(Nnaoatimeitem)
-                    AOATimeItemLinkLib.AddLink(New AOATimeItemLink(Nnaoatimeitem, a.TatgetAOA, TimeItemLinkStyle.StopToStart))
+                    a.TargetAOA.AOATimeItems.AddItem(Nnaoatimeitem)
+                    AOATimeItemLinkLib.AddLink(New AOATimeItemLink(Nnaoatimeitem, a.TargetAOA, TimeItemLinkStyle.StopToStart))
                 End If
 
                 AOATimeItemLinkLib.Remove(a)
@@ -1124,9 +1124,9 @@ l:
                 ' finish-to-start and handed to SortDummyLink.
                 If a.Tag <= 0 Then
                     Dim __Ti As AOATimeItem = a.StartAOA
-                    a.StartAOA = a.TatgetAOA
-                    a.TatgetAOA = __Ti
-                    a.Tag = a.TatgetAOA.TimeItem.TimeItemEStarTime.Subtract(a.StartAOA.TimeItem.TimeItemEEndTime.AddTicks(a.StartAOA.TimeItem.TimeItemFFloat)).Ticks
+                    a.StartAOA = a.TargetAOA
+                    a.TargetAOA = __Ti
+                    a.Tag = a.TargetAOA.TimeItem.TimeItemEStarTime.Subtract(a.StartAOA.TimeItem.TimeItemEEndTime.AddTicks(a.StartAOA.TimeItem.TimeItemFFloat)).Ticks
                     a.LinkStyle = TimeItemLinkStyle.StopToStart
                     Call SortDummyLink(a)
                     Exit Select
@@ -1138,7 +1138,7 @@ l:
                 a.StartAOA.AOATimeItems.AddItem(Nnaoatimeitem1)
                 Nnaoatimeitem1.TimeItemProperty = AOATimeItemProperty.TimeActivity
                 Nnaoatimeitem1.TimeItem.TimeItemEStarTime = a.StartAOA.TimeItem.TimeItemEStarTime
-                Nnaoatimeitem1.TimeItem.TimeItemEEndTime = a.TatgetAOA.TimeItem.TimeItemEEndTime.AddTicks(a.TatgetAOA.TimeItem.TimeItemFFloat)
+                Nnaoatimeitem1.TimeItem.TimeItemEEndTime = a.TargetAOA.TimeItem.TimeItemEEndTime.AddTicks(a.TargetAOA.TimeItem.TimeItemFFloat)
                 Nnaoatimeitem1.TimeItem.TimeItemPeriod = Nnaoatimeitem1.TimeItem.TimeItemEEndTime.Subtract(Nnaoatimeitem1.TimeItem.TimeItemEStarTime).Ticks
                 Nnaoatimeitem1.TimeItem.TimeItemLStarTime = Nnaoatimeitem1.TimeItem.TimeItemEStarTime
                 Nnaoatimeitem1.TimeItem.TimeItemLEndTime = Nnaoatimeitem1.TimeItem.TimeItemEEndTime
@@ -1155,7 +1155,7 @@ l:
                     Nnaoatimeitem1.HeadPoint = a.StartAOA.HeadPoint
                 End If
 
-                CLinks = AOATimeItemLinkLib.GetLinksFromStart(a.TatgetAOA)
+                CLinks = AOATimeItemLinkLib.GetLinksFromStart(a.TargetAOA)
                 For i As Integer = 0 To CLinks.Count - 1
                     ' The target's outgoing links that are not finish-to-start, or are
                     ' finish-to-start with an absolute Tag over 11,000,000 ticks, are rewritten
@@ -1165,26 +1165,26 @@ l:
                     End If
                 Next i
 
-                CLinks = AOATimeItemLinkLib.GetAOATimeItemsFromStart(a.TatgetAOA)
+                CLinks = AOATimeItemLinkLib.GetAOATimeItemsFromStart(a.TargetAOA)
                 If CLinks.Count > 0 Then
                     For i As Integer = 0 To CLinks.Count - 1
                         AOATimeItemLinkLib.AddLink(New AOATimeItemLink(Nnaoatimeitem1, DirectCast(CLinks.Item(i), AOATimeItem), TimeItemLinkStyle.StopToStart))
                     Next i
                 Else
-                    Nnaoatimeitem1.EndPoint.AOATimeItem = a.TatgetAOA
-                    Nnaoatimeitem1.EndPoint = a.TatgetAOA.EndPoint
+                    Nnaoatimeitem1.EndPoint.AOATimeItem = a.TargetAOA
+                    Nnaoatimeitem1.EndPoint = a.TargetAOA.EndPoint
                 End If
 
             Case TimeItemLinkStyle.StopToStart
-                ctl = a.TatgetAOA.TimeItem.TimeItemEStarTime.Subtract(a.StartAOA.TimeItem.TimeItemEEndTime.AddTicks(a.StartAOA.TimeItem.TimeItemFFloat)).Ticks
+                ctl = a.TargetAOA.TimeItem.TimeItemEStarTime.Subtract(a.StartAOA.TimeItem.TimeItemEEndTime.AddTicks(a.StartAOA.TimeItem.TimeItemFFloat)).Ticks
                 If ctl > 11000000 Then
                     Dim _thetimeitem As New TimeItem(GanttPlan.ExcelGanttRows)
-                    Dim thenaoatimeitem As New AOATimeItem(_thetimeitem, a.TatgetAOA.AOATimeItems)
+                    Dim thenaoatimeitem As New AOATimeItem(_thetimeitem, a.TargetAOA.AOATimeItems)
                     _thetimeitem.AOATimeItem = thenaoatimeitem
-                    a.TatgetAOA.AOATimeItems.AddItem(thenaoatimeitem)
+                    a.TargetAOA.AOATimeItems.AddItem(thenaoatimeitem)
                     thenaoatimeitem.TimeItemProperty = AOATimeItemProperty.TimeActivity
                     thenaoatimeitem.TimeItem.TimeItemEStarTime = a.StartAOA.TimeItem.TimeItemEEndTime.AddTicks(a.StartAOA.TimeItem.TimeItemFFloat)
-                    thenaoatimeitem.TimeItem.TimeItemEEndTime = a.TatgetAOA.TimeItem.TimeItemEStarTime
+                    thenaoatimeitem.TimeItem.TimeItemEEndTime = a.TargetAOA.TimeItem.TimeItemEStarTime
                     thenaoatimeitem.TimeItem.TimeItemPeriod = thenaoatimeitem.TimeItem.TimeItemEEndTime.Subtract(thenaoatimeitem.TimeItem.TimeItemEStarTime).Ticks
                     thenaoatimeitem.TimeItem.TimeItemLStarTime = thenaoatimeitem.TimeItem.TimeItemEStarTime
                     thenaoatimeitem.TimeItem.TimeItemLEndTime = thenaoatimeitem.TimeItem.TimeItemEEndTime
@@ -1193,22 +1193,22 @@ l:
                     AOATimeItemLinkLib.Remove(a)
 
                     AOATimeItemLinkLib.AddLink(New AOATimeItemLink(a.StartAOA, thenaoatimeitem, TimeItemLinkStyle.StopToStart))
-                    AOATimeItemLinkLib.AddLink(New AOATimeItemLink(thenaoatimeitem, a.TatgetAOA, TimeItemLinkStyle.StopToStart))
+                    AOATimeItemLinkLib.AddLink(New AOATimeItemLink(thenaoatimeitem, a.TargetAOA, TimeItemLinkStyle.StopToStart))
 
                 ElseIf a.Tag <= -1000000 Then
-                    If a.TatgetAOA.TimeItem.TimeItemEStarTime >= a.StartAOA.TimeItem.TimeItemLEndTime Then
+                    If a.TargetAOA.TimeItem.TimeItemEStarTime >= a.StartAOA.TimeItem.TimeItemLEndTime Then
                         Exit Select
                     End If
                     a.LinkStyle = TimeItemLinkStyle.StartToStart
-                    a.Tag = a.StartAOA.TimeItem.TimeItemEStarTime.Subtract(a.TatgetAOA.TimeItem.TimeItemEStarTime).Ticks
+                    a.Tag = a.StartAOA.TimeItem.TimeItemEStarTime.Subtract(a.TargetAOA.TimeItem.TimeItemEStarTime).Ticks
                     Call SortDummyLink(a)
                 End If
 
             Case TimeItemLinkStyle.StopToStop
                 If a.Tag < 0 Then
                     Dim tAOA As AOATimeItem = a.StartAOA
-                    a.StartAOA = a.TatgetAOA
-                    a.TatgetAOA = tAOA
+                    a.StartAOA = a.TargetAOA
+                    a.TargetAOA = tAOA
                     a.Tag = System.Math.Abs(a.Tag)
                 End If
 
@@ -1218,7 +1218,7 @@ l:
                 a.StartAOA.AOATimeItems.AddItem(Nnaoatimeitem2)
                 Nnaoatimeitem2.TimeItemProperty = AOATimeItemProperty.TimeActivity
                 Nnaoatimeitem2.TimeItem.TimeItemEStarTime = a.StartAOA.TimeItem.TimeItemEEndTime.AddTicks(a.StartAOA.TimeItem.TimeItemFFloat)
-                Nnaoatimeitem2.TimeItem.TimeItemEEndTime = a.TatgetAOA.TimeItem.TimeItemEEndTime.AddTicks(a.TatgetAOA.TimeItem.TimeItemFFloat)
+                Nnaoatimeitem2.TimeItem.TimeItemEEndTime = a.TargetAOA.TimeItem.TimeItemEEndTime.AddTicks(a.TargetAOA.TimeItem.TimeItemFFloat)
                 Nnaoatimeitem2.TimeItem.TimeItemPeriod = Nnaoatimeitem2.TimeItem.TimeItemEEndTime.Subtract(Nnaoatimeitem2.TimeItem.TimeItemEStarTime).Ticks
                 Nnaoatimeitem2.TimeItem.TimeItemLStarTime = Nnaoatimeitem2.TimeItem.TimeItemEStarTime
                 Nnaoatimeitem2.TimeItem.TimeItemLEndTime = Nnaoatimeitem2.TimeItem.TimeItemEEndTime
@@ -1227,7 +1227,7 @@ l:
                 AOATimeItemLinkLib.Remove(a)
                 AOATimeItemLinkLib.AddLink(New AOATimeItemLink(a.StartAOA, Nnaoatimeitem2, TimeItemLinkStyle.StopToStart))
 
-                CLinks = AOATimeItemLinkLib.GetLinksFromStart(a.TatgetAOA)
+                CLinks = AOATimeItemLinkLib.GetLinksFromStart(a.TargetAOA)
 
                 For i As Integer = 0 To CLinks.Count - 1
                     ' Here the lag test is on Tag itself, not on its absolute value.
@@ -1237,14 +1237,14 @@ l:
                     End If
                 Next i
 
-                CLinks = AOATimeItemLinkLib.GetAOATimeItemsFromStart(a.TatgetAOA)
+                CLinks = AOATimeItemLinkLib.GetAOATimeItemsFromStart(a.TargetAOA)
                 If CLinks.Count > 0 Then
                     For i As Integer = 0 To CLinks.Count - 1
                         AOATimeItemLinkLib.AddLink(New AOATimeItemLink(Nnaoatimeitem2, DirectCast(CLinks.Item(i), AOATimeItem), TimeItemLinkStyle.StopToStart))
                     Next i
                 Else
-                    Nnaoatimeitem2.EndPoint.AOATimeItem = a.TatgetAOA
-                    Nnaoatimeitem2.EndPoint = a.TatgetAOA.EndPoint
+                    Nnaoatimeitem2.EndPoint.AOATimeItem = a.TargetAOA
+                    Nnaoatimeitem2.EndPoint = a.TargetAOA.EndPoint
                 End If
 
         End Select
@@ -1268,7 +1268,7 @@ l:
                 If DirectCast(s.Item(j), TimeItemRelation).TimeItemLinkStyle = TimeItemLinkStyle.StartToStart _
                     AndAlso DirectCast(s.Item(j), TimeItemRelation).Start.TimeItemEEndTime < DirectCast(s.Item(j), TimeItemRelation).Target.TimeItemEStarTime Then
                     DirectCast(s.Item(j), AOATimeItemLink).LinkStyle = TimeItemLinkStyle.StopToStart
-                    DirectCast(s.Item(j), AOATimeItemLink).Tag = DirectCast(s.Item(j), AOATimeItemLink).TatgetAOA.TimeItem.TimeItemEStarTime.Subtract(DirectCast(s.Item(j), AOATimeItemLink).StartAOA.TimeItem.TimeItemEEndTime).Ticks
+                    DirectCast(s.Item(j), AOATimeItemLink).Tag = DirectCast(s.Item(j), AOATimeItemLink).TargetAOA.TimeItem.TimeItemEStarTime.Subtract(DirectCast(s.Item(j), AOATimeItemLink).StartAOA.TimeItem.TimeItemEEndTime).Ticks
 
                 End If
             Next j
@@ -1298,11 +1298,11 @@ l:
                 ' as finish-to-start, with Tag set to that gap in ticks. Otherwise the target's
                 ' early start becomes a split time.
                 If DirectCast(a1.Item(j), AOATimeItemLink).LinkStyle = TimeItemLinkStyle.StartToStart Then
-                    If DirectCast(a1.Item(j), AOATimeItemLink).StartAOA.TimeItem.TimeItemEEndTime < DirectCast(a1.Item(j), AOATimeItemLink).TatgetAOA.TimeItem.TimeItemEStarTime Then
+                    If DirectCast(a1.Item(j), AOATimeItemLink).StartAOA.TimeItem.TimeItemEEndTime < DirectCast(a1.Item(j), AOATimeItemLink).TargetAOA.TimeItem.TimeItemEStarTime Then
                         DirectCast(a1.Item(j), AOATimeItemLink).LinkStyle = TimeItemLinkStyle.StopToStart
-                        DirectCast(a1.Item(j), AOATimeItemLink).Tag = DirectCast(a1.Item(j), AOATimeItemLink).TatgetAOA.TimeItem.TimeItemEStarTime.Subtract(DirectCast(a1.Item(j), AOATimeItemLink).StartAOA.TimeItem.TimeItemEEndTime).Ticks
-                    ElseIf tf.IndexOf(DirectCast(a1.Item(j), AOATimeItemLink).TatgetAOA.TimeItem.TimeItemEStarTime) < 0 Then
-                        tf.Add(DirectCast(a1.Item(j), AOATimeItemLink).TatgetAOA.TimeItem.TimeItemEStarTime)
+                        DirectCast(a1.Item(j), AOATimeItemLink).Tag = DirectCast(a1.Item(j), AOATimeItemLink).TargetAOA.TimeItem.TimeItemEStarTime.Subtract(DirectCast(a1.Item(j), AOATimeItemLink).StartAOA.TimeItem.TimeItemEEndTime).Ticks
+                    ElseIf tf.IndexOf(DirectCast(a1.Item(j), AOATimeItemLink).TargetAOA.TimeItem.TimeItemEStarTime) < 0 Then
+                        tf.Add(DirectCast(a1.Item(j), AOATimeItemLink).TargetAOA.TimeItem.TimeItemEStarTime)
                     End If
                 End If
             Next j
@@ -1310,15 +1310,15 @@ l:
             '抵达该节点的连接时间
             For q As Integer = 0 To b1.Count - 1
                 If DirectCast(b1.Item(q), AOATimeItemLink).LinkStyle = TimeItemLinkStyle.StartToStop Then
-                    If DirectCast(b1.Item(q), AOATimeItemLink).StartAOA.TimeItem.TimeItemEStarTime < DirectCast(b1.Item(q), AOATimeItemLink).TatgetAOA.TimeItem.TimeItemEStarTime Then
-                        If DirectCast(b1.Item(q), AOATimeItemLink).StartAOA.TimeItem.TimeItemEEndTime > DirectCast(b1.Item(q), AOATimeItemLink).TatgetAOA.TimeItem.TimeItemEStarTime Then
+                    If DirectCast(b1.Item(q), AOATimeItemLink).StartAOA.TimeItem.TimeItemEStarTime < DirectCast(b1.Item(q), AOATimeItemLink).TargetAOA.TimeItem.TimeItemEStarTime Then
+                        If DirectCast(b1.Item(q), AOATimeItemLink).StartAOA.TimeItem.TimeItemEEndTime > DirectCast(b1.Item(q), AOATimeItemLink).TargetAOA.TimeItem.TimeItemEStarTime Then
                             DirectCast(b1.Item(q), AOATimeItemLink).LinkStyle = TimeItemLinkStyle.StartToStart
-                            DirectCast(b1.Item(q), AOATimeItemLink).Tag = DirectCast(b1.Item(q), AOATimeItemLink).TatgetAOA.TimeItem.TimeItemEStarTime.Subtract(DirectCast(b1.Item(q), AOATimeItemLink).StartAOA.TimeItem.TimeItemEStarTime).Ticks
-                            tf.Add(DirectCast(b1.Item(q), AOATimeItemLink).TatgetAOA.TimeItem.TimeItemEStarTime)
+                            DirectCast(b1.Item(q), AOATimeItemLink).Tag = DirectCast(b1.Item(q), AOATimeItemLink).TargetAOA.TimeItem.TimeItemEStarTime.Subtract(DirectCast(b1.Item(q), AOATimeItemLink).StartAOA.TimeItem.TimeItemEStarTime).Ticks
+                            tf.Add(DirectCast(b1.Item(q), AOATimeItemLink).TargetAOA.TimeItem.TimeItemEStarTime)
 
                         Else
                             DirectCast(b1.Item(q), AOATimeItemLink).LinkStyle = TimeItemLinkStyle.StopToStart
-                            DirectCast(b1.Item(q), AOATimeItemLink).Tag = DirectCast(b1.Item(q), AOATimeItemLink).TatgetAOA.TimeItem.TimeItemEStarTime.Subtract(DirectCast(b1.Item(q), AOATimeItemLink).StartAOA.TimeItem.TimeItemEEndTime).Ticks
+                            DirectCast(b1.Item(q), AOATimeItemLink).Tag = DirectCast(b1.Item(q), AOATimeItemLink).TargetAOA.TimeItem.TimeItemEStarTime.Subtract(DirectCast(b1.Item(q), AOATimeItemLink).StartAOA.TimeItem.TimeItemEEndTime).Ticks
 
                         End If
                     ElseIf tf.IndexOf(DirectCast(b1.Item(q), AOATimeItemLink).StartAOA.TimeItem.TimeItemEStarTime) < 0 Then
@@ -1327,9 +1327,9 @@ l:
                 End If
 
                 If DirectCast(b1.Item(q), AOATimeItemLink).LinkStyle = TimeItemLinkStyle.StopToStop Then
-                    If DirectCast(b1.Item(q), AOATimeItemLink).StartAOA.TimeItem.TimeItemEEndTime < DirectCast(b1.Item(q), AOATimeItemLink).TatgetAOA.TimeItem.TimeItemEStarTime Then
+                    If DirectCast(b1.Item(q), AOATimeItemLink).StartAOA.TimeItem.TimeItemEEndTime < DirectCast(b1.Item(q), AOATimeItemLink).TargetAOA.TimeItem.TimeItemEStarTime Then
                         DirectCast(b1.Item(q), AOATimeItemLink).LinkStyle = TimeItemLinkStyle.StopToStart
-                        DirectCast(b1.Item(q), AOATimeItemLink).Tag = DirectCast(b1.Item(q), AOATimeItemLink).TatgetAOA.TimeItem.TimeItemEStarTime.Subtract(DirectCast(b1.Item(q), AOATimeItemLink).StartAOA.TimeItem.TimeItemEEndTime).Ticks
+                        DirectCast(b1.Item(q), AOATimeItemLink).Tag = DirectCast(b1.Item(q), AOATimeItemLink).TargetAOA.TimeItem.TimeItemEStarTime.Subtract(DirectCast(b1.Item(q), AOATimeItemLink).StartAOA.TimeItem.TimeItemEEndTime).Ticks
 
                     ElseIf tf.IndexOf(DirectCast(b1.Item(q), AOATimeItemLink).StartAOA.TimeItem.TimeItemEStarTime) < 0 Then
                         tf.Add(DirectCast(b1.Item(q), AOATimeItemLink).StartAOA.TimeItem.TimeItemEStarTime)
@@ -1384,8 +1384,8 @@ l:
                     If DirectCast(a1.Item(j), AOATimeItemLink).LinkStyle = TimeItemLinkStyle.StartToStart Then
 
                         For k As Integer = 0 To t.Count - 1
-                            If DirectCast(a1.Item(j), AOATimeItemLink).TatgetAOA.TimeItem.TimeItemEStarTime = t(k).TimeItem.TimeItemEEndTime Then
-                                AOATimeItemLinkLib.AddLink(New AOATimeItemLink(t(k), DirectCast(a1.Item(j), AOATimeItemLink).TatgetAOA, TimeItemLinkStyle.StopToStart))
+                            If DirectCast(a1.Item(j), AOATimeItemLink).TargetAOA.TimeItem.TimeItemEStarTime = t(k).TimeItem.TimeItemEEndTime Then
+                                AOATimeItemLinkLib.AddLink(New AOATimeItemLink(t(k), DirectCast(a1.Item(j), AOATimeItemLink).TargetAOA, TimeItemLinkStyle.StopToStart))
                                 AOATimeItemLinkLib.Remove(a1.Item(j))
                                 Exit For
                             End If
@@ -1998,15 +1998,15 @@ l:
             With anAOATimeItemLink
                 .StartAOA.PredecessorsItems.Clear()
                 .StartAOA.SuccessorsItems.Clear()
-                .TatgetAOA.PredecessorsItems.Clear()
-                .TatgetAOA.SuccessorsItems.Clear()
+                .TargetAOA.PredecessorsItems.Clear()
+                .TargetAOA.SuccessorsItems.Clear()
             End With
         Next
 
         For Each anAOATimeItemLink In AOATimeItemLinkLib
             With anAOATimeItemLink
-                .StartAOA.SuccessorsItems.Add(.TatgetAOA)
-                .TatgetAOA.PredecessorsItems.Add(.StartAOA)
+                .StartAOA.SuccessorsItems.Add(.TargetAOA)
+                .TargetAOA.PredecessorsItems.Add(.StartAOA)
             End With
         Next
 

@@ -1,5 +1,5 @@
 ''' <summary>
-''' One directed link of the plan: StartAOA leads to TatgetAOA under LinkStyle. It does not override
+''' One directed link of the plan: StartAOA leads to TargetAOA under LinkStyle. It does not override
 ''' Equals, so lookups by value match only the same instance.
 ''' </summary>
 Public Class AOATimeItemLink
@@ -21,7 +21,7 @@ Public Class AOATimeItemLink
         End Set
     End Property
 
-    Public Property TatgetAOA() As AOATimeItem
+    Public Property TargetAOA() As AOATimeItem
         Get
             Return _targetAOA
         End Get
@@ -59,9 +59,9 @@ Public Class AOATimeItemLink
 
     End Sub
 
-    Public Sub New(ByVal aStartAOA As AOATimeItem, ByVal aTatgetAOA As AOATimeItem, ByVal aLinkStyle As TimeItemLinkStyle)
+    Public Sub New(ByVal aStartAOA As AOATimeItem, ByVal aTargetAOA As AOATimeItem, ByVal aLinkStyle As TimeItemLinkStyle)
         _startaoa = aStartAOA
-        _targetAOA = aTatgetAOA
+        _targetAOA = aTargetAOA
         _linkstyle = aLinkStyle
     End Sub
 

@@ -14,7 +14,7 @@ Public Class AOATimeItemLinks
 #Region "计划项目连接——方法"
     ''' <summary>
     ''' The new link has no start or target. Set both before calling isExist or AddLink(link), which
-    ''' read StartAOA.TimeItem and TatgetAOA.TimeItem of every stored link.
+    ''' read StartAOA.TimeItem and TargetAOA.TimeItem of every stored link.
     ''' </summary>
     Public Function AddLink() As AOATimeItemLink
         Dim newlink As New AOATimeItemLink()
@@ -72,7 +72,7 @@ Public Class AOATimeItemLinks
         Dim retArr As New ArrayList()
         For Each timeitemlink As AOATimeItemLink In List
             If timeitemlink.StartAOA Is aStart Then
-                retArr.Add(timeitemlink.TatgetAOA)
+                retArr.Add(timeitemlink.TargetAOA)
             End If
         Next
         Return retArr
@@ -82,7 +82,7 @@ Public Class AOATimeItemLinks
         Dim retArr As New ArrayList()
         For Each timeitemlink As AOATimeItemLink In List
             If timeitemlink.StartAOA Is aStart And timeitemlink.LinkStyle = alinkstyle Then
-                retArr.Add(timeitemlink.TatgetAOA)
+                retArr.Add(timeitemlink.TargetAOA)
             End If
         Next
         Return retArr
@@ -91,7 +91,7 @@ Public Class AOATimeItemLinks
     Public Function GetLinksFromTarget(ByVal aTarget As AOATimeItem) As ArrayList
         Dim retArr As New ArrayList()
         For Each timeitemlink As AOATimeItemLink In List
-            If timeitemlink.TatgetAOA Is aTarget Then
+            If timeitemlink.TargetAOA Is aTarget Then
                 retArr.Add(timeitemlink)
             End If
         Next
@@ -101,7 +101,7 @@ Public Class AOATimeItemLinks
     Public Function GetAOATimeItemsFromTarget(ByVal aTarget As AOATimeItem) As ArrayList
         Dim retArr As New ArrayList()
         For Each timeitemlink As AOATimeItemLink In List
-            If timeitemlink.TatgetAOA Is aTarget Then
+            If timeitemlink.TargetAOA Is aTarget Then
                 retArr.Add(timeitemlink.StartAOA)
             End If
         Next
@@ -111,7 +111,7 @@ Public Class AOATimeItemLinks
     Public Function GetAOATimeItemsFromTarget(ByVal aTarget As AOATimeItem, ByVal alinkstyle As TimeItemLinkStyle) As ArrayList
         Dim retArr As New ArrayList()
         For Each timeitemlink As AOATimeItemLink In List
-            If timeitemlink.TatgetAOA Is aTarget And timeitemlink.LinkStyle = alinkstyle Then
+            If timeitemlink.TargetAOA Is aTarget And timeitemlink.LinkStyle = alinkstyle Then
                 retArr.Add(timeitemlink.StartAOA)
             End If
         Next
@@ -149,7 +149,7 @@ Public Class AOATimeItemLinks
         Dim delList As New ArrayList()
         For i = 0 To List.Count - 1
             If i < List.Count Then
-                If Item(i).TatgetAOA Is aTarget Then
+                If Item(i).TargetAOA Is aTarget Then
                     delList.Add(List(i))
                     List.Remove(List(i))
                     i -= 1
@@ -168,7 +168,7 @@ Public Class AOATimeItemLinks
         Dim delList As New ArrayList()
         For i = 0 To List.Count - 1
             If i < List.Count Then
-                If Item(i).StartAOA Is aAOATimeItem Or Item(i).TatgetAOA Is aAOATimeItem Then
+                If Item(i).StartAOA Is aAOATimeItem Or Item(i).TargetAOA Is aAOATimeItem Then
                     delList.Add(List(i))
                     List.Remove(List(i))
                     i -= 1
@@ -186,7 +186,7 @@ Public Class AOATimeItemLinks
         Dim i As Integer
         Dim retAOALink As AOATimeItemLink
         For i = 0 To List.Count - 1
-            If Item(i).StartAOA Is aStart And Item(i).TatgetAOA Is aTarget And Item(i).LinkStyle = aLinkStyle Then
+            If Item(i).StartAOA Is aStart And Item(i).TargetAOA Is aTarget And Item(i).LinkStyle = aLinkStyle Then
                 retAOALink = CType(List(i), AOATimeItemLink)
                 List.Remove(List(i))
                 Return retAOALink
@@ -201,7 +201,7 @@ Public Class AOATimeItemLinks
     ''' </summary>
     Public Function GetAOATimeItemLinkStyle(ByVal aStart As AOATimeItem, ByVal aTarget As AOATimeItem) As TimeItemLinkStyle
         For Each itemlink As AOATimeItemLink In List
-            If itemlink.StartAOA Is aStart And itemlink.TatgetAOA Is aTarget Then
+            If itemlink.StartAOA Is aStart And itemlink.TargetAOA Is aTarget Then
                 Return itemlink.LinkStyle
             End If
         Next
@@ -210,7 +210,7 @@ Public Class AOATimeItemLinks
 
     Public Function GetAOATimeItemLink(ByVal aStart As AOATimeItem, ByVal aTarget As AOATimeItem) As AOATimeItemLink
         For Each itemlink As AOATimeItemLink In List
-            If itemlink.StartAOA Is aStart And itemlink.TatgetAOA Is aTarget Then
+            If itemlink.StartAOA Is aStart And itemlink.TargetAOA Is aTarget Then
                 Return itemlink
             End If
         Next
@@ -229,9 +229,9 @@ Public Class AOATimeItemLinks
                     retArr.Add(itemlink.StartAOA)
                 End If
             End If
-            If itemlink.TatgetAOA.HeadPoint Is HPoint And retArr.IndexOf(itemlink.TatgetAOA) < 0 Then
-                If Not itemlink.TatgetAOA.TimeItem.TimeItemType = TimeItemTypeEnum.LineTimeItem Then
-                    retArr.Add(itemlink.TatgetAOA)
+            If itemlink.TargetAOA.HeadPoint Is HPoint And retArr.IndexOf(itemlink.TargetAOA) < 0 Then
+                If Not itemlink.TargetAOA.TimeItem.TimeItemType = TimeItemTypeEnum.LineTimeItem Then
+                    retArr.Add(itemlink.TargetAOA)
                 End If
             End If
         Next
@@ -249,9 +249,9 @@ Public Class AOATimeItemLinks
                     retArr.Add(itemlink.StartAOA)
                 End If
             End If
-            If itemlink.TatgetAOA.EndPoint Is HPoint And retArr.IndexOf(itemlink.TatgetAOA) < 0 Then
-                If Not itemlink.TatgetAOA.TimeItem.TimeItemType = TimeItemTypeEnum.StoneTimeItem Then
-                    retArr.Add(itemlink.TatgetAOA)
+            If itemlink.TargetAOA.EndPoint Is HPoint And retArr.IndexOf(itemlink.TargetAOA) < 0 Then
+                If Not itemlink.TargetAOA.TimeItem.TimeItemType = TimeItemTypeEnum.StoneTimeItem Then
+                    retArr.Add(itemlink.TargetAOA)
                 End If
             End If
         Next
@@ -264,8 +264,8 @@ Public Class AOATimeItemLinks
     Public Function GetAllAOATimeItem() As ArrayList
         Dim retArr As New ArrayList()
         For Each timeitemlink As AOATimeItemLink In List
-            If retArr.IndexOf(timeitemlink.TatgetAOA) < 0 Then
-                retArr.Add(timeitemlink.TatgetAOA)
+            If retArr.IndexOf(timeitemlink.TargetAOA) < 0 Then
+                retArr.Add(timeitemlink.TargetAOA)
             End If
             If retArr.IndexOf(timeitemlink.StartAOA) < 0 Then
                 retArr.Add(timeitemlink.StartAOA)
@@ -293,9 +293,9 @@ Public Class AOATimeItemLinks
     Public Function GetAllEndAOATimeItem() As ArrayList
         Dim retArr As New ArrayList()
         For Each timeitemlink As AOATimeItemLink In List
-            If retArr.IndexOf(timeitemlink.TatgetAOA) < 0 Then
-                If Me.GetAOATimeItemsFromStart(timeitemlink.TatgetAOA).Count = 0 Then
-                    retArr.Add(timeitemlink.TatgetAOA)
+            If retArr.IndexOf(timeitemlink.TargetAOA) < 0 Then
+                If Me.GetAOATimeItemsFromStart(timeitemlink.TargetAOA).Count = 0 Then
+                    retArr.Add(timeitemlink.TargetAOA)
                 End If
             End If
         Next
@@ -315,8 +315,8 @@ Public Class AOATimeItemLinks
             If timeitemlink.StartAOA.TimeItem.TimeItemEStarTime < MinEStartTime Then
                 MinEStartTime = timeitemlink.StartAOA.TimeItem.TimeItemEStarTime
             End If
-            If timeitemlink.TatgetAOA.TimeItem.TimeItemEStarTime < MinEStartTime Then
-                MinEStartTime = timeitemlink.TatgetAOA.TimeItem.TimeItemEStarTime
+            If timeitemlink.TargetAOA.TimeItem.TimeItemEStarTime < MinEStartTime Then
+                MinEStartTime = timeitemlink.TargetAOA.TimeItem.TimeItemEStarTime
             End If
         Next
         Return MinEStartTime
@@ -336,8 +336,8 @@ Public Class AOATimeItemLinks
             If timeitemlink.StartAOA.TimeItem.TimeItemLEndTime > MaxLEndTime Then
                 MaxLEndTime = timeitemlink.StartAOA.TimeItem.TimeItemLEndTime
             End If
-            If timeitemlink.TatgetAOA.TimeItem.TimeItemLEndTime > MaxLEndTime Then
-                MaxLEndTime = timeitemlink.TatgetAOA.TimeItem.TimeItemLEndTime
+            If timeitemlink.TargetAOA.TimeItem.TimeItemLEndTime > MaxLEndTime Then
+                MaxLEndTime = timeitemlink.TargetAOA.TimeItem.TimeItemLEndTime
             End If
         Next
         Return MaxLEndTime
@@ -350,7 +350,7 @@ Public Class AOATimeItemLinks
     ''' </summary>
     Public Function isExist(ByVal vilidatelink As AOATimeItemLink) As Boolean
         For Each timeitemlink As AOATimeItemLink In List
-            If timeitemlink.StartAOA.TimeItem Is vilidatelink.StartAOA.TimeItem And timeitemlink.TatgetAOA.TimeItem Is vilidatelink.TatgetAOA.TimeItem _
+            If timeitemlink.StartAOA.TimeItem Is vilidatelink.StartAOA.TimeItem And timeitemlink.TargetAOA.TimeItem Is vilidatelink.TargetAOA.TimeItem _
                 And timeitemlink.LinkStyle = vilidatelink.LinkStyle Then
                 Return True
             End If
@@ -360,7 +360,7 @@ Public Class AOATimeItemLinks
 
     Public Function isExist(ByVal startaoa As AOATimeItem, ByVal endaoa As AOATimeItem) As Boolean
         For Each linkitem As AOATimeItemLink In Me.List
-            If linkitem.StartAOA Is startaoa And linkitem.TatgetAOA Is endaoa Then
+            If linkitem.StartAOA Is startaoa And linkitem.TargetAOA Is endaoa Then
                 Return True
             End If
         Next
@@ -369,7 +369,7 @@ Public Class AOATimeItemLinks
 
     Public Function isExistTimeItem(ByVal checkedtimeitem As AOATimeItem) As Boolean
         For Each linkitem As AOATimeItemLink In Me.List
-            If linkitem.StartAOA Is checkedtimeitem Or linkitem.TatgetAOA Is checkedtimeitem Then
+            If linkitem.StartAOA Is checkedtimeitem Or linkitem.TargetAOA Is checkedtimeitem Then
                 Return True
             End If
         Next
