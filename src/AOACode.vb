@@ -69,7 +69,7 @@ Public Class AOACode
     Property AOAItems As New AOAItems
     ''' <summary>
     ''' 0 groups rows by outline level through AOAItemAddAOATimeItems2, and 1 puts every level-0 row
-    ''' into one unnamed class. Any other value leaves AOAItems empty, since ClertItems has already
+    ''' into one unnamed class. Any other value leaves AOAItems empty, since ClearItems has already
     ''' cleared it.
     ''' </summary>
     Property GanttRowClassType As Integer = 0
@@ -230,7 +230,7 @@ Public Class AOACode
     ''' </summary>
     ''' <remarks></remarks>
     Sub SortByWBS()
-        ClertAOATimeItemLinkLib()
+        RebuildAOATimeItemLinkLib()
         SortAOAByClass()
         SortDummyActivity()
         SortPointItems()
@@ -250,7 +250,7 @@ Public Class AOACode
     Private Sub SortAOAByClass()
         ' Clears the tree and resets every row's head and end points before grouping, so nothing
         ' from a previous build carries into the new network.
-        ClertItems()
+        ClearItems()
 
         Dim i As Integer
         Dim thisaoa As AOAItem
@@ -278,7 +278,7 @@ Public Class AOACode
     ''' 清理数据所需的集合,并将AOA相关的一些属性置为零
     ''' </summary>
     ''' <remarks></remarks>
-    Private Sub ClertItems()
+    Private Sub ClearItems()
 
         AOAItems.Clear()
 
@@ -556,7 +556,7 @@ l:
     ''' 将甘特图里的连接关系转换到AOA连接库里
     ''' </summary>
     ''' <remarks></remarks>
-    Private Sub ClertAOATimeItemLinkLib()
+    Private Sub RebuildAOATimeItemLinkLib()
 
         AOATimeItemLinkLib.Clear()
         For i As Integer = 0 To GanttPlan.ExcelGanttRows.TimeItemLinks.Count - 1          '将甘特图里所有的连接关系放到AOA连接库里
