@@ -1516,7 +1516,7 @@ l:
         Dim a As ArrayList
         Dim findings As New ArrayList
         Dim aoa As New ArrayList
-        Dim noway As New ArrayList
+        Dim incomingLinks As New ArrayList
         Dim Otherdummy As New ArrayList
 
         For w2 As Integer = 0 To _AOATimeItemPoints.Count - 1
@@ -1561,32 +1561,32 @@ l:
                 Dim empty As New ArrayList
                 ' Items built with a Nothing TimeItem only hold predecessor and successor lists
                 ' and never enter the link library.
-                Dim asoa As AOATimeItem = New AOATimeItem(CType(Nothing, TimeItem))
+                Dim joinItem As AOATimeItem = New AOATimeItem(CType(Nothing, TimeItem))
 
                 For w As Integer = 0 To aoa.Count - 1
-                    noway = AOATimeItemLinkLib.GetLinksFromTarget(DirectCast(aoa.Item(w), AOATimeItem))
+                    incomingLinks = AOATimeItemLinkLib.GetLinksFromTarget(DirectCast(aoa.Item(w), AOATimeItem))
                     ' An outgoing item with a single predecessor starts on that predecessor's end
                     ' point. When that end point is missing it is created here, and a type 2 or 3
                     ' item also ends on it.
-                    If noway.Count = 1 Then
-                        If DirectCast(noway.Item(0), AOATimeItemLink).StartAOA.EndPoint Is Nothing Then
+                    If incomingLinks.Count = 1 Then
+                        If DirectCast(incomingLinks.Item(0), AOATimeItemLink).StartAOA.EndPoint Is Nothing Then
                             Dim aoapoint As AOATimeItemPoint = _AOATimeItemPoints.AddItem
                             aoapoint.PointTime = DirectCast(aoa.Item(w), AOATimeItem).TimeItem.TimeItemEStarTime
-                            aoapoint.AOATimeItem = DirectCast(noway.Item(0), AOATimeItemLink).StartAOA
-                            DirectCast(noway.Item(0), AOATimeItemLink).StartAOA.EndPoint = aoapoint
-                            DirectCast(aoa.Item(w), AOATimeItem).HeadPoint = DirectCast(noway.Item(0), AOATimeItemLink).StartAOA.EndPoint
+                            aoapoint.AOATimeItem = DirectCast(incomingLinks.Item(0), AOATimeItemLink).StartAOA
+                            DirectCast(incomingLinks.Item(0), AOATimeItemLink).StartAOA.EndPoint = aoapoint
+                            DirectCast(aoa.Item(w), AOATimeItem).HeadPoint = DirectCast(incomingLinks.Item(0), AOATimeItemLink).StartAOA.EndPoint
                             If DirectCast(aoa.Item(w), AOATimeItem).TimeItem.TimeItemType = 2 Or DirectCast(aoa.Item(w), AOATimeItem).TimeItem.TimeItemType = 3 Then
                                 DirectCast(aoa.Item(w), AOATimeItem).EndPoint = DirectCast(aoa.Item(w), AOATimeItem).HeadPoint
                             End If
 
                         End If
-                        DirectCast(aoa.Item(w), AOATimeItem).HeadPoint = DirectCast(noway.Item(0), AOATimeItemLink).StartAOA.EndPoint
-                    ElseIf noway.Count > 1 Then
-                        asoa = New AOATimeItem(CType(Nothing, TimeItem))
-                        empty.Add(asoa)
-                        asoa.SuccessorsItems.Add(aoa.Item(w))
-                        For l As Integer = 0 To noway.Count - 1
-                            asoa.PredecessorsItems.Add(DirectCast(noway.Item(l), AOATimeItemLink).StartAOA)
+                        DirectCast(aoa.Item(w), AOATimeItem).HeadPoint = DirectCast(incomingLinks.Item(0), AOATimeItemLink).StartAOA.EndPoint
+                    ElseIf incomingLinks.Count > 1 Then
+                        joinItem = New AOATimeItem(CType(Nothing, TimeItem))
+                        empty.Add(joinItem)
+                        joinItem.SuccessorsItems.Add(aoa.Item(w))
+                        For l As Integer = 0 To incomingLinks.Count - 1
+                            joinItem.PredecessorsItems.Add(DirectCast(incomingLinks.Item(l), AOATimeItemLink).StartAOA)
                         Next
                     End If
                 Next
@@ -1603,15 +1603,15 @@ l:
                             Exit For
                         End If
 
-                        asoa = New AOATimeItem(CType(Nothing, TimeItem))
-                        aoalist.Add(asoa)
+                        joinItem = New AOATimeItem(CType(Nothing, TimeItem))
+                        aoalist.Add(joinItem)
 
                         For p As Integer = 0 To DirectCast(empty.Item(w), AOATimeItem).PredecessorsItems.Count - 1
-                            asoa.PredecessorsItems.Add(DirectCast(empty.Item(w), AOATimeItem).PredecessorsItems.Item(p))
+                            joinItem.PredecessorsItems.Add(DirectCast(empty.Item(w), AOATimeItem).PredecessorsItems.Item(p))
                         Next
 
                         For s As Integer = 0 To DirectCast(empty.Item(w), AOATimeItem).SuccessorsItems.Count - 1
-                            asoa.SuccessorsItems.Add(DirectCast(empty.Item(w), AOATimeItem).SuccessorsItems.Item(s))
+                            joinItem.SuccessorsItems.Add(DirectCast(empty.Item(w), AOATimeItem).SuccessorsItems.Item(s))
                         Next
 
                         For j As Integer = w + 1 To empty.Count - 1
@@ -1620,21 +1620,21 @@ l:
                                 Exit For
                             End If
 
-                            Dim tagg As Boolean = True
+                            Dim allContained As Boolean = True
 
                             ' A later entry joins the current group when all of its predecessors
                             ' are among the group's predecessors. The test is containment, not
                             ' equality, and the joined entry is removed from empty with j rolled
                             ' back.
                             For i As Integer = 0 To DirectCast(empty.Item(j), AOATimeItem).PredecessorsItems.Count - 1
-                                If Not asoa.PredecessorsItems.Contains(DirectCast(empty.Item(j), AOATimeItem).PredecessorsItems.Item(i)) Then
-                                    tagg = False
+                                If Not joinItem.PredecessorsItems.Contains(DirectCast(empty.Item(j), AOATimeItem).PredecessorsItems.Item(i)) Then
+                                    allContained = False
                                     Exit For
                                 End If
                             Next i
 
-                            If tagg Then
-                                asoa.SuccessorsItems.Add(DirectCast(empty.Item(j), AOATimeItem).SuccessorsItems.Item(0))
+                            If allContained Then
+                                joinItem.SuccessorsItems.Add(DirectCast(empty.Item(j), AOATimeItem).SuccessorsItems.Item(0))
                                 empty.RemoveAt(j)
                                 j = j - 1
                             End If
@@ -2325,33 +2325,33 @@ l:
     ''' <remarks></remarks>
     Private Sub AOATimeItemStartChecked(SAOATimeItem As AOATimeItem, _
                             SAOATimeItems As AOATimeItems, SAOAItems As AOAItems)
-        Dim ahchiditems As New ArrayList         '子工时单元集合
+        Dim childItems As New ArrayList         '子工时单元集合
         Dim otheritems As New ArrayList          '不在当前集合中的子工时单元
         Dim asubactivity As AOATimeItem          '子工时单元
         Dim anaoaitem As AOAItem                   '新的AOA
-        ahchiditems = AOATimeItemLinkLib.GetAOATimeItemsFromStart(SAOATimeItem)
-        If ahchiditems.Count = 0 Then
+        childItems = AOATimeItemLinkLib.GetAOATimeItemsFromStart(SAOATimeItem)
+        If childItems.Count = 0 Then
             Exit Sub
 
         End If
-        For i As Integer = 0 To ahchiditems.Count - 1
+        For i As Integer = 0 To childItems.Count - 1
 
-            If i > (ahchiditems.Count - 1) Then
+            If i > (childItems.Count - 1) Then
                 Exit For
             End If
 
             '将不在当前集合中的子工时单元移出
-            If SAOATimeItems.IndexOf(ahchiditems.Item(i)) < 0 Then
-                otheritems.Add(ahchiditems.Item(i))
-                ahchiditems.Remove(ahchiditems.Item(i))
+            If SAOATimeItems.IndexOf(childItems.Item(i)) < 0 Then
+                otheritems.Add(childItems.Item(i))
+                childItems.Remove(childItems.Item(i))
                 i = i - 1
 
             End If
         Next
 
-        For i As Integer = 0 To ahchiditems.Count - 1
-            If DirectCast(ahchiditems.Item(i), AOATimeItem).TimeItemProperty = AOATimeItemProperty.ActualActivity Then
-                asubactivity = DirectCast(ahchiditems.Item(i), AOATimeItem)
+        For i As Integer = 0 To childItems.Count - 1
+            If DirectCast(childItems.Item(i), AOATimeItem).TimeItemProperty = AOATimeItemProperty.ActualActivity Then
+                asubactivity = DirectCast(childItems.Item(i), AOATimeItem)
                 asubactivity.EndPoint.AOATimeItem = asubactivity
                 Exit For
             End If
@@ -2360,8 +2360,8 @@ l:
         '开始建立所有具有同一个开始节点的AOATimeItem建立连接关系，
         '如果开始节点是实工作，那么用实工作建立新的单独的AOA,否则就是普通工作
 
-        If asubactivity Is Nothing And ahchiditems.Count > 0 Then
-            asubactivity = DirectCast(ahchiditems.Item(0), AOATimeItem)
+        If asubactivity Is Nothing And childItems.Count > 0 Then
+            asubactivity = DirectCast(childItems.Item(0), AOATimeItem)
         End If
         ' A non-actual item's end point gets an owner from its successors in this order: actual in
         ' the group, actual elsewhere, time activity in the group, time activity elsewhere. It is
@@ -2377,9 +2377,9 @@ l:
             End If
 
             If startitem Is Nothing Then
-                For j As Integer = 0 To ahchiditems.Count - 1
-                    If DirectCast(ahchiditems.Item(j), AOATimeItem).TimeItemProperty = AOATimeItemProperty.ActualActivity Then
-                        startitem = DirectCast(ahchiditems.Item(j), AOATimeItem)
+                For j As Integer = 0 To childItems.Count - 1
+                    If DirectCast(childItems.Item(j), AOATimeItem).TimeItemProperty = AOATimeItemProperty.ActualActivity Then
+                        startitem = DirectCast(childItems.Item(j), AOATimeItem)
                         Exit For
                     End If
                 Next j
@@ -2395,9 +2395,9 @@ l:
             End If
 
             If startitem Is Nothing Then
-                For j As Integer = 0 To ahchiditems.Count - 1
-                    If DirectCast(ahchiditems.Item(j), AOATimeItem).TimeItemProperty = AOATimeItemProperty.TimeActivity Then
-                        startitem = DirectCast(ahchiditems.Item(j), AOATimeItem)
+                For j As Integer = 0 To childItems.Count - 1
+                    If DirectCast(childItems.Item(j), AOATimeItem).TimeItemProperty = AOATimeItemProperty.TimeActivity Then
+                        startitem = DirectCast(childItems.Item(j), AOATimeItem)
                         Exit For
                     End If
                 Next j
@@ -2439,13 +2439,13 @@ l:
             AOATimeItemStartChecked(asubactivity, SAOATimeItems, SAOAItems)       '继续递归
         End If
 
-        If ahchiditems.Count > 0 Then
-            For j As Integer = 0 To ahchiditems.Count - 1
+        If childItems.Count > 0 Then
+            For j As Integer = 0 To childItems.Count - 1
 
-                If Not asubactivity Is DirectCast(ahchiditems.Item(j), AOATimeItem) Then
+                If Not asubactivity Is DirectCast(childItems.Item(j), AOATimeItem) Then
 
-                    If SAOATimeItems.IndexOf(DirectCast(ahchiditems.Item(j), AOATimeItem)) >= 0 Then
-                        If Not (DirectCast(ahchiditems.Item(j), AOATimeItem).TimeItemProperty = AOATimeItemProperty.DummyActivity) Then
+                    If SAOATimeItems.IndexOf(DirectCast(childItems.Item(j), AOATimeItem)) >= 0 Then
+                        If Not (DirectCast(childItems.Item(j), AOATimeItem).TimeItemProperty = AOATimeItemProperty.DummyActivity) Then
 
                             If Not (asubactivity.TimeItemProperty = AOATimeItemProperty.DummyActivity) Then
 
@@ -2458,16 +2458,16 @@ l:
                                     anaoaitem = SAOAItems.AddItemAt(SAOAItems.IndexOf(asubactivity.AOATimeItems.AOAItem))
                                 End If
 
-                                anaoaitem.AOATimeItems.AddItem(DirectCast(ahchiditems.Item(j), AOATimeItem))
-                                SAOATimeItems.Remove(SAOATimeItems.IndexOf(DirectCast(ahchiditems.Item(j), AOATimeItem)))
+                                anaoaitem.AOATimeItems.AddItem(DirectCast(childItems.Item(j), AOATimeItem))
+                                SAOATimeItems.Remove(SAOATimeItems.IndexOf(DirectCast(childItems.Item(j), AOATimeItem)))
 
-                                DirectCast(ahchiditems.Item(j), AOATimeItem).EndPoint.AOATimeItem = DirectCast(ahchiditems.Item(j), AOATimeItem)
+                                DirectCast(childItems.Item(j), AOATimeItem).EndPoint.AOATimeItem = DirectCast(childItems.Item(j), AOATimeItem)
 
                             End If
 
                         End If
 
-                        AOATimeItemStartChecked(DirectCast(ahchiditems.Item(j), AOATimeItem), SAOATimeItems, SAOAItems)
+                        AOATimeItemStartChecked(DirectCast(childItems.Item(j), AOATimeItem), SAOATimeItems, SAOAItems)
 
                     End If
 
