@@ -626,25 +626,25 @@ l:
                     ' start item's early start to the target's early start, then links
                     ' finish-to-start into the target.
                     Dim _thetimeitem As New TimeItem(GanttPlan.ExcelGanttRows)
-                    Dim thenaoatimeitem As New AOATimeItem(_thetimeitem, _aOATimeItemLink.TargetAOA.AOATimeItems)
-                    _thetimeitem.AOATimeItem = thenaoatimeitem
-                    _aOATimeItemLink.TargetAOA.AOATimeItems.AddItem(thenaoatimeitem)
-                    thenaoatimeitem.TimeItemProperty = AOATimeItemProperty.TimeActivity
-                    thenaoatimeitem.TimeItem.TimeItemEStarTime = _aOATimeItemLink.StartAOA.TimeItem.TimeItemEStarTime
-                    thenaoatimeitem.TimeItem.TimeItemEEndTime = _aOATimeItemLink.TargetAOA.TimeItem.TimeItemEStarTime
+                    Dim timeActivity As New AOATimeItem(_thetimeitem, _aOATimeItemLink.TargetAOA.AOATimeItems)
+                    _thetimeitem.AOATimeItem = timeActivity
+                    _aOATimeItemLink.TargetAOA.AOATimeItems.AddItem(timeActivity)
+                    timeActivity.TimeItemProperty = AOATimeItemProperty.TimeActivity
+                    timeActivity.TimeItem.TimeItemEStarTime = _aOATimeItemLink.StartAOA.TimeItem.TimeItemEStarTime
+                    timeActivity.TimeItem.TimeItemEEndTime = _aOATimeItemLink.TargetAOA.TimeItem.TimeItemEStarTime
                     ' Equal times are pulled apart by one tick, so the time activity gets a period
                     ' of 1 tick rather than zero.
-                    If thenaoatimeitem.TimeItem.TimeItemEStarTime = thenaoatimeitem.TimeItem.TimeItemEEndTime Then _
-                        thenaoatimeitem.TimeItem.TimeItemEStarTime = thenaoatimeitem.TimeItem.TimeItemEStarTime.AddTicks(-1)
-                    thenaoatimeitem.TimeItem.TimeItemPeriod = thenaoatimeitem.TimeItem.TimeItemEEndTime.Subtract(thenaoatimeitem.TimeItem.TimeItemEStarTime).Ticks
-                    thenaoatimeitem.TimeItem.TimeItemLStarTime = thenaoatimeitem.TimeItem.TimeItemEStarTime
-                    thenaoatimeitem.TimeItem.TimeItemLEndTime = thenaoatimeitem.TimeItem.TimeItemEEndTime
-                    thenaoatimeitem.TimeItem.TimeItemHEEndTime = thenaoatimeitem.TimeItem.TimeItemEEndTime
+                    If timeActivity.TimeItem.TimeItemEStarTime = timeActivity.TimeItem.TimeItemEEndTime Then _
+                        timeActivity.TimeItem.TimeItemEStarTime = timeActivity.TimeItem.TimeItemEStarTime.AddTicks(-1)
+                    timeActivity.TimeItem.TimeItemPeriod = timeActivity.TimeItem.TimeItemEEndTime.Subtract(timeActivity.TimeItem.TimeItemEStarTime).Ticks
+                    timeActivity.TimeItem.TimeItemLStarTime = timeActivity.TimeItem.TimeItemEStarTime
+                    timeActivity.TimeItem.TimeItemLEndTime = timeActivity.TimeItem.TimeItemEEndTime
+                    timeActivity.TimeItem.TimeItemHEEndTime = timeActivity.TimeItem.TimeItemEEndTime
                     AOATimeItemLinkLib.Remove(_aOATimeItemLink)
 
                     ' _aOATimeItemLink has been removed from the library but is still held by the
                     ' local, so its ends can be read below.
-                    Dim AThisLink As AOATimeItemLink = AOATimeItemLinkLib.AddLink(New AOATimeItemLink(thenaoatimeitem, _aOATimeItemLink.TargetAOA, TimeItemLinkStyle.StopToStart))
+                    Dim AThisLink As AOATimeItemLink = AOATimeItemLinkLib.AddLink(New AOATimeItemLink(timeActivity, _aOATimeItemLink.TargetAOA, TimeItemLinkStyle.StopToStart))
 
                     '将所有原来紧前到_aOATimeItemLink.StartAOA的AOA连接到thenaoatimeitem
                     Dim CLinks As ArrayList = AOATimeItemLinkLib.GetAOATimeItemsFromTarget(_aOATimeItemLink.StartAOA)
@@ -652,10 +652,10 @@ l:
                     ' none, NextMe records the start item instead.
                     If CLinks.Count > 0 Then
                         For k As Integer = 0 To CLinks.Count - 1
-                            AOATimeItemLinkLib.AddLink(New AOATimeItemLink(DirectCast(CLinks.Item(k), AOATimeItem), thenaoatimeitem, TimeItemLinkStyle.StopToStart))
+                            AOATimeItemLinkLib.AddLink(New AOATimeItemLink(DirectCast(CLinks.Item(k), AOATimeItem), timeActivity, TimeItemLinkStyle.StopToStart))
                         Next k
                     Else
-                        thenaoatimeitem.NextMe = _aOATimeItemLink.StartAOA
+                        timeActivity.NextMe = _aOATimeItemLink.StartAOA
                     End If
 
                     j = j - 1
@@ -667,32 +667,32 @@ l:
                     ' start's predecessors feed it, and it feeds the target's successors; with no
                     ' successors, NextMe records the target.
                     Dim _thetimeitem As New TimeItem(GanttPlan.ExcelGanttRows)
-                    Dim thenaoatimeitem As New AOATimeItem(_thetimeitem, _aOATimeItemLink.StartAOA.AOATimeItems)
-                    _thetimeitem.AOATimeItem = thenaoatimeitem
-                    _aOATimeItemLink.StartAOA.AOATimeItems.AddItem(thenaoatimeitem)
-                    thenaoatimeitem.TimeItemProperty = AOATimeItemProperty.TimeActivity
-                    thenaoatimeitem.TimeItem.TimeItemEStarTime = _aOATimeItemLink.StartAOA.TimeItem.TimeItemEStarTime
-                    thenaoatimeitem.TimeItem.TimeItemEEndTime = _aOATimeItemLink.TargetAOA.TimeItem.TimeItemEEndTime.AddTicks(_aOATimeItemLink.TargetAOA.TimeItem.TimeItemFFloat)
-                    thenaoatimeitem.TimeItem.TimeItemPeriod = thenaoatimeitem.TimeItem.TimeItemEEndTime.Subtract(thenaoatimeitem.TimeItem.TimeItemEStarTime).Ticks
-                    thenaoatimeitem.TimeItem.TimeItemLStarTime = thenaoatimeitem.TimeItem.TimeItemEStarTime
-                    thenaoatimeitem.TimeItem.TimeItemLEndTime = thenaoatimeitem.TimeItem.TimeItemEEndTime
-                    thenaoatimeitem.TimeItem.TimeItemHEEndTime = thenaoatimeitem.TimeItem.TimeItemEEndTime
+                    Dim timeActivity As New AOATimeItem(_thetimeitem, _aOATimeItemLink.StartAOA.AOATimeItems)
+                    _thetimeitem.AOATimeItem = timeActivity
+                    _aOATimeItemLink.StartAOA.AOATimeItems.AddItem(timeActivity)
+                    timeActivity.TimeItemProperty = AOATimeItemProperty.TimeActivity
+                    timeActivity.TimeItem.TimeItemEStarTime = _aOATimeItemLink.StartAOA.TimeItem.TimeItemEStarTime
+                    timeActivity.TimeItem.TimeItemEEndTime = _aOATimeItemLink.TargetAOA.TimeItem.TimeItemEEndTime.AddTicks(_aOATimeItemLink.TargetAOA.TimeItem.TimeItemFFloat)
+                    timeActivity.TimeItem.TimeItemPeriod = timeActivity.TimeItem.TimeItemEEndTime.Subtract(timeActivity.TimeItem.TimeItemEStarTime).Ticks
+                    timeActivity.TimeItem.TimeItemLStarTime = timeActivity.TimeItem.TimeItemEStarTime
+                    timeActivity.TimeItem.TimeItemLEndTime = timeActivity.TimeItem.TimeItemEEndTime
+                    timeActivity.TimeItem.TimeItemHEEndTime = timeActivity.TimeItem.TimeItemEEndTime
                     AOATimeItemLinkLib.Remove(_aOATimeItemLink)
 
                     Dim CLinks As ArrayList = AOATimeItemLinkLib.GetAOATimeItemsFromTarget(_aOATimeItemLink.StartAOA)
                     If Not CLinks Is Nothing Then
                         For k As Integer = 0 To CLinks.Count - 1
-                            AOATimeItemLinkLib.AddLink(New AOATimeItemLink(DirectCast(CLinks.Item(k), AOATimeItem), thenaoatimeitem, TimeItemLinkStyle.StopToStart))
+                            AOATimeItemLinkLib.AddLink(New AOATimeItemLink(DirectCast(CLinks.Item(k), AOATimeItem), timeActivity, TimeItemLinkStyle.StopToStart))
                         Next k
                     End If
 
                     CLinks = AOATimeItemLinkLib.GetAOATimeItemsFromStart(_aOATimeItemLink.TargetAOA)
                     If CLinks.Count > 0 Then
                         For k As Integer = 0 To CLinks.Count - 1
-                            AOATimeItemLinkLib.AddLink(New AOATimeItemLink(thenaoatimeitem, DirectCast(CLinks.Item(k), AOATimeItem), TimeItemLinkStyle.StopToStart))
+                            AOATimeItemLinkLib.AddLink(New AOATimeItemLink(timeActivity, DirectCast(CLinks.Item(k), AOATimeItem), TimeItemLinkStyle.StopToStart))
                         Next k
                     Else
-                        thenaoatimeitem.NextMe = _aOATimeItemLink.TargetAOA
+                        timeActivity.NextMe = _aOATimeItemLink.TargetAOA
                     End If
 
                     j = j - 1
@@ -708,20 +708,20 @@ l:
                     Dim ts As Long = _aOATimeItemLink.TargetAOA.TimeItem.TimeItemEStarTime.Subtract(_aOATimeItemLink.StartAOA.TimeItem.TimeItemEEndTime.AddTicks(_aOATimeItemLink.StartAOA.TimeItem.TimeItemFFloat)).Ticks
                     If ts > 11000000 Then
                         Dim _thetimeitem As New TimeItem(GanttPlan.ExcelGanttRows)
-                        Dim thenaoatimeitem As New AOATimeItem(_thetimeitem, _aOATimeItemLink.TargetAOA.AOATimeItems)
-                        _thetimeitem.AOATimeItem = thenaoatimeitem
-                        _aOATimeItemLink.TargetAOA.AOATimeItems.AddItem(thenaoatimeitem)
-                        thenaoatimeitem.TimeItemProperty = AOATimeItemProperty.TimeActivity
-                        thenaoatimeitem.TimeItem.TimeItemEStarTime = _aOATimeItemLink.StartAOA.TimeItem.TimeItemEEndTime.AddTicks(_aOATimeItemLink.StartAOA.TimeItem.TimeItemFFloat)
-                        thenaoatimeitem.TimeItem.TimeItemEEndTime = _aOATimeItemLink.TargetAOA.TimeItem.TimeItemEStarTime
-                        thenaoatimeitem.TimeItem.TimeItemPeriod = thenaoatimeitem.TimeItem.TimeItemEEndTime.Subtract(thenaoatimeitem.TimeItem.TimeItemEStarTime).Ticks
-                        thenaoatimeitem.TimeItem.TimeItemLStarTime = thenaoatimeitem.TimeItem.TimeItemEStarTime
-                        thenaoatimeitem.TimeItem.TimeItemLEndTime = thenaoatimeitem.TimeItem.TimeItemEEndTime
-                        thenaoatimeitem.TimeItem.TimeItemHEEndTime = thenaoatimeitem.TimeItem.TimeItemEEndTime
+                        Dim timeActivity As New AOATimeItem(_thetimeitem, _aOATimeItemLink.TargetAOA.AOATimeItems)
+                        _thetimeitem.AOATimeItem = timeActivity
+                        _aOATimeItemLink.TargetAOA.AOATimeItems.AddItem(timeActivity)
+                        timeActivity.TimeItemProperty = AOATimeItemProperty.TimeActivity
+                        timeActivity.TimeItem.TimeItemEStarTime = _aOATimeItemLink.StartAOA.TimeItem.TimeItemEEndTime.AddTicks(_aOATimeItemLink.StartAOA.TimeItem.TimeItemFFloat)
+                        timeActivity.TimeItem.TimeItemEEndTime = _aOATimeItemLink.TargetAOA.TimeItem.TimeItemEStarTime
+                        timeActivity.TimeItem.TimeItemPeriod = timeActivity.TimeItem.TimeItemEEndTime.Subtract(timeActivity.TimeItem.TimeItemEStarTime).Ticks
+                        timeActivity.TimeItem.TimeItemLStarTime = timeActivity.TimeItem.TimeItemEStarTime
+                        timeActivity.TimeItem.TimeItemLEndTime = timeActivity.TimeItem.TimeItemEEndTime
+                        timeActivity.TimeItem.TimeItemHEEndTime = timeActivity.TimeItem.TimeItemEEndTime
 
                         AOATimeItemLinkLib.Remove(_aOATimeItemLink)
-                        Dim AThisLink As AOATimeItemLink = AOATimeItemLinkLib.AddLink(New AOATimeItemLink(_aOATimeItemLink.StartAOA, thenaoatimeitem, TimeItemLinkStyle.StopToStart))
-                        AThisLink = AOATimeItemLinkLib.AddLink(New AOATimeItemLink(thenaoatimeitem, _aOATimeItemLink.TargetAOA, TimeItemLinkStyle.StopToStart))
+                        Dim AThisLink As AOATimeItemLink = AOATimeItemLinkLib.AddLink(New AOATimeItemLink(_aOATimeItemLink.StartAOA, timeActivity, TimeItemLinkStyle.StopToStart))
+                        AThisLink = AOATimeItemLinkLib.AddLink(New AOATimeItemLink(timeActivity, _aOATimeItemLink.TargetAOA, TimeItemLinkStyle.StopToStart))
                         Dim CLinks As ArrayList = AOATimeItemLinkLib.GetAOATimeItemsFromTarget(_aOATimeItemLink.StartAOA)
                         j = j - 1
                         i = i - 1
@@ -741,26 +741,26 @@ l:
                     ' and it links to the target's successors or records the target in NextMe when
                     ' there are none.
                     Dim _thetimeitem As New TimeItem(GanttPlan.ExcelGanttRows)
-                    Dim thenaoatimeitem As New AOATimeItem(_thetimeitem, _aOATimeItemLink.StartAOA.AOATimeItems)
-                    _thetimeitem.AOATimeItem = thenaoatimeitem
-                    _aOATimeItemLink.StartAOA.AOATimeItems.AddItem(thenaoatimeitem)
-                    thenaoatimeitem.TimeItemProperty = AOATimeItemProperty.TimeActivity
-                    thenaoatimeitem.TimeItem.TimeItemEStarTime = _aOATimeItemLink.StartAOA.TimeItem.TimeItemEEndTime.AddTicks(_aOATimeItemLink.StartAOA.TimeItem.TimeItemFFloat)
-                    thenaoatimeitem.TimeItem.TimeItemEEndTime = _aOATimeItemLink.TargetAOA.TimeItem.TimeItemEEndTime.AddTicks(_aOATimeItemLink.TargetAOA.TimeItem.TimeItemFFloat)
-                    thenaoatimeitem.TimeItem.TimeItemPeriod = thenaoatimeitem.TimeItem.TimeItemEEndTime.Subtract(thenaoatimeitem.TimeItem.TimeItemEStarTime).Ticks
-                    thenaoatimeitem.TimeItem.TimeItemLStarTime = thenaoatimeitem.TimeItem.TimeItemEStarTime
-                    thenaoatimeitem.TimeItem.TimeItemLEndTime = thenaoatimeitem.TimeItem.TimeItemEEndTime
-                    thenaoatimeitem.TimeItem.TimeItemHEEndTime = thenaoatimeitem.TimeItem.TimeItemEEndTime
+                    Dim timeActivity As New AOATimeItem(_thetimeitem, _aOATimeItemLink.StartAOA.AOATimeItems)
+                    _thetimeitem.AOATimeItem = timeActivity
+                    _aOATimeItemLink.StartAOA.AOATimeItems.AddItem(timeActivity)
+                    timeActivity.TimeItemProperty = AOATimeItemProperty.TimeActivity
+                    timeActivity.TimeItem.TimeItemEStarTime = _aOATimeItemLink.StartAOA.TimeItem.TimeItemEEndTime.AddTicks(_aOATimeItemLink.StartAOA.TimeItem.TimeItemFFloat)
+                    timeActivity.TimeItem.TimeItemEEndTime = _aOATimeItemLink.TargetAOA.TimeItem.TimeItemEEndTime.AddTicks(_aOATimeItemLink.TargetAOA.TimeItem.TimeItemFFloat)
+                    timeActivity.TimeItem.TimeItemPeriod = timeActivity.TimeItem.TimeItemEEndTime.Subtract(timeActivity.TimeItem.TimeItemEStarTime).Ticks
+                    timeActivity.TimeItem.TimeItemLStarTime = timeActivity.TimeItem.TimeItemEStarTime
+                    timeActivity.TimeItem.TimeItemLEndTime = timeActivity.TimeItem.TimeItemEEndTime
+                    timeActivity.TimeItem.TimeItemHEEndTime = timeActivity.TimeItem.TimeItemEEndTime
                     AOATimeItemLinkLib.Remove(_aOATimeItemLink)
-                    AOATimeItemLinkLib.AddLink(New AOATimeItemLink(_aOATimeItemLink.StartAOA, thenaoatimeitem, TimeItemLinkStyle.StopToStart))
+                    AOATimeItemLinkLib.AddLink(New AOATimeItemLink(_aOATimeItemLink.StartAOA, timeActivity, TimeItemLinkStyle.StopToStart))
 
                     Dim CLinks As ArrayList = AOATimeItemLinkLib.GetAOATimeItemsFromStart(_aOATimeItemLink.TargetAOA)
                     If CLinks.Count > 0 Then
                         For k As Integer = 0 To CLinks.Count - 1
-                            AOATimeItemLinkLib.AddLink(New AOATimeItemLink(thenaoatimeitem, DirectCast(CLinks.Item(k), AOATimeItem), TimeItemLinkStyle.StopToStart))
+                            AOATimeItemLinkLib.AddLink(New AOATimeItemLink(timeActivity, DirectCast(CLinks.Item(k), AOATimeItem), TimeItemLinkStyle.StopToStart))
                         Next k
                     Else
-                        thenaoatimeitem.NextMe = _aOATimeItemLink.TargetAOA
+                        timeActivity.NextMe = _aOATimeItemLink.TargetAOA
                     End If
 
                     j = j - 1
@@ -826,23 +826,23 @@ l:
                     sAOATimeItemLink.Tag = System.Math.Abs(sAOATimeItemLink.Tag)
                 End If
                 Dim theTimeItem As New TimeItem(GanttPlan.ExcelGanttRows)
-                Dim IsoAOATimeItem As New AOATimeItem(theTimeItem, sAOATimeItemLink.TargetAOA.AOATimeItems)
-                theTimeItem.AOATimeItem = IsoAOATimeItem
-                IsoAOATimeItem.TimeItemProperty = AOATimeItemProperty.TimeActivity
-                IsoAOATimeItem.TimeItem.TimeItemEStarTime = sAOATimeItemLink.StartAOA.TimeItem.TimeItemEStarTime
-                IsoAOATimeItem.TimeItem.TimeItemEEndTime = sAOATimeItemLink.TargetAOA.TimeItem.TimeItemEStarTime
-                IsoAOATimeItem.TimeItem.TimeItemPeriod = IsoAOATimeItem.TimeItem.TimeItemEEndTime.Subtract(IsoAOATimeItem.TimeItem.TimeItemEStarTime).Ticks
-                IsoAOATimeItem.TimeItem.TimeItemLStarTime = IsoAOATimeItem.TimeItem.TimeItemEStarTime
-                IsoAOATimeItem.TimeItem.TimeItemLEndTime = IsoAOATimeItem.TimeItem.TimeItemEEndTime
-                IsoAOATimeItem.TimeItem.TimeItemHEEndTime = IsoAOATimeItem.TimeItem.TimeItemEEndTime
+                Dim timeActivity As New AOATimeItem(theTimeItem, sAOATimeItemLink.TargetAOA.AOATimeItems)
+                theTimeItem.AOATimeItem = timeActivity
+                timeActivity.TimeItemProperty = AOATimeItemProperty.TimeActivity
+                timeActivity.TimeItem.TimeItemEStarTime = sAOATimeItemLink.StartAOA.TimeItem.TimeItemEStarTime
+                timeActivity.TimeItem.TimeItemEEndTime = sAOATimeItemLink.TargetAOA.TimeItem.TimeItemEStarTime
+                timeActivity.TimeItem.TimeItemPeriod = timeActivity.TimeItem.TimeItemEEndTime.Subtract(timeActivity.TimeItem.TimeItemEStarTime).Ticks
+                timeActivity.TimeItem.TimeItemLStarTime = timeActivity.TimeItem.TimeItemEStarTime
+                timeActivity.TimeItem.TimeItemLEndTime = timeActivity.TimeItem.TimeItemEEndTime
+                timeActivity.TimeItem.TimeItemHEEndTime = timeActivity.TimeItem.TimeItemEEndTime
 
                 ' A span of one second (10,000,000 ticks) or less gets no time activity. The
                 ' target itself stands in, so the point owners set below apply to the target.
-                If IsoAOATimeItem.TimeItem.TimeItemPeriod <= 10000000 Then
-                    IsoAOATimeItem = sAOATimeItemLink.TargetAOA
+                If timeActivity.TimeItem.TimeItemPeriod <= 10000000 Then
+                    timeActivity = sAOATimeItemLink.TargetAOA
                 Else
-                    sAOATimeItemLink.TargetAOA.AOATimeItems.AddItem(IsoAOATimeItem)
-                    AOATimeItemLinkLib.AddLink(New AOATimeItemLink(IsoAOATimeItem, sAOATimeItemLink.TargetAOA, TimeItemLinkStyle.StopToStart))
+                    sAOATimeItemLink.TargetAOA.AOATimeItems.AddItem(timeActivity)
+                    AOATimeItemLinkLib.AddLink(New AOATimeItemLink(timeActivity, sAOATimeItemLink.TargetAOA, TimeItemLinkStyle.StopToStart))
                 End If
                 AOATimeItemLinkLib.Remove(sAOATimeItemLink)
                 ' This is checked after Remove. An item whose only link was this one now has none
@@ -854,25 +854,25 @@ l:
                 ' The item is queued so that LinkFrontHeadPoint later copies to it the
                 ' predecessors of the item named in HeadPoint.AOATimeItem, which the next line
                 ' sets to the start item.
-                FrontHeadPoints.Add(IsoAOATimeItem)
-                IsoAOATimeItem.HeadPoint.AOATimeItem = sAOATimeItemLink.StartAOA
-                IsoAOATimeItem.EndPoint.AOATimeItem = sAOATimeItemLink.TargetAOA
+                FrontHeadPoints.Add(timeActivity)
+                timeActivity.HeadPoint.AOATimeItem = sAOATimeItemLink.StartAOA
+                timeActivity.EndPoint.AOATimeItem = sAOATimeItemLink.TargetAOA
 
             Case TimeItemLinkStyle.StartToStart
                 Dim __thetimeitem As TimeItem = New TimeItem(GanttPlan.ExcelGanttRows)
-                Dim Naoatimeitem As New AOATimeItem(__thetimeitem, sAOATimeItemLink.StartAOA.AOATimeItems)
-                __thetimeitem.AOATimeItem = Naoatimeitem
-                Naoatimeitem.TimeItemProperty = AOATimeItemProperty.TimeActivity
-                Naoatimeitem.TimeItem.TimeItemEStarTime = sAOATimeItemLink.StartAOA.TimeItem.TimeItemEStarTime
-                Naoatimeitem.TimeItem.TimeItemEEndTime = sAOATimeItemLink.TargetAOA.TimeItem.TimeItemEEndTime.AddTicks(sAOATimeItemLink.TargetAOA.TimeItem.TimeItemFFloat)
-                Naoatimeitem.TimeItem.TimeItemPeriod = Naoatimeitem.TimeItem.TimeItemEEndTime.Subtract(Naoatimeitem.TimeItem.TimeItemEStarTime).Ticks
-                Naoatimeitem.TimeItem.TimeItemLStarTime = Naoatimeitem.TimeItem.TimeItemEStarTime
-                Naoatimeitem.TimeItem.TimeItemLEndTime = Naoatimeitem.TimeItem.TimeItemEEndTime
-                Naoatimeitem.TimeItem.TimeItemHEEndTime = Naoatimeitem.TimeItem.TimeItemEEndTime
+                Dim timeActivity As New AOATimeItem(__thetimeitem, sAOATimeItemLink.StartAOA.AOATimeItems)
+                __thetimeitem.AOATimeItem = timeActivity
+                timeActivity.TimeItemProperty = AOATimeItemProperty.TimeActivity
+                timeActivity.TimeItem.TimeItemEStarTime = sAOATimeItemLink.StartAOA.TimeItem.TimeItemEStarTime
+                timeActivity.TimeItem.TimeItemEEndTime = sAOATimeItemLink.TargetAOA.TimeItem.TimeItemEEndTime.AddTicks(sAOATimeItemLink.TargetAOA.TimeItem.TimeItemFFloat)
+                timeActivity.TimeItem.TimeItemPeriod = timeActivity.TimeItem.TimeItemEEndTime.Subtract(timeActivity.TimeItem.TimeItemEStarTime).Ticks
+                timeActivity.TimeItem.TimeItemLStarTime = timeActivity.TimeItem.TimeItemEStarTime
+                timeActivity.TimeItem.TimeItemLEndTime = timeActivity.TimeItem.TimeItemEEndTime
+                timeActivity.TimeItem.TimeItemHEEndTime = timeActivity.TimeItem.TimeItemEEndTime
                 ' A span of one second or less is recast as finish-to-start from the former target
                 ' to the former start. Tag is the gap from the former target's early finish plus
                 ' free float to the former start's early start, and the link is handled again.
-                If Naoatimeitem.TimeItem.TimeItemPeriod <= 10000000 Then
+                If timeActivity.TimeItem.TimeItemPeriod <= 10000000 Then
                     Dim tAOA As AOATimeItem = sAOATimeItemLink.StartAOA
                     sAOATimeItemLink.StartAOA = sAOATimeItemLink.TargetAOA
                     sAOATimeItemLink.TargetAOA = tAOA
@@ -882,7 +882,7 @@ l:
                     Exit Select
                 End If
 
-                sAOATimeItemLink.StartAOA.AOATimeItems.AddItem(Naoatimeitem)
+                sAOATimeItemLink.StartAOA.AOATimeItems.AddItem(timeActivity)
                 AOATimeItemLinkLib.Remove(sAOATimeItemLink)
 
                 '还要建立连接的连表
@@ -891,17 +891,17 @@ l:
                 End If
                 If Not AOATimeItemLinkLib.isExistTimeItem(sAOATimeItemLink.TargetAOA) Then EndHeadPoints.Add(sAOATimeItemLink.TargetAOA)
 
-                FrontHeadPoints.Add(Naoatimeitem)
+                FrontHeadPoints.Add(timeActivity)
 
                 ' The time activity shares the start item's head point object and the target's end
                 ' point object, so its arrow spans those two nodes. The owner writes that follow
                 ' therefore change those shared points as well.
-                Naoatimeitem.HeadPoint = sAOATimeItemLink.StartAOA.HeadPoint
-                Naoatimeitem.HeadPoint.AOATimeItem = sAOATimeItemLink.StartAOA
+                timeActivity.HeadPoint = sAOATimeItemLink.StartAOA.HeadPoint
+                timeActivity.HeadPoint.AOATimeItem = sAOATimeItemLink.StartAOA
 
-                FrontEndPoints.Add(Naoatimeitem)
-                Naoatimeitem.EndPoint = sAOATimeItemLink.TargetAOA.EndPoint
-                Naoatimeitem.EndPoint.AOATimeItem = sAOATimeItemLink.TargetAOA
+                FrontEndPoints.Add(timeActivity)
+                timeActivity.EndPoint = sAOATimeItemLink.TargetAOA.EndPoint
+                timeActivity.EndPoint.AOATimeItem = sAOATimeItemLink.TargetAOA
 
             Case TimeItemLinkStyle.StopToStart
                 ' The same gap rule applies as in SortAOATimeItemLinks. Above 1.1 s a bridging
@@ -910,21 +910,21 @@ l:
                 Dim ts As Long = sAOATimeItemLink.TargetAOA.TimeItem.TimeItemEStarTime.Subtract(sAOATimeItemLink.StartAOA.TimeItem.TimeItemEEndTime.AddTicks(sAOATimeItemLink.StartAOA.TimeItem.TimeItemFFloat)).Ticks
                 If ts > 11000000 Then
                     Dim _thetimeitem As New TimeItem(GanttPlan.ExcelGanttRows)
-                    Dim thenaoatimeitem As New AOATimeItem(_thetimeitem, sAOATimeItemLink.TargetAOA.AOATimeItems)
-                    _thetimeitem.AOATimeItem = thenaoatimeitem
-                    sAOATimeItemLink.TargetAOA.AOATimeItems.AddItem(thenaoatimeitem)
-                    thenaoatimeitem.TimeItemProperty = AOATimeItemProperty.TimeActivity
-                    thenaoatimeitem.TimeItem.TimeItemEStarTime = sAOATimeItemLink.StartAOA.TimeItem.TimeItemEEndTime.AddTicks(sAOATimeItemLink.StartAOA.TimeItem.TimeItemFFloat)
-                    thenaoatimeitem.TimeItem.TimeItemEEndTime = sAOATimeItemLink.TargetAOA.TimeItem.TimeItemEStarTime
-                    thenaoatimeitem.TimeItem.TimeItemPeriod = thenaoatimeitem.TimeItem.TimeItemEEndTime.Subtract(thenaoatimeitem.TimeItem.TimeItemEStarTime).Ticks
-                    thenaoatimeitem.TimeItem.TimeItemLStarTime = thenaoatimeitem.TimeItem.TimeItemEStarTime
-                    thenaoatimeitem.TimeItem.TimeItemLEndTime = thenaoatimeitem.TimeItem.TimeItemEEndTime
-                    thenaoatimeitem.TimeItem.TimeItemHEEndTime = thenaoatimeitem.TimeItem.TimeItemEEndTime
-                    If thenaoatimeitem.TimeItem.TimeItemPeriod = 0 Then Stop
+                    Dim timeActivity As New AOATimeItem(_thetimeitem, sAOATimeItemLink.TargetAOA.AOATimeItems)
+                    _thetimeitem.AOATimeItem = timeActivity
+                    sAOATimeItemLink.TargetAOA.AOATimeItems.AddItem(timeActivity)
+                    timeActivity.TimeItemProperty = AOATimeItemProperty.TimeActivity
+                    timeActivity.TimeItem.TimeItemEStarTime = sAOATimeItemLink.StartAOA.TimeItem.TimeItemEEndTime.AddTicks(sAOATimeItemLink.StartAOA.TimeItem.TimeItemFFloat)
+                    timeActivity.TimeItem.TimeItemEEndTime = sAOATimeItemLink.TargetAOA.TimeItem.TimeItemEStarTime
+                    timeActivity.TimeItem.TimeItemPeriod = timeActivity.TimeItem.TimeItemEEndTime.Subtract(timeActivity.TimeItem.TimeItemEStarTime).Ticks
+                    timeActivity.TimeItem.TimeItemLStarTime = timeActivity.TimeItem.TimeItemEStarTime
+                    timeActivity.TimeItem.TimeItemLEndTime = timeActivity.TimeItem.TimeItemEEndTime
+                    timeActivity.TimeItem.TimeItemHEEndTime = timeActivity.TimeItem.TimeItemEEndTime
+                    If timeActivity.TimeItem.TimeItemPeriod = 0 Then Stop
 
                     AOATimeItemLinkLib.Remove(sAOATimeItemLink)
-                    AOATimeItemLinkLib.AddLink(New AOATimeItemLink(sAOATimeItemLink.StartAOA, thenaoatimeitem, TimeItemLinkStyle.StopToStart))
-                    AOATimeItemLinkLib.AddLink(New AOATimeItemLink(thenaoatimeitem, sAOATimeItemLink.TargetAOA, TimeItemLinkStyle.StopToStart))
+                    AOATimeItemLinkLib.AddLink(New AOATimeItemLink(sAOATimeItemLink.StartAOA, timeActivity, TimeItemLinkStyle.StopToStart))
+                    AOATimeItemLinkLib.AddLink(New AOATimeItemLink(timeActivity, sAOATimeItemLink.TargetAOA, TimeItemLinkStyle.StopToStart))
                 ElseIf ts <= -1000000 Then
                     If sAOATimeItemLink.TargetAOA.TimeItem.TimeItemEStarTime >= sAOATimeItemLink.StartAOA.TimeItem.TimeItemEEndTime.AddTicks(sAOATimeItemLink.StartAOA.TimeItem.TimeItemFFloat) Then
                         sAOATimeItemLink.Tag = sAOATimeItemLink.TargetAOA.TimeItem.TimeItemEStarTime.Subtract(sAOATimeItemLink.StartAOA.TimeItem.TimeItemLEndTime.AddTicks(sAOATimeItemLink.StartAOA.TimeItem.TimeItemFFloat)).Ticks
@@ -943,33 +943,33 @@ l:
             Case TimeItemLinkStyle.StopToStop
 
                 Dim __thetimeitem As TimeItem = New TimeItem(GanttPlan.ExcelGanttRows)
-                Dim Naoatimeitem As New AOATimeItem(__thetimeitem, sAOATimeItemLink.StartAOA.AOATimeItems)
-                __thetimeitem.AOATimeItem = Naoatimeitem
-                Naoatimeitem.TimeItemProperty = AOATimeItemProperty.TimeActivity
-                Naoatimeitem.TimeItem.TimeItemEStarTime = sAOATimeItemLink.StartAOA.TimeItem.TimeItemEEndTime.AddTicks(sAOATimeItemLink.StartAOA.TimeItem.TimeItemFFloat)
-                Naoatimeitem.TimeItem.TimeItemEEndTime = sAOATimeItemLink.TargetAOA.TimeItem.TimeItemEEndTime.AddTicks(sAOATimeItemLink.TargetAOA.TimeItem.TimeItemFFloat)
-                Naoatimeitem.TimeItem.TimeItemPeriod = Naoatimeitem.TimeItem.TimeItemEEndTime.Subtract(Naoatimeitem.TimeItem.TimeItemEStarTime).Ticks
-                Naoatimeitem.TimeItem.TimeItemLStarTime = Naoatimeitem.TimeItem.TimeItemEStarTime
-                Naoatimeitem.TimeItem.TimeItemLEndTime = Naoatimeitem.TimeItem.TimeItemEEndTime
-                Naoatimeitem.TimeItem.TimeItemHEEndTime = Naoatimeitem.TimeItem.TimeItemEEndTime
+                Dim timeActivity As New AOATimeItem(__thetimeitem, sAOATimeItemLink.StartAOA.AOATimeItems)
+                __thetimeitem.AOATimeItem = timeActivity
+                timeActivity.TimeItemProperty = AOATimeItemProperty.TimeActivity
+                timeActivity.TimeItem.TimeItemEStarTime = sAOATimeItemLink.StartAOA.TimeItem.TimeItemEEndTime.AddTicks(sAOATimeItemLink.StartAOA.TimeItem.TimeItemFFloat)
+                timeActivity.TimeItem.TimeItemEEndTime = sAOATimeItemLink.TargetAOA.TimeItem.TimeItemEEndTime.AddTicks(sAOATimeItemLink.TargetAOA.TimeItem.TimeItemFFloat)
+                timeActivity.TimeItem.TimeItemPeriod = timeActivity.TimeItem.TimeItemEEndTime.Subtract(timeActivity.TimeItem.TimeItemEStarTime).Ticks
+                timeActivity.TimeItem.TimeItemLStarTime = timeActivity.TimeItem.TimeItemEStarTime
+                timeActivity.TimeItem.TimeItemLEndTime = timeActivity.TimeItem.TimeItemEEndTime
+                timeActivity.TimeItem.TimeItemHEEndTime = timeActivity.TimeItem.TimeItemEEndTime
 
                 ' If the target finishes first, the link is turned round and the time activity's
                 ' times are swapped so that the period becomes positive. Example: a start
                 ' finishing at 17:00 and a target at 15:00 give a period of -2 h, which becomes
                 ' 15:00 to 17:00 from the former target.
-                If Naoatimeitem.TimeItem.TimeItemPeriod < 0 Then
+                If timeActivity.TimeItem.TimeItemPeriod < 0 Then
                     Dim tAOA As AOATimeItem = sAOATimeItemLink.StartAOA
                     sAOATimeItemLink.StartAOA = sAOATimeItemLink.TargetAOA
                     sAOATimeItemLink.TargetAOA = tAOA
                     sAOATimeItemLink.Tag = System.Math.Abs(sAOATimeItemLink.Tag)
 
-                    Dim t As Date = Naoatimeitem.TimeItem.TimeItemEStarTime
-                    Naoatimeitem.TimeItem.TimeItemEStarTime = Naoatimeitem.TimeItem.TimeItemEEndTime
-                    Naoatimeitem.TimeItem.TimeItemEEndTime = t
-                    Naoatimeitem.TimeItem.TimeItemPeriod = -Naoatimeitem.TimeItem.TimeItemPeriod
-                    Naoatimeitem.TimeItem.TimeItemLStarTime = Naoatimeitem.TimeItem.TimeItemEStarTime
-                    Naoatimeitem.TimeItem.TimeItemLEndTime = Naoatimeitem.TimeItem.TimeItemEEndTime
-                    Naoatimeitem.TimeItem.TimeItemHEEndTime = Naoatimeitem.TimeItem.TimeItemEEndTime
+                    Dim t As Date = timeActivity.TimeItem.TimeItemEStarTime
+                    timeActivity.TimeItem.TimeItemEStarTime = timeActivity.TimeItem.TimeItemEEndTime
+                    timeActivity.TimeItem.TimeItemEEndTime = t
+                    timeActivity.TimeItem.TimeItemPeriod = -timeActivity.TimeItem.TimeItemPeriod
+                    timeActivity.TimeItem.TimeItemLStarTime = timeActivity.TimeItem.TimeItemEStarTime
+                    timeActivity.TimeItem.TimeItemLEndTime = timeActivity.TimeItem.TimeItemEEndTime
+                    timeActivity.TimeItem.TimeItemHEEndTime = timeActivity.TimeItem.TimeItemEEndTime
                 End If
 
                 AOATimeItemLinkLib.Remove(sAOATimeItemLink)
@@ -980,16 +980,16 @@ l:
 
                 ' A zero period gets no time activity. The start item itself is then queued in
                 ' FrontEndPoints and is linked to the target's successors later.
-                If Naoatimeitem.TimeItem.TimeItemPeriod > 0 Then
-                    sAOATimeItemLink.StartAOA.AOATimeItems.AddItem(Naoatimeitem)
-                    AOATimeItemLinkLib.AddLink(New AOATimeItemLink(sAOATimeItemLink.StartAOA, Naoatimeitem, TimeItemLinkStyle.StopToStart))
+                If timeActivity.TimeItem.TimeItemPeriod > 0 Then
+                    sAOATimeItemLink.StartAOA.AOATimeItems.AddItem(timeActivity)
+                    AOATimeItemLinkLib.AddLink(New AOATimeItemLink(sAOATimeItemLink.StartAOA, timeActivity, TimeItemLinkStyle.StopToStart))
                 End If
 
-                If Naoatimeitem.TimeItem.TimeItemPeriod > 0 Then
-                    FrontEndPoints.Add(Naoatimeitem)
+                If timeActivity.TimeItem.TimeItemPeriod > 0 Then
+                    FrontEndPoints.Add(timeActivity)
                     ' EndPoint.AOATimeItem names the item whose successors LinkFrontEndPoint will
                     ' copy.
-                    Naoatimeitem.EndPoint.AOATimeItem = sAOATimeItemLink.TargetAOA
+                    timeActivity.EndPoint.AOATimeItem = sAOATimeItemLink.TargetAOA
                 Else
                     FrontEndPoints.Add(sAOATimeItemLink.StartAOA)
                     sAOATimeItemLink.StartAOA.EndPoint.AOATimeItem = sAOATimeItemLink.TargetAOA
@@ -1074,7 +1074,7 @@ l:
     ''' <remarks></remarks>
     Private Sub OptimumDummy(a As AOATimeItemLink)
         Dim __thetimeitem As TimeItem
-        Dim Nnaoatimeitem As AOATimeItem
+        Dim timeActivity As AOATimeItem
         Dim CLinks As ArrayList
         Dim ctl As Long
         Select Case a.LinkStyle
@@ -1089,34 +1089,34 @@ l:
                 End If
 
                 __thetimeitem = New TimeItem(GanttPlan.ExcelGanttRows)
-                Nnaoatimeitem = New AOATimeItem(__thetimeitem, a.TargetAOA.AOATimeItems)
-                __thetimeitem.AOATimeItem = Nnaoatimeitem
+                timeActivity = New AOATimeItem(__thetimeitem, a.TargetAOA.AOATimeItems)
+                __thetimeitem.AOATimeItem = timeActivity
 
-                Nnaoatimeitem.TimeItemProperty = AOATimeItemProperty.TimeActivity
-                Nnaoatimeitem.TimeItem.TimeItemEStarTime = a.StartAOA.TimeItem.TimeItemEStarTime
-                Nnaoatimeitem.TimeItem.TimeItemEEndTime = a.TargetAOA.TimeItem.TimeItemEStarTime
-                Nnaoatimeitem.TimeItem.TimeItemPeriod = Nnaoatimeitem.TimeItem.TimeItemEEndTime.Subtract(Nnaoatimeitem.TimeItem.TimeItemEStarTime).Ticks
-                Nnaoatimeitem.TimeItem.TimeItemLStarTime = Nnaoatimeitem.TimeItem.TimeItemEStarTime
-                Nnaoatimeitem.TimeItem.TimeItemLEndTime = Nnaoatimeitem.TimeItem.TimeItemEEndTime
-                Nnaoatimeitem.TimeItem.TimeItemHEEndTime = Nnaoatimeitem.TimeItem.TimeItemEEndTime
+                timeActivity.TimeItemProperty = AOATimeItemProperty.TimeActivity
+                timeActivity.TimeItem.TimeItemEStarTime = a.StartAOA.TimeItem.TimeItemEStarTime
+                timeActivity.TimeItem.TimeItemEEndTime = a.TargetAOA.TimeItem.TimeItemEStarTime
+                timeActivity.TimeItem.TimeItemPeriod = timeActivity.TimeItem.TimeItemEEndTime.Subtract(timeActivity.TimeItem.TimeItemEStarTime).Ticks
+                timeActivity.TimeItem.TimeItemLStarTime = timeActivity.TimeItem.TimeItemEStarTime
+                timeActivity.TimeItem.TimeItemLEndTime = timeActivity.TimeItem.TimeItemEEndTime
+                timeActivity.TimeItem.TimeItemHEEndTime = timeActivity.TimeItem.TimeItemEEndTime
 
                 ' With equal times no time activity is made, and the target stands in for it.
-                If Nnaoatimeitem.TimeItem.TimeItemEStarTime = Nnaoatimeitem.TimeItem.TimeItemEEndTime Then
-                    Nnaoatimeitem = a.TargetAOA
+                If timeActivity.TimeItem.TimeItemEStarTime = timeActivity.TimeItem.TimeItemEEndTime Then
+                    timeActivity = a.TargetAOA
                 Else
-                    a.TargetAOA.AOATimeItems.AddItem(Nnaoatimeitem)
-                    AOATimeItemLinkLib.AddLink(New AOATimeItemLink(Nnaoatimeitem, a.TargetAOA, TimeItemLinkStyle.StopToStart))
+                    a.TargetAOA.AOATimeItems.AddItem(timeActivity)
+                    AOATimeItemLinkLib.AddLink(New AOATimeItemLink(timeActivity, a.TargetAOA, TimeItemLinkStyle.StopToStart))
                 End If
 
                 AOATimeItemLinkLib.Remove(a)
                 CLinks = AOATimeItemLinkLib.GetLinksFromTarget(a.StartAOA)
                 If CLinks.Count > 0 Then
                     For i As Integer = 0 To CLinks.Count - 1
-                        AOATimeItemLinkLib.AddLink(New AOATimeItemLink(DirectCast(CLinks.Item(i), AOATimeItemLink).StartAOA, Nnaoatimeitem, TimeItemLinkStyle.StopToStart))
+                        AOATimeItemLinkLib.AddLink(New AOATimeItemLink(DirectCast(CLinks.Item(i), AOATimeItemLink).StartAOA, timeActivity, TimeItemLinkStyle.StopToStart))
                     Next i
                 Else
-                    Nnaoatimeitem.HeadPoint.AOATimeItem = a.StartAOA
-                    Nnaoatimeitem.HeadPoint = a.StartAOA.HeadPoint
+                    timeActivity.HeadPoint.AOATimeItem = a.StartAOA
+                    timeActivity.HeadPoint = a.StartAOA.HeadPoint
                 End If
 
             Case TimeItemLinkStyle.StartToStart
@@ -1133,26 +1133,26 @@ l:
                 End If
 
                 Dim __thetimeitem1 As TimeItem = New TimeItem(GanttPlan.ExcelGanttRows)
-                Dim Nnaoatimeitem1 As New AOATimeItem(__thetimeitem1, a.StartAOA.AOATimeItems)
-                __thetimeitem1.AOATimeItem = Nnaoatimeitem1
-                a.StartAOA.AOATimeItems.AddItem(Nnaoatimeitem1)
-                Nnaoatimeitem1.TimeItemProperty = AOATimeItemProperty.TimeActivity
-                Nnaoatimeitem1.TimeItem.TimeItemEStarTime = a.StartAOA.TimeItem.TimeItemEStarTime
-                Nnaoatimeitem1.TimeItem.TimeItemEEndTime = a.TargetAOA.TimeItem.TimeItemEEndTime.AddTicks(a.TargetAOA.TimeItem.TimeItemFFloat)
-                Nnaoatimeitem1.TimeItem.TimeItemPeriod = Nnaoatimeitem1.TimeItem.TimeItemEEndTime.Subtract(Nnaoatimeitem1.TimeItem.TimeItemEStarTime).Ticks
-                Nnaoatimeitem1.TimeItem.TimeItemLStarTime = Nnaoatimeitem1.TimeItem.TimeItemEStarTime
-                Nnaoatimeitem1.TimeItem.TimeItemLEndTime = Nnaoatimeitem1.TimeItem.TimeItemEEndTime
-                Nnaoatimeitem1.TimeItem.TimeItemHEEndTime = Nnaoatimeitem1.TimeItem.TimeItemEEndTime
+                Dim timeActivity1 As New AOATimeItem(__thetimeitem1, a.StartAOA.AOATimeItems)
+                __thetimeitem1.AOATimeItem = timeActivity1
+                a.StartAOA.AOATimeItems.AddItem(timeActivity1)
+                timeActivity1.TimeItemProperty = AOATimeItemProperty.TimeActivity
+                timeActivity1.TimeItem.TimeItemEStarTime = a.StartAOA.TimeItem.TimeItemEStarTime
+                timeActivity1.TimeItem.TimeItemEEndTime = a.TargetAOA.TimeItem.TimeItemEEndTime.AddTicks(a.TargetAOA.TimeItem.TimeItemFFloat)
+                timeActivity1.TimeItem.TimeItemPeriod = timeActivity1.TimeItem.TimeItemEEndTime.Subtract(timeActivity1.TimeItem.TimeItemEStarTime).Ticks
+                timeActivity1.TimeItem.TimeItemLStarTime = timeActivity1.TimeItem.TimeItemEStarTime
+                timeActivity1.TimeItem.TimeItemLEndTime = timeActivity1.TimeItem.TimeItemEEndTime
+                timeActivity1.TimeItem.TimeItemHEEndTime = timeActivity1.TimeItem.TimeItemEEndTime
                 AOATimeItemLinkLib.Remove(a)
 
                 CLinks = AOATimeItemLinkLib.GetLinksFromTarget(a.StartAOA)
                 If CLinks.Count > 0 Then
                     For i As Integer = 0 To CLinks.Count - 1
-                        AOATimeItemLinkLib.AddLink(New AOATimeItemLink(DirectCast(CLinks.Item(i), AOATimeItemLink).StartAOA, Nnaoatimeitem1, TimeItemLinkStyle.StopToStart))
+                        AOATimeItemLinkLib.AddLink(New AOATimeItemLink(DirectCast(CLinks.Item(i), AOATimeItemLink).StartAOA, timeActivity1, TimeItemLinkStyle.StopToStart))
                     Next i
                 Else
-                    Nnaoatimeitem1.HeadPoint.AOATimeItem = a.StartAOA
-                    Nnaoatimeitem1.HeadPoint = a.StartAOA.HeadPoint
+                    timeActivity1.HeadPoint.AOATimeItem = a.StartAOA
+                    timeActivity1.HeadPoint = a.StartAOA.HeadPoint
                 End If
 
                 CLinks = AOATimeItemLinkLib.GetLinksFromStart(a.TargetAOA)
@@ -1168,32 +1168,32 @@ l:
                 CLinks = AOATimeItemLinkLib.GetAOATimeItemsFromStart(a.TargetAOA)
                 If CLinks.Count > 0 Then
                     For i As Integer = 0 To CLinks.Count - 1
-                        AOATimeItemLinkLib.AddLink(New AOATimeItemLink(Nnaoatimeitem1, DirectCast(CLinks.Item(i), AOATimeItem), TimeItemLinkStyle.StopToStart))
+                        AOATimeItemLinkLib.AddLink(New AOATimeItemLink(timeActivity1, DirectCast(CLinks.Item(i), AOATimeItem), TimeItemLinkStyle.StopToStart))
                     Next i
                 Else
-                    Nnaoatimeitem1.EndPoint.AOATimeItem = a.TargetAOA
-                    Nnaoatimeitem1.EndPoint = a.TargetAOA.EndPoint
+                    timeActivity1.EndPoint.AOATimeItem = a.TargetAOA
+                    timeActivity1.EndPoint = a.TargetAOA.EndPoint
                 End If
 
             Case TimeItemLinkStyle.StopToStart
                 ctl = a.TargetAOA.TimeItem.TimeItemEStarTime.Subtract(a.StartAOA.TimeItem.TimeItemEEndTime.AddTicks(a.StartAOA.TimeItem.TimeItemFFloat)).Ticks
                 If ctl > 11000000 Then
                     Dim _thetimeitem As New TimeItem(GanttPlan.ExcelGanttRows)
-                    Dim thenaoatimeitem As New AOATimeItem(_thetimeitem, a.TargetAOA.AOATimeItems)
-                    _thetimeitem.AOATimeItem = thenaoatimeitem
-                    a.TargetAOA.AOATimeItems.AddItem(thenaoatimeitem)
-                    thenaoatimeitem.TimeItemProperty = AOATimeItemProperty.TimeActivity
-                    thenaoatimeitem.TimeItem.TimeItemEStarTime = a.StartAOA.TimeItem.TimeItemEEndTime.AddTicks(a.StartAOA.TimeItem.TimeItemFFloat)
-                    thenaoatimeitem.TimeItem.TimeItemEEndTime = a.TargetAOA.TimeItem.TimeItemEStarTime
-                    thenaoatimeitem.TimeItem.TimeItemPeriod = thenaoatimeitem.TimeItem.TimeItemEEndTime.Subtract(thenaoatimeitem.TimeItem.TimeItemEStarTime).Ticks
-                    thenaoatimeitem.TimeItem.TimeItemLStarTime = thenaoatimeitem.TimeItem.TimeItemEStarTime
-                    thenaoatimeitem.TimeItem.TimeItemLEndTime = thenaoatimeitem.TimeItem.TimeItemEEndTime
-                    thenaoatimeitem.TimeItem.TimeItemHEEndTime = thenaoatimeitem.TimeItem.TimeItemEEndTime
+                    Dim bridgeActivity As New AOATimeItem(_thetimeitem, a.TargetAOA.AOATimeItems)
+                    _thetimeitem.AOATimeItem = bridgeActivity
+                    a.TargetAOA.AOATimeItems.AddItem(bridgeActivity)
+                    bridgeActivity.TimeItemProperty = AOATimeItemProperty.TimeActivity
+                    bridgeActivity.TimeItem.TimeItemEStarTime = a.StartAOA.TimeItem.TimeItemEEndTime.AddTicks(a.StartAOA.TimeItem.TimeItemFFloat)
+                    bridgeActivity.TimeItem.TimeItemEEndTime = a.TargetAOA.TimeItem.TimeItemEStarTime
+                    bridgeActivity.TimeItem.TimeItemPeriod = bridgeActivity.TimeItem.TimeItemEEndTime.Subtract(bridgeActivity.TimeItem.TimeItemEStarTime).Ticks
+                    bridgeActivity.TimeItem.TimeItemLStarTime = bridgeActivity.TimeItem.TimeItemEStarTime
+                    bridgeActivity.TimeItem.TimeItemLEndTime = bridgeActivity.TimeItem.TimeItemEEndTime
+                    bridgeActivity.TimeItem.TimeItemHEEndTime = bridgeActivity.TimeItem.TimeItemEEndTime
 
                     AOATimeItemLinkLib.Remove(a)
 
-                    AOATimeItemLinkLib.AddLink(New AOATimeItemLink(a.StartAOA, thenaoatimeitem, TimeItemLinkStyle.StopToStart))
-                    AOATimeItemLinkLib.AddLink(New AOATimeItemLink(thenaoatimeitem, a.TargetAOA, TimeItemLinkStyle.StopToStart))
+                    AOATimeItemLinkLib.AddLink(New AOATimeItemLink(a.StartAOA, bridgeActivity, TimeItemLinkStyle.StopToStart))
+                    AOATimeItemLinkLib.AddLink(New AOATimeItemLink(bridgeActivity, a.TargetAOA, TimeItemLinkStyle.StopToStart))
 
                 ElseIf a.Tag <= -1000000 Then
                     If a.TargetAOA.TimeItem.TimeItemEStarTime >= a.StartAOA.TimeItem.TimeItemLEndTime Then
@@ -1213,19 +1213,19 @@ l:
                 End If
 
                 Dim __thetimeitem2 As TimeItem = New TimeItem(GanttPlan.ExcelGanttRows)
-                Dim Nnaoatimeitem2 As New AOATimeItem(__thetimeitem2, a.StartAOA.AOATimeItems)
-                __thetimeitem2.AOATimeItem = Nnaoatimeitem2
-                a.StartAOA.AOATimeItems.AddItem(Nnaoatimeitem2)
-                Nnaoatimeitem2.TimeItemProperty = AOATimeItemProperty.TimeActivity
-                Nnaoatimeitem2.TimeItem.TimeItemEStarTime = a.StartAOA.TimeItem.TimeItemEEndTime.AddTicks(a.StartAOA.TimeItem.TimeItemFFloat)
-                Nnaoatimeitem2.TimeItem.TimeItemEEndTime = a.TargetAOA.TimeItem.TimeItemEEndTime.AddTicks(a.TargetAOA.TimeItem.TimeItemFFloat)
-                Nnaoatimeitem2.TimeItem.TimeItemPeriod = Nnaoatimeitem2.TimeItem.TimeItemEEndTime.Subtract(Nnaoatimeitem2.TimeItem.TimeItemEStarTime).Ticks
-                Nnaoatimeitem2.TimeItem.TimeItemLStarTime = Nnaoatimeitem2.TimeItem.TimeItemEStarTime
-                Nnaoatimeitem2.TimeItem.TimeItemLEndTime = Nnaoatimeitem2.TimeItem.TimeItemEEndTime
-                Nnaoatimeitem2.TimeItem.TimeItemHEEndTime = Nnaoatimeitem2.TimeItem.TimeItemEEndTime
+                Dim timeActivity2 As New AOATimeItem(__thetimeitem2, a.StartAOA.AOATimeItems)
+                __thetimeitem2.AOATimeItem = timeActivity2
+                a.StartAOA.AOATimeItems.AddItem(timeActivity2)
+                timeActivity2.TimeItemProperty = AOATimeItemProperty.TimeActivity
+                timeActivity2.TimeItem.TimeItemEStarTime = a.StartAOA.TimeItem.TimeItemEEndTime.AddTicks(a.StartAOA.TimeItem.TimeItemFFloat)
+                timeActivity2.TimeItem.TimeItemEEndTime = a.TargetAOA.TimeItem.TimeItemEEndTime.AddTicks(a.TargetAOA.TimeItem.TimeItemFFloat)
+                timeActivity2.TimeItem.TimeItemPeriod = timeActivity2.TimeItem.TimeItemEEndTime.Subtract(timeActivity2.TimeItem.TimeItemEStarTime).Ticks
+                timeActivity2.TimeItem.TimeItemLStarTime = timeActivity2.TimeItem.TimeItemEStarTime
+                timeActivity2.TimeItem.TimeItemLEndTime = timeActivity2.TimeItem.TimeItemEEndTime
+                timeActivity2.TimeItem.TimeItemHEEndTime = timeActivity2.TimeItem.TimeItemEEndTime
 
                 AOATimeItemLinkLib.Remove(a)
-                AOATimeItemLinkLib.AddLink(New AOATimeItemLink(a.StartAOA, Nnaoatimeitem2, TimeItemLinkStyle.StopToStart))
+                AOATimeItemLinkLib.AddLink(New AOATimeItemLink(a.StartAOA, timeActivity2, TimeItemLinkStyle.StopToStart))
 
                 CLinks = AOATimeItemLinkLib.GetLinksFromStart(a.TargetAOA)
 
@@ -1240,11 +1240,11 @@ l:
                 CLinks = AOATimeItemLinkLib.GetAOATimeItemsFromStart(a.TargetAOA)
                 If CLinks.Count > 0 Then
                     For i As Integer = 0 To CLinks.Count - 1
-                        AOATimeItemLinkLib.AddLink(New AOATimeItemLink(Nnaoatimeitem2, DirectCast(CLinks.Item(i), AOATimeItem), TimeItemLinkStyle.StopToStart))
+                        AOATimeItemLinkLib.AddLink(New AOATimeItemLink(timeActivity2, DirectCast(CLinks.Item(i), AOATimeItem), TimeItemLinkStyle.StopToStart))
                     Next i
                 Else
-                    Nnaoatimeitem2.EndPoint.AOATimeItem = a.TargetAOA
-                    Nnaoatimeitem2.EndPoint = a.TargetAOA.EndPoint
+                    timeActivity2.EndPoint.AOATimeItem = a.TargetAOA
+                    timeActivity2.EndPoint = a.TargetAOA.EndPoint
                 End If
 
         End Select
