@@ -1575,7 +1575,7 @@ l:
                             aoapoint.AOATimeItem = DirectCast(incomingLinks.Item(0), AOATimeItemLink).StartAOA
                             DirectCast(incomingLinks.Item(0), AOATimeItemLink).StartAOA.EndPoint = aoapoint
                             DirectCast(aoa.Item(w), AOATimeItem).HeadPoint = DirectCast(incomingLinks.Item(0), AOATimeItemLink).StartAOA.EndPoint
-                            If DirectCast(aoa.Item(w), AOATimeItem).TimeItem.TimeItemType = 2 Or DirectCast(aoa.Item(w), AOATimeItem).TimeItem.TimeItemType = 3 Then
+                            If DirectCast(aoa.Item(w), AOATimeItem).TimeItem.TimeItemType = TimeItemTypeEnum.Milestone_Start Or DirectCast(aoa.Item(w), AOATimeItem).TimeItem.TimeItemType = TimeItemTypeEnum.Milestone_End Then
                                 DirectCast(aoa.Item(w), AOATimeItem).EndPoint = DirectCast(aoa.Item(w), AOATimeItem).HeadPoint
                             End If
 
@@ -1658,7 +1658,7 @@ l:
 
                             For y As Integer = 0 To DirectCast(aoalist.Item(f), AOATimeItem).SuccessorsItems.Count - 1
                                 DirectCast(DirectCast(aoalist.Item(f), AOATimeItem).SuccessorsItems.Item(y), AOATimeItem).HeadPoint = TiePoint
-                                If DirectCast(DirectCast(aoalist.Item(f), AOATimeItem).SuccessorsItems.Item(y), AOATimeItem).TimeItem.TimeItemType = 2 Or DirectCast(DirectCast(aoalist.Item(f), AOATimeItem).SuccessorsItems.Item(y), AOATimeItem).TimeItem.TimeItemType = 3 Then
+                                If DirectCast(DirectCast(aoalist.Item(f), AOATimeItem).SuccessorsItems.Item(y), AOATimeItem).TimeItem.TimeItemType = TimeItemTypeEnum.Milestone_Start Or DirectCast(DirectCast(aoalist.Item(f), AOATimeItem).SuccessorsItems.Item(y), AOATimeItem).TimeItem.TimeItemType = TimeItemTypeEnum.Milestone_End Then
                                     DirectCast(DirectCast(aoalist.Item(f), AOATimeItem).SuccessorsItems.Item(y), AOATimeItem).EndPoint = TiePoint
                                 End If
                             Next
@@ -1807,7 +1807,7 @@ l:
             Dim milestoneCount As Integer = 0
             findings = AOATimeItemLinkLib.GetAOATimeItemsFromStart(DirectCast(a.Item(w1), AOATimeItem))
             For w2 As Integer = 0 To findings.Count - 1
-                If DirectCast(findings.Item(w2), AOATimeItem).TimeItem.TimeItemType = 2 Or DirectCast(findings.Item(w2), AOATimeItem).TimeItem.TimeItemType = 3 Then
+                If DirectCast(findings.Item(w2), AOATimeItem).TimeItem.TimeItemType = TimeItemTypeEnum.Milestone_Start Or DirectCast(findings.Item(w2), AOATimeItem).TimeItem.TimeItemType = TimeItemTypeEnum.Milestone_End Then
                     milestoneCount = milestoneCount + 1
                     ' The first type 2 or 3 successor keeps its direct link. Each later one is
                     ' reached through its own zero-length dummy, timed at its early start.
@@ -1959,7 +1959,7 @@ l:
             ' using the successor list read at the top of this iteration.
             Dim milestoneCount As Integer = 0
             For j As Integer = 0 To ends.Count - 1
-                If DirectCast(ends.Item(j), AOATimeItem).TimeItem.TimeItemType = 2 Or DirectCast(ends.Item(j), AOATimeItem).TimeItem.TimeItemType = 3 Then
+                If DirectCast(ends.Item(j), AOATimeItem).TimeItem.TimeItemType = TimeItemTypeEnum.Milestone_Start Or DirectCast(ends.Item(j), AOATimeItem).TimeItem.TimeItemType = TimeItemTypeEnum.Milestone_End Then
                     milestoneCount = milestoneCount + 1
                     If milestoneCount >= 2 Then
                         Dim theItems As AOATimeItems = DirectCast(a.Item(i), AOATimeItem).AOATimeItems
@@ -2075,7 +2075,7 @@ l:
                 ' has its free float replaced by the whole gap measured from its early finish, and
                 ' total float is set to match. Example: early finish 15:00, free float 1 h, end
                 ' point 18:00; free float and total float both become 3 h = 108,000,000,000 ticks.
-                If DirectCast(EndHeadPoints.Item(i), AOATimeItem).TimeItem.TimeItemEEndTime.AddTicks(DirectCast(EndHeadPoints.Item(i), AOATimeItem).TimeItem.TimeItemFFloat) < _EndPoint.PointTime And DirectCast(EndHeadPoints.Item(i), AOATimeItem).TimeItem.TimeItemType = 0 Then
+                If DirectCast(EndHeadPoints.Item(i), AOATimeItem).TimeItem.TimeItemEEndTime.AddTicks(DirectCast(EndHeadPoints.Item(i), AOATimeItem).TimeItem.TimeItemFFloat) < _EndPoint.PointTime And DirectCast(EndHeadPoints.Item(i), AOATimeItem).TimeItem.TimeItemType = TimeItemTypeEnum.NormalTimeItem Then
 
                     DirectCast(EndHeadPoints.Item(i), AOATimeItem).TimeItem.TimeItemFFloat = _EndPoint.PointTime.Subtract(DirectCast(EndHeadPoints.Item(i), AOATimeItem).TimeItem.TimeItemEEndTime).Ticks
                     DirectCast(EndHeadPoints.Item(i), AOATimeItem).TimeItem.TimeItemTFloat = DirectCast(EndHeadPoints.Item(i), AOATimeItem).TimeItem.TimeItemFFloat
@@ -2096,7 +2096,7 @@ l:
                     theaoapoint.AOATimeItem = DirectCast(a.Item(i), AOATimeItem)
                     theaoapoint.PointTime = DirectCast(a.Item(i), AOATimeItem).TimeItem.TimeItemEStarTime
                 End If
-                If DirectCast(a.Item(i), AOATimeItem).TimeItem.TimeItemType = 2 Or DirectCast(a.Item(i), AOATimeItem).TimeItem.TimeItemType = 3 Then
+                If DirectCast(a.Item(i), AOATimeItem).TimeItem.TimeItemType = TimeItemTypeEnum.Milestone_Start Or DirectCast(a.Item(i), AOATimeItem).TimeItem.TimeItemType = TimeItemTypeEnum.Milestone_End Then
                     DirectCast(a.Item(i), AOATimeItem).EndPoint = DirectCast(a.Item(i), AOATimeItem).HeadPoint
                 End If
             End If
@@ -2183,14 +2183,14 @@ l:
             End If
         Else
             sAOATimeItem.EndPoint = theaoapoint
-            If sAOATimeItem.TimeItem.TimeItemType = 2 Or sAOATimeItem.TimeItem.TimeItemType = 3 Then
+            If sAOATimeItem.TimeItem.TimeItemType = TimeItemTypeEnum.Milestone_Start Or sAOATimeItem.TimeItem.TimeItemType = TimeItemTypeEnum.Milestone_End Then
                 sAOATimeItem.HeadPoint = theaoapoint
             End If
         End If
 
         For i As Integer = 0 To lAOATimeItem.Count - 1
             DirectCast(lAOATimeItem.Item(i), AOATimeItem).HeadPoint = theaoapoint
-            If DirectCast(lAOATimeItem.Item(i), AOATimeItem).TimeItem.TimeItemType = 2 Or DirectCast(lAOATimeItem.Item(i), AOATimeItem).TimeItem.TimeItemType = 3 Then
+            If DirectCast(lAOATimeItem.Item(i), AOATimeItem).TimeItem.TimeItemType = TimeItemTypeEnum.Milestone_Start Or DirectCast(lAOATimeItem.Item(i), AOATimeItem).TimeItem.TimeItemType = TimeItemTypeEnum.Milestone_End Then
                 DirectCast(lAOATimeItem.Item(i), AOATimeItem).EndPoint = theaoapoint
             End If
         Next
@@ -2207,13 +2207,13 @@ l:
                 End Try
                 sAOATimeItem.EndPoint = _EndPoint
                 If _EndPoint.AOATimeItem Is Nothing Then _EndPoint.AOATimeItem = sAOATimeItem
-                If sAOATimeItem.TimeItem.TimeItemType = 2 Or sAOATimeItem.TimeItem.TimeItemType = 3 Then
+                If sAOATimeItem.TimeItem.TimeItemType = TimeItemTypeEnum.Milestone_Start Or sAOATimeItem.TimeItem.TimeItemType = TimeItemTypeEnum.Milestone_End Then
                     sAOATimeItem.HeadPoint = _EndPoint
                 End If
 
                 ' Unlike SortPointItems, this test ignores free float. A type 0 item finishing
                 ' early gets free float and total float equal to the gap from its early finish.
-                If sAOATimeItem.TimeItem.TimeItemEEndTime < _EndPoint.PointTime And sAOATimeItem.TimeItem.TimeItemType = 0 Then
+                If sAOATimeItem.TimeItem.TimeItemEEndTime < _EndPoint.PointTime And sAOATimeItem.TimeItem.TimeItemType = TimeItemTypeEnum.NormalTimeItem Then
                     sAOATimeItem.TimeItem.TimeItemFFloat = _EndPoint.PointTime.Subtract(sAOATimeItem.TimeItem.TimeItemEEndTime).Ticks
                     sAOATimeItem.TimeItem.TimeItemTFloat = sAOATimeItem.TimeItem.TimeItemFFloat
                 End If
@@ -2254,7 +2254,7 @@ l:
         Dim x As ArrayList = AOATimeItemLinkLib.GetAllAOATimeItem
 
         For i As Integer = 0 To x.Count - 1
-            If DirectCast(x.Item(i), AOATimeItem).TimeItem.TimeItemType = 2 Or DirectCast(x.Item(i), AOATimeItem).TimeItem.TimeItemType = 3 Then
+            If DirectCast(x.Item(i), AOATimeItem).TimeItem.TimeItemType = TimeItemTypeEnum.Milestone_Start Or DirectCast(x.Item(i), AOATimeItem).TimeItem.TimeItemType = TimeItemTypeEnum.Milestone_End Then
                 If Not DirectCast(x.Item(i), AOATimeItem).HeadPoint.AOATimeItem Is DirectCast(x.Item(i), AOATimeItem) Then
                     DirectCast(x.Item(i), AOATimeItem).HeadPoint.AOATimeItem = DirectCast(x.Item(i), AOATimeItem)
                 End If
@@ -2294,7 +2294,7 @@ l:
 
             End If
 
-            If a.Item(i).TimeItem.TimeItemType = 2 Or a.Item(i).TimeItem.TimeItemType = 3 Then
+            If a.Item(i).TimeItem.TimeItemType = TimeItemTypeEnum.Milestone_Start Or a.Item(i).TimeItem.TimeItemType = TimeItemTypeEnum.Milestone_End Then
 
                 a.Item(i).HeadPoint.AOATimeItem = a.Item(i)
 
