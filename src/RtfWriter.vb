@@ -8,7 +8,7 @@ Imports XUtilityLib.RtfWriter
 ''' </summary>
 Public Class RtfWriter
 
-    Dim masspe As ExcelPlanDraw
+    Dim planDraw As ExcelPlanDraw
 
     '<name="自定义">
 
@@ -262,11 +262,11 @@ Public Class RtfWriter
     ''' StartTime and EndTime before WriteRtfFile.
     ''' </summary>
     Public Sub New(ByVal ownerplan As ExcelPlanDraw, ByVal FileName As String)
-        masspe = ownerplan
+        planDraw = ownerplan
         Me.fileName = FileName
 
-        starttime1 = masspe.ExcelGanttRows.ProjectStartTime
-        EndTime1 = masspe.ExcelGanttRows.ProjectEndTime
+        starttime1 = planDraw.ExcelGanttRows.ProjectStartTime
+        EndTime1 = planDraw.ExcelGanttRows.ProjectEndTime
     End Sub
 
     Public Sub WriteRtfFile()
@@ -279,8 +279,8 @@ Public Class RtfWriter
         End If
         ' The range is snapped to the time unit before any cell count is taken.
         ' GetGridNumAccordTime and the time-scale loops all measure from these snapped bounds.
-        Me.starttime1 = GetIntDateTime(Me.starttime1, Me.TimeResL, masspe.DateScaler.StartOfWeek, True)
-        Me.EndTime1 = GetIntDateTime(Me.EndTime1, Me.TimeResL, masspe.DateScaler.StartOfWeek, False)
+        Me.starttime1 = GetIntDateTime(Me.starttime1, Me.TimeResL, planDraw.DateScaler.StartOfWeek, True)
+        Me.EndTime1 = GetIntDateTime(Me.EndTime1, Me.TimeResL, planDraw.DateScaler.StartOfWeek, False)
         rtfdoc.Margins(Direction.Top) = papertopmargin1
         rtfdoc.Margins(Direction.Left) = paperleftmargin1
         rtfdoc.Margins(Direction.Right) = paperrightmargin1
@@ -288,59 +288,59 @@ Public Class RtfWriter
         GetWidth()
         Dim ouimeTitle = rtfdoc.addParagraph()
         ' The document title is taken from cell B1, with its font name.
-        ouimeTitle.DefaultCharFormat.Font = rtfdoc.createFont(masspe.GanttworkSheet.Range("B1").Font.Name)
-        ouimeTitle.Text = masspe.GanttworkSheet.Range("B1").Value
+        ouimeTitle.DefaultCharFormat.Font = rtfdoc.createFont(planDraw.GanttworkSheet.Range("B1").Font.Name)
+        ouimeTitle.Text = planDraw.GanttworkSheet.Range("B1").Value
         ouimeTitle.Alignment = Align.Center
 
         Dim inextscroll As Integer
-        For i As Integer = 0 To masspe.outwordcol.Length - 1
+        For i As Integer = 0 To planDraw.outwordcol.Length - 1
             ' Excel column widths are scaled by colwidthfactor into table width units. hidecol
             ' is added to each exported column index to find the sheet column.
-            inextscroll += masspe.GanttworkSheet.Columns(masspe.outwordcol(i) + masspe.hidecol).ColumnWidth * colwidthfactor
+            inextscroll += planDraw.GanttworkSheet.Columns(planDraw.outwordcol(i) + planDraw.hidecol).ColumnWidth * colwidthfactor
         Next
         ' Estimates how many table columns fit across the page: the exported text columns plus
         ' as many time cells of ColWidth as fit in the width left over. For example, a width
         ' of 849, text columns totalling 300 and margins of 20 and 29 leave 500. At ColWidth
         ' 20 that is 25 time cells, so 3 text columns give 28. CInt rounds to the nearest
         ' integer.
-        inextnowrows = CInt(masspe.outwordcol.Length + (Me.paperwidth - inextscroll - Me.paperleftmargin1 - Me.paperrightmargin1) / Me.columnwidth)
+        inextnowrows = CInt(planDraw.outwordcol.Length + (Me.paperwidth - inextscroll - Me.paperleftmargin1 - Me.paperrightmargin1) / Me.columnwidth)
         ' Caps the column count at the number of time cells the snapped range needs, so a
         ' short range does not stretch the table to the page width.
-        Me.frozencol = CInt(Math.Min(CSng(inextnowrows), masspe.outwordcol.Length + GetGridNumAccordTime(masspe, Me.starttime1, Me.EndTime1, Me.EndTime1, Me.TimeResL)))
+        Me.frozencol = CInt(Math.Min(CSng(inextnowrows), planDraw.outwordcol.Length + GetGridNumAccordTime(planDraw, Me.starttime1, Me.EndTime1, Me.EndTime1, Me.TimeResL)))
 
 
         ' Leaves before any table is built when the page cannot even hold the text columns. In
         ' that case nothing is saved.
-        If frozencol < masspe.outwordcol.Length Then
+        If frozencol < planDraw.outwordcol.Length Then
             MsgBox("版面宽度不足以放下时间单元，提高时间精度将不由此导致，请检查设置！")
             Exit Sub
         End If
         ' Each task takes two rows when actual bars are drawn (planned, then actual),
         ' otherwise one. Two more rows hold the time-scale header. For example, 5 tasks with
         ' actual bars give 12 rows.
-        addrowtxt = rtfdoc.addTable((masspe.ExcelGanttRows.Count * IIf(masspe.DrawActualBar, 2, 1)) + 2, Me.frozencol)
+        addrowtxt = rtfdoc.addTable((planDraw.ExcelGanttRows.Count * IIf(planDraw.DrawActualBar, 2, 1)) + 2, Me.frozencol)
         addrowtxt.setInnerBorder(BorderStyle.Single, 1.5!)
         addrowtxt.setOuterBorder(BorderStyle.Single, 3!)
         addrowtxt.Alignment = Align.None
         Dim ouimetempwidth As Single
         ' After the check above, frozencol is never below the text column count, so every
         ' exported column gets its sheet width.
-        For i As Integer = 0 To Math.Min(masspe.outwordcol.Length, frozencol) - 1
-            ouimetempwidth = masspe.GanttworkSheet.Range(RowColToExcelRange(1, masspe.outwordcol(i) + masspe.hidecol, 0, 0), Missing.Value).ColumnWidth * colwidthfactor
+        For i As Integer = 0 To Math.Min(planDraw.outwordcol.Length, frozencol) - 1
+            ouimetempwidth = planDraw.GanttworkSheet.Range(RowColToExcelRange(1, planDraw.outwordcol(i) + planDraw.hidecol, 0, 0), Missing.Value).ColumnWidth * colwidthfactor
             addrowtxt.setColWidth(i, ouimetempwidth)
 
             tablewidth += ouimetempwidth
         Next
-        If Me.frozencol > masspe.outwordcol.Length Then
+        If Me.frozencol > planDraw.outwordcol.Length Then
             ' Recomputes the time-cell width by spreading the free width evenly over the time
             ' columns actually used. With 500 free and 25 time columns each cell is 20 wide.
             ' This overwrites the caller's ColWidth. The bar positions and widths below are
             ' multiples of this value.
-            Me.columnwidth = CInt((Me.paperwidth - inextscroll - Me.paperleftmargin1 - Me.paperrightmargin1) / (Me.frozencol - masspe.outwordcol.Length))
+            Me.columnwidth = CInt((Me.paperwidth - inextscroll - Me.paperleftmargin1 - Me.paperrightmargin1) / (Me.frozencol - planDraw.outwordcol.Length))
         Else
             Me.columnwidth = 0
         End If
-        For i As Integer = masspe.outwordcol.Length To Me.frozencol - 1
+        For i As Integer = planDraw.outwordcol.Length To Me.frozencol - 1
             addrowtxt.setColWidth(i, Me.columnwidth)
             tablewidth += Me.columnwidth
 
@@ -359,15 +359,15 @@ Public Class RtfWriter
         addrowtxt.TitleRowCount = 2
         outgJLLevel()
         drawganttline()
-        If Me.frozencol > masspe.outwordcol.Length Then
+        If Me.frozencol > planDraw.outwordcol.Length Then
             startgantt = 0
             ' startgantt2 is the index of the first time column, right after the exported text
             ' columns.
-            startgantt2 = masspe.outwordcol.Length
+            startgantt2 = planDraw.outwordcol.Length
             drawwetimeline()
         End If
 
-        If Me.frozencol > masspe.outwordcol.Length Then
+        If Me.frozencol > planDraw.outwordcol.Length Then
 
 
             ' Each body row's time area is merged into one cell spanning every time column. A
@@ -375,15 +375,15 @@ Public Class RtfWriter
             ' column. Rows 2 to RowCount-1 are merged, and the two header rows keep their
             ' separate cells.
             For inextg As Integer = 1 To addrowtxt.RowCount - 2
-                addrowtxt.merge(inextg + 1, masspe.outwordcol.Length, 1, Me.frozencol - masspe.outwordcol.Length)
+                addrowtxt.merge(inextg + 1, planDraw.outwordcol.Length, 1, Me.frozencol - planDraw.outwordcol.Length)
             Next
 
         End If
 
         startgantt = 2
 
-        startgantt2 = masspe.outwordcol.Length
-        If Me.frozencol > masspe.outwordcol.Length Then
+        startgantt2 = planDraw.outwordcol.Length
+        If Me.frozencol > planDraw.outwordcol.Length Then
             ' Bars are added to the column at startgantt2, which exists only when there is at
             ' least one time column.
             ouitemptrows()
@@ -407,10 +407,10 @@ Public Class RtfWriter
         Dim ouimecol As FontDescriptor
         ' Each text column's header spans both header rows. Its text and font come from the
         ' sheet's header row, startganttrownum.
-        For i As Integer = 0 To Math.Min(masspe.outwordcol.Length - 1, Me.frozencol - 1)
+        For i As Integer = 0 To Math.Min(planDraw.outwordcol.Length - 1, Me.frozencol - 1)
             addrowtxt.merge(0, i, 2, 1)
 
-            Dim oucrgrow = masspe.GanttworkSheet.Range(RowColToExcelRange(masspe.startganttrownum, masspe.hidecol + masspe.outwordcol.GetValue(i), 0, 0), Missing.Value)
+            Dim oucrgrow = planDraw.GanttworkSheet.Range(RowColToExcelRange(planDraw.startganttrownum, planDraw.hidecol + planDraw.outwordcol.GetValue(i), 0, 0), Missing.Value)
             addrowtxt.cell(0, i).addParagraph().Text = oucrgrow.Text
             addrowtxt.cell(0, i).Alignment = Align.Center
             addrowtxt.cell(0, i).AlignmentVertical = AlignVertical.Middle
@@ -431,13 +431,13 @@ Public Class RtfWriter
 
     Private Sub outgJLLevel()
         Dim oucrgrow As Microsoft.Office.Interop.Excel.Range
-        For j As Integer = 0 To masspe.ExcelGanttRows.Count - 1
-            For i As Integer = 0 To Math.Min(masspe.outwordcol.Length - 1, Me.frozencol - 1)
-                oucrgrow = masspe.GanttworkSheet.Range(RowColToExcelRange(masspe.ExcelGanttRows(j).TimeItemRowNum, masspe.hidecol + masspe.outwordcol.GetValue(i), 0, 0), Missing.Value)
+        For j As Integer = 0 To planDraw.ExcelGanttRows.Count - 1
+            For i As Integer = 0 To Math.Min(planDraw.outwordcol.Length - 1, Me.frozencol - 1)
+                oucrgrow = planDraw.GanttworkSheet.Range(RowColToExcelRange(planDraw.ExcelGanttRows(j).TimeItemRowNum, planDraw.hidecol + planDraw.outwordcol.GetValue(i), 0, 0), Missing.Value)
 
                 ' Task text spans both of the task's rows when actual bars are drawn, so the
                 ' text columns line up with the planned and actual rows.
-                addrowtxt.merge(startgantt, i, IIf(masspe.DrawActualBar, 2, 1), 1)
+                addrowtxt.merge(startgantt, i, IIf(planDraw.DrawActualBar, 2, 1), 1)
                 addrowtxt.cell(startgantt, i).addParagraph().Text = (oucrgrow.Text)
 
                 addrowtxt.cell(startgantt, i).DefaultCharFormat.Font = rtfdoc.createFont(oucrgrow.Font.Name)
@@ -472,7 +472,7 @@ Public Class RtfWriter
             Next
             ' The cursor moves 2 rows per task with actual bars and 1 without. outgJLLevel and
             ' ouitemptrows must advance it in the same steps.
-            startgantt += 1 * IIf(masspe.DrawActualBar, 2, 1)
+            startgantt += 1 * IIf(planDraw.DrawActualBar, 2, 1)
 
         Next
 
@@ -485,18 +485,18 @@ Public Class RtfWriter
     ''' <remarks></remarks>
     Private Sub drawganttline()
 
-        Dim ouigridfont As FontDescriptor = rtfdoc.createFont(masspe.DateScaler.MarkerTextFont.Name)
+        Dim ouigridfont As FontDescriptor = rtfdoc.createFont(planDraw.DateScaler.MarkerTextFont.Name)
         For j As Integer = 0 To 1
             ' Only the time columns of the two header rows take the date-scale marker font and
             ' colour. The loop is empty when no time column fits.
-            For i As Integer = masspe.outwordcol.Length To Me.frozencol - 1
+            For i As Integer = planDraw.outwordcol.Length To Me.frozencol - 1
                 addrowtxt.cell(j, i).DefaultCharFormat.Font = ouigridfont
-                addrowtxt.cell(j, i).DefaultCharFormat.FontSize = masspe.DateScaler.MarkerTextFont.Size
-                If masspe.DateScaler.MarkerTextFont.Bold Then addrowtxt.cell(j, i).DefaultCharFormat.FontStyle.addStyle(FontStyleFlag.Bold)
-                If masspe.DateScaler.MarkerTextFont.Italic Then addrowtxt.cell(j, i).DefaultCharFormat.FontStyle.addStyle(FontStyleFlag.Italic)
-                If masspe.DateScaler.MarkerTextFont.Underline Then addrowtxt.cell(j, i).DefaultCharFormat.FontStyle.addStyle(FontStyleFlag.Underline)
-                If masspe.DateScaler.MarkerTextFont.Strikeout Then addrowtxt.cell(j, i).DefaultCharFormat.FontStyle.addStyle(FontStyleFlag.Strike)
-                addrowtxt.cell(j, i).DefaultCharFormat.FgColor = rtfdoc.createColor(New Color(masspe.DateScaler.MarkerTextColor.R, masspe.DateScaler.MarkerTextColor.G, masspe.DateScaler.MarkerTextColor.B))
+                addrowtxt.cell(j, i).DefaultCharFormat.FontSize = planDraw.DateScaler.MarkerTextFont.Size
+                If planDraw.DateScaler.MarkerTextFont.Bold Then addrowtxt.cell(j, i).DefaultCharFormat.FontStyle.addStyle(FontStyleFlag.Bold)
+                If planDraw.DateScaler.MarkerTextFont.Italic Then addrowtxt.cell(j, i).DefaultCharFormat.FontStyle.addStyle(FontStyleFlag.Italic)
+                If planDraw.DateScaler.MarkerTextFont.Underline Then addrowtxt.cell(j, i).DefaultCharFormat.FontStyle.addStyle(FontStyleFlag.Underline)
+                If planDraw.DateScaler.MarkerTextFont.Strikeout Then addrowtxt.cell(j, i).DefaultCharFormat.FontStyle.addStyle(FontStyleFlag.Strike)
+                addrowtxt.cell(j, i).DefaultCharFormat.FgColor = rtfdoc.createColor(New Color(planDraw.DateScaler.MarkerTextColor.R, planDraw.DateScaler.MarkerTextColor.G, planDraw.DateScaler.MarkerTextColor.B))
             Next
 
         Next
@@ -520,13 +520,13 @@ Public Class RtfWriter
 
                 ' The opening upper-row label is written before the loop so the first cells
                 ' have a group label even when the range starts mid-group.
-                addrowtxt.cell(startgantt, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, TimeResolution.years20, masspe.DateScaler)
+                addrowtxt.cell(startgantt, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, TimeResolution.years20, planDraw.DateScaler)
                 addrowtxt.cell(startgantt, startgantt2 + r).Alignment = Align.Center
                 addrowtxt.cell(startgantt, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
 
                 Do While ouinextyr < Me.EndTime1
 
-                    addrowtxt.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, TimeResolution.years10, masspe.DateScaler)
+                    addrowtxt.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, TimeResolution.years10, planDraw.DateScaler)
 
                     addrowtxt.cell(startgantt + 1, startgantt2 + r).Alignment = Align.Center
                     addrowtxt.cell(startgantt + 1, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
@@ -538,7 +538,7 @@ Public Class RtfWriter
                         If extrowb > Me.frozencol - 1 Then extrowb = Me.frozencol - 1
                         ' At a year divisible by 100 the upper row gets a range label starting
                         ' at this cell, and the merge is clipped to the last column.
-                        addrowtxt.cell(startgantt, extcola).addParagraph().Text = GetDateTimeLable(ouinextyr, TimeResolution.years20, masspe.DateScaler) & "至" & GetDateTimeLable(ouinextyr.AddYears(99), TimeResolution.years20, masspe.DateScaler)
+                        addrowtxt.cell(startgantt, extcola).addParagraph().Text = GetDateTimeLable(ouinextyr, TimeResolution.years20, planDraw.DateScaler) & "至" & GetDateTimeLable(ouinextyr.AddYears(99), TimeResolution.years20, planDraw.DateScaler)
 
                         addrowtxt.cell(startgantt, extcola).Alignment = Align.Center
                         addrowtxt.cell(startgantt, extcola).AlignmentVertical = AlignVertical.Middle
@@ -555,7 +555,7 @@ Public Class RtfWriter
 
             Case TimeResolution.years
 
-                addrowtxt.cell(startgantt, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 1, TimeResolution), masspe.DateScaler)
+                addrowtxt.cell(startgantt, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler)
 
                 addrowtxt.cell(startgantt, startgantt2 + r).Alignment = Align.Center
                 addrowtxt.cell(startgantt, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
@@ -563,7 +563,7 @@ Public Class RtfWriter
                 Do While ouinextyr < Me.EndTime1
 
 
-                    addrowtxt.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, Me.TimeResL, masspe.DateScaler)
+                    addrowtxt.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, Me.TimeResL, planDraw.DateScaler)
 
                     addrowtxt.cell(startgantt + 1, startgantt2 + r).Alignment = Align.Center
                     addrowtxt.cell(startgantt + 1, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
@@ -579,7 +579,7 @@ Public Class RtfWriter
                         ' only when the group spans more than one column.
                         If extrowb > Me.frozencol - 1 Then extrowb = Me.frozencol - 1
 
-                        addrowtxt.cell(startgantt, extcola).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 1, TimeResolution), masspe.DateScaler) & "至" & GetDateTimeLable(ouinextyr.AddYears(9), CType(Me.TimeResL + 1, TimeResolution), masspe.DateScaler)
+                        addrowtxt.cell(startgantt, extcola).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler) & "至" & GetDateTimeLable(ouinextyr.AddYears(9), CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler)
 
                         addrowtxt.cell(startgantt, extcola).Alignment = Align.Center
                         addrowtxt.cell(startgantt, extcola).AlignmentVertical = AlignVertical.Middle
@@ -597,14 +597,14 @@ Public Class RtfWriter
             Case TimeResolution.quarters
 
 
-                addrowtxt.cell(startgantt, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 1, TimeResolution), masspe.DateScaler)
+                addrowtxt.cell(startgantt, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler)
 
                 addrowtxt.cell(startgantt, startgantt2 + r).Alignment = Align.Center
                 addrowtxt.cell(startgantt, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
 
                 Do While ouinextyr < Me.EndTime1
 
-                    addrowtxt.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, Me.TimeResL, masspe.DateScaler)
+                    addrowtxt.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, Me.TimeResL, planDraw.DateScaler)
 
                     addrowtxt.cell(startgantt + 1, startgantt2 + r).Alignment = Align.Center
                     addrowtxt.cell(startgantt + 1, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
@@ -619,7 +619,7 @@ Public Class RtfWriter
                         Dim extrowb As Integer = extcola + 3
                         If extrowb > Me.frozencol - 1 Then extrowb = Me.frozencol - 1
 
-                        addrowtxt.cell(startgantt, extcola).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 1, TimeResolution), masspe.DateScaler)
+                        addrowtxt.cell(startgantt, extcola).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler)
 
                         addrowtxt.cell(startgantt, extcola).Alignment = Align.Center
                         addrowtxt.cell(startgantt, extcola).AlignmentVertical = AlignVertical.Middle
@@ -636,7 +636,7 @@ Public Class RtfWriter
             Case TimeResolution.months
 
 
-                addrowtxt.cell(startgantt, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 1, TimeResolution), masspe.DateScaler)
+                addrowtxt.cell(startgantt, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler)
 
                 addrowtxt.cell(startgantt, startgantt2 + r).Alignment = Align.Center
                 addrowtxt.cell(startgantt, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
@@ -644,7 +644,7 @@ Public Class RtfWriter
                 Do While ouinextyr < Me.EndTime1
 
 
-                    addrowtxt.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, Me.TimeResL, masspe.DateScaler)
+                    addrowtxt.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, Me.TimeResL, planDraw.DateScaler)
 
                     addrowtxt.cell(startgantt + 1, startgantt2 + r).Alignment = Align.Center
                     addrowtxt.cell(startgantt + 1, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
@@ -661,7 +661,7 @@ Public Class RtfWriter
                         If extrowb > Me.frozencol - 1 Then extrowb = Me.frozencol - 1
 
                         addrowtxt.cell(startgantt, extcola).addParagraph().Text =
-                        GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 1, TimeResolution), masspe.DateScaler)
+                        GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler)
                         addrowtxt.cell(startgantt, extcola).Alignment = Align.Center
                         addrowtxt.cell(startgantt, extcola).AlignmentVertical = AlignVertical.Middle
                         If extrowb > extcola Then
@@ -677,21 +677,21 @@ Public Class RtfWriter
 
             Case TimeResolution.weeks
             Case TimeResolution.days
-                addrowtxt.cell(startgantt, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 1, TimeResolution), masspe.DateScaler)
+                addrowtxt.cell(startgantt, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler)
 
                 addrowtxt.cell(startgantt, startgantt2 + r).Alignment = Align.Center
                 addrowtxt.cell(startgantt, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
                 ' Only visible weekdays get a cell, and r advances only on those days. Hidden
                 ' days take no column but still move the date forward.
                 Do While ouinextyr < Me.EndTime1
-                    If masspe.DateScaler.VisibleDays.Contains(ouinextyr.DayOfWeek) Then
-                        addrowtxt.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, Me.TimeResL, masspe.DateScaler)
+                    If planDraw.DateScaler.VisibleDays.Contains(ouinextyr.DayOfWeek) Then
+                        addrowtxt.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, Me.TimeResL, planDraw.DateScaler)
                         addrowtxt.cell(startgantt + 1, startgantt2 + r).Alignment = Align.Center
                         addrowtxt.cell(startgantt + 1, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
                     End If
                     ' A week boundary opens a new upper-row group spanning VisibleDays.Count
                     ' cells, clipped to the last column.
-                    If ouinextyr.DayOfWeek = masspe.DateScaler.StartOfWeek Then
+                    If ouinextyr.DayOfWeek = planDraw.DateScaler.StartOfWeek Then
                         ' Within the first week, the visible days between the start and this
                         ' boundary are counted, and that many leading cells are merged under
                         ' the opening label. For example, a Wednesday start with Monday as
@@ -700,7 +700,7 @@ Public Class RtfWriter
                         If ouinextyr.Subtract(Me.starttime1).TotalDays < 7 Then
                             Dim lngdw As Integer = 0
                             For i2 As Integer = 0 To ouinextyr.Subtract(Me.starttime1).TotalDays - 1
-                                If masspe.DateScaler.VisibleDays.Contains(Me.starttime1.AddDays(i2).DayOfWeek) Then
+                                If planDraw.DateScaler.VisibleDays.Contains(Me.starttime1.AddDays(i2).DayOfWeek) Then
                                     lngdw += 1
                                 End If
                             Next
@@ -708,10 +708,10 @@ Public Class RtfWriter
                         End If
                         Dim extcola As Integer = startgantt2 + r - ganttline
                         Dim lngdw2 As Integer = 0
-                        lngdw2 = masspe.DateScaler.VisibleDays.Count
+                        lngdw2 = planDraw.DateScaler.VisibleDays.Count
                         Dim extrowb As Integer = extcola + lngdw2 - 1
                         If extrowb > Me.frozencol - 1 Then extrowb = Me.frozencol - 1
-                        addrowtxt.cell(startgantt, extcola).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 1, TimeResolution), masspe.DateScaler)
+                        addrowtxt.cell(startgantt, extcola).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler)
 
                         addrowtxt.cell(startgantt, extcola).Alignment = Align.Center
                         addrowtxt.cell(startgantt, extcola).AlignmentVertical = AlignVertical.Middle
@@ -719,20 +719,20 @@ Public Class RtfWriter
                             addrowtxt.merge(startgantt, (extcola), 1, extrowb - extcola + 1)
                         End If
                     End If
-                    If masspe.DateScaler.VisibleDays.Contains(ouinextyr.DayOfWeek) Then r = (r + 1)
+                    If planDraw.DateScaler.VisibleDays.Contains(ouinextyr.DayOfWeek) Then r = (r + 1)
                     If Me.frozencol - 1 < startgantt2 + r Then Exit Do
                     ouinextyr = ouinextyr.AddDays(1)
 
                 Loop
 
             Case TimeResolution.hours6
-                addrowtxt.cell(startgantt, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 1, TimeResolution), masspe.DateScaler)
+                addrowtxt.cell(startgantt, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler)
 
                 addrowtxt.cell(startgantt, startgantt2 + r).Alignment = Align.Center
                 addrowtxt.cell(startgantt, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
                 Do While ouinextyr < Me.EndTime1
-                    If masspe.DateScaler.VisibleDays.Contains(ouinextyr.DayOfWeek) Then
-                        addrowtxt.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, Me.TimeResL, masspe.DateScaler)
+                    If planDraw.DateScaler.VisibleDays.Contains(ouinextyr.DayOfWeek) Then
+                        addrowtxt.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, Me.TimeResL, planDraw.DateScaler)
                         addrowtxt.cell(startgantt + 1, startgantt2 + r).Alignment = Align.Center
                         addrowtxt.cell(startgantt + 1, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
 
@@ -744,7 +744,7 @@ Public Class RtfWriter
                             Dim extcola As Integer = startgantt2 + r - ganttline
                             Dim extrowb As Integer = extcola + 3
                             If extrowb > Me.frozencol - 1 Then extrowb = Me.frozencol - 1
-                            addrowtxt.cell(startgantt, extcola).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 1, TimeResolution), masspe.DateScaler)
+                            addrowtxt.cell(startgantt, extcola).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler)
 
                             addrowtxt.cell(startgantt, extcola).Alignment = Align.Center
                             addrowtxt.cell(startgantt, extcola).AlignmentVertical = AlignVertical.Middle
@@ -753,19 +753,19 @@ Public Class RtfWriter
                             End If
                         End If
                     End If
-                    If masspe.DateScaler.VisibleDays.Contains(ouinextyr.DayOfWeek) Then r = (r + 1)
+                    If planDraw.DateScaler.VisibleDays.Contains(ouinextyr.DayOfWeek) Then r = (r + 1)
                     If Me.frozencol - 1 < startgantt2 + r Then Exit Do
                     ouinextyr = ouinextyr.AddHours(6)
                 Loop
 
             Case TimeResolution.hours3
-                addrowtxt.cell(startgantt, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 2, TimeResolution), masspe.DateScaler)
+                addrowtxt.cell(startgantt, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 2, TimeResolution), planDraw.DateScaler)
 
                 addrowtxt.cell(startgantt, startgantt2 + r).Alignment = Align.Center
                 addrowtxt.cell(startgantt, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
                 Do While ouinextyr < Me.EndTime1
-                    If masspe.DateScaler.VisibleDays.Contains(ouinextyr.DayOfWeek) Then
-                        addrowtxt.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, Me.TimeResL, masspe.DateScaler)
+                    If planDraw.DateScaler.VisibleDays.Contains(ouinextyr.DayOfWeek) Then
+                        addrowtxt.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, Me.TimeResL, planDraw.DateScaler)
                         addrowtxt.cell(startgantt + 1, startgantt2 + r).Alignment = Align.Center
                         addrowtxt.cell(startgantt + 1, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
 
@@ -776,7 +776,7 @@ Public Class RtfWriter
                             Dim extcola As Integer = startgantt2 + r - ganttline
                             Dim extrowb As Integer = extcola + 7
                             If extrowb > Me.frozencol - 1 Then extrowb = Me.frozencol - 1
-                            addrowtxt.cell(startgantt, extcola).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 2, TimeResolution), masspe.DateScaler)
+                            addrowtxt.cell(startgantt, extcola).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 2, TimeResolution), planDraw.DateScaler)
 
                             addrowtxt.cell(startgantt, extcola).Alignment = Align.Center
                             addrowtxt.cell(startgantt, extcola).AlignmentVertical = AlignVertical.Middle
@@ -785,35 +785,35 @@ Public Class RtfWriter
                             End If
                         End If
                     End If
-                    If masspe.DateScaler.VisibleDays.Contains(ouinextyr.DayOfWeek) Then r = (r + 1)
+                    If planDraw.DateScaler.VisibleDays.Contains(ouinextyr.DayOfWeek) Then r = (r + 1)
                     If Me.frozencol - 1 < startgantt2 + r Then Exit Do
                     ouinextyr = ouinextyr.AddHours(3)
                 Loop
 
             Case TimeResolution.hours
-                addrowtxt.cell(startgantt, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 3, TimeResolution), masspe.DateScaler)
+                addrowtxt.cell(startgantt, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 3, TimeResolution), planDraw.DateScaler)
 
                 addrowtxt.cell(startgantt, startgantt2 + r).Alignment = Align.Center
                 addrowtxt.cell(startgantt, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
                 Do While ouinextyr < Me.EndTime1
                     ' At this unit a cell needs both a visible day and a visible hour, and r
                     ' advances under the same test.
-                    If masspe.DateScaler.VisibleDays.Contains(ouinextyr.DayOfWeek) And
-                            masspe.DateScaler.VisibleHours.Contains(ouinextyr.Hour) Then
-                        addrowtxt.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, Me.TimeResL, masspe.DateScaler)
+                    If planDraw.DateScaler.VisibleDays.Contains(ouinextyr.DayOfWeek) And
+                            planDraw.DateScaler.VisibleHours.Contains(ouinextyr.Hour) Then
+                        addrowtxt.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, Me.TimeResL, planDraw.DateScaler)
                         addrowtxt.cell(startgantt + 1, startgantt2 + r).Alignment = Align.Center
                         addrowtxt.cell(startgantt + 1, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
                     End If
-                    If masspe.DateScaler.VisibleDays.Contains(ouinextyr.DayOfWeek) Then
+                    If planDraw.DateScaler.VisibleDays.Contains(ouinextyr.DayOfWeek) Then
                         ' A day group spans VisibleHours.Count cells. Leading cells are merged
                         ' only when the first midnight is less than a day after the start.
                         If ouinextyr.Hour = 0 Then
                             If (ouinextyr.Subtract(Me.starttime1)).TotalDays < 1 And r > 0 Then addrowtxt.merge(startgantt, startgantt2, 1, r)
                             Dim extcola As Integer = startgantt2 + r - ganttline
-                            Dim lngdh As Integer = masspe.DateScaler.VisibleHours.Count
+                            Dim lngdh As Integer = planDraw.DateScaler.VisibleHours.Count
                             Dim extrowb As Integer = extcola + lngdh - 1
                             If extrowb > Me.frozencol - 1 Then extrowb = Me.frozencol - 1
-                            addrowtxt.cell(startgantt, extcola).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 3, TimeResolution), masspe.DateScaler)
+                            addrowtxt.cell(startgantt, extcola).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 3, TimeResolution), planDraw.DateScaler)
 
                             addrowtxt.cell(startgantt, extcola).Alignment = Align.Center
                             addrowtxt.cell(startgantt, extcola).AlignmentVertical = AlignVertical.Middle
@@ -822,8 +822,8 @@ Public Class RtfWriter
                             End If
                         End If
                     End If
-                    If masspe.DateScaler.VisibleDays.Contains(ouinextyr.DayOfWeek) And
-                            masspe.DateScaler.VisibleHours.Contains(ouinextyr.Hour) Then r = (r + 1)
+                    If planDraw.DateScaler.VisibleDays.Contains(ouinextyr.DayOfWeek) And
+                            planDraw.DateScaler.VisibleHours.Contains(ouinextyr.Hour) Then r = (r + 1)
                     If Me.frozencol - 1 < startgantt2 + r Then Exit Do
                     ouinextyr = ouinextyr.AddHours(1)
                 Loop
@@ -834,9 +834,9 @@ Public Class RtfWriter
                 addrowtxt.cell(startgantt, startgantt2 + r).Alignment = Align.Center
                 addrowtxt.cell(startgantt, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
                 Do While ouinextyr < Me.EndTime1
-                    If masspe.DateScaler.VisibleDays.Contains(ouinextyr.DayOfWeek) And
-                            masspe.DateScaler.VisibleHours.Contains(ouinextyr.Hour) Then
-                        addrowtxt.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, Me.TimeResL, masspe.DateScaler)
+                    If planDraw.DateScaler.VisibleDays.Contains(ouinextyr.DayOfWeek) And
+                            planDraw.DateScaler.VisibleHours.Contains(ouinextyr.Hour) Then
+                        addrowtxt.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, Me.TimeResL, planDraw.DateScaler)
                         addrowtxt.cell(startgantt + 1, startgantt2 + r).Alignment = Align.Center
                         addrowtxt.cell(startgantt + 1, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
 
@@ -856,8 +856,8 @@ Public Class RtfWriter
                             End If
                         End If
                     End If
-                    If masspe.DateScaler.VisibleDays.Contains(ouinextyr.DayOfWeek) And
-                            masspe.DateScaler.VisibleHours.Contains(ouinextyr.Hour) Then r = (r + 1)
+                    If planDraw.DateScaler.VisibleDays.Contains(ouinextyr.DayOfWeek) And
+                            planDraw.DateScaler.VisibleHours.Contains(ouinextyr.Hour) Then r = (r + 1)
                     If Me.frozencol - 1 < startgantt2 + r Then Exit Do
                     ouinextyr = ouinextyr.AddMinutes(10)
                 Loop
@@ -868,9 +868,9 @@ Public Class RtfWriter
                 addrowtxt.cell(startgantt, startgantt2 + r).Alignment = Align.Center
                 addrowtxt.cell(startgantt, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
                 Do While ouinextyr < Me.EndTime1
-                    If masspe.DateScaler.VisibleDays.Contains(ouinextyr.DayOfWeek) And
-                            masspe.DateScaler.VisibleHours.Contains(ouinextyr.Hour) Then
-                        addrowtxt.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, Me.TimeResL, masspe.DateScaler)
+                    If planDraw.DateScaler.VisibleDays.Contains(ouinextyr.DayOfWeek) And
+                            planDraw.DateScaler.VisibleHours.Contains(ouinextyr.Hour) Then
+                        addrowtxt.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, Me.TimeResL, planDraw.DateScaler)
                         addrowtxt.cell(startgantt + 1, startgantt2 + r).Alignment = Align.Center
                         addrowtxt.cell(startgantt + 1, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
 
@@ -891,8 +891,8 @@ Public Class RtfWriter
                             End If
                         End If
                     End If
-                    If masspe.DateScaler.VisibleDays.Contains(ouinextyr.DayOfWeek) And
-                            masspe.DateScaler.VisibleHours.Contains(ouinextyr.Hour) Then r = (r + 1)
+                    If planDraw.DateScaler.VisibleDays.Contains(ouinextyr.DayOfWeek) And
+                            planDraw.DateScaler.VisibleHours.Contains(ouinextyr.Hour) Then r = (r + 1)
                     If Me.frozencol - 1 < startgantt2 + r Then Exit Do
                     ouinextyr = ouinextyr.AddMinutes(1)
                 Loop
@@ -905,9 +905,9 @@ Public Class RtfWriter
 
         Dim useproject As TimeItemLayout = Nothing
 
-        useproject = masspe.TimeItemLayouts.GetFromName(masspe.DrawActualBarStyleName)
+        useproject = planDraw.TimeItemLayouts.GetFromName(planDraw.DrawActualBarStyleName)
 
-        For i As Integer = 0 To masspe.ExcelGanttRows.Count - 1
+        For i As Integer = 0 To planDraw.ExcelGanttRows.Count - 1
             ' With licright below 2, bar drawing stops once the row cursor reaches 10. That is
             ' 8 tasks with single rows, or 4 with planned and actual rows. Tasks already drawn
             ' stay in the document.
@@ -916,13 +916,13 @@ Public Class RtfWriter
                 Exit Sub
             End If
 
-            Dim drawlayout = masspe.TimeItemLayouts.GetFromName(masspe.ExcelGanttRows(i).TimeItemLayoutName)
+            Dim drawlayout = planDraw.TimeItemLayouts.GetFromName(planDraw.ExcelGanttRows(i).TimeItemLayoutName)
 
 
             ' Tasks with TimeItemType 0, TimeItemTFloat 0 and a non-empty TimeItemRelation are
             ' drawn with the fixed layout of that name, whatever layout the row names.
-            If masspe.ExcelGanttRows(i).TimeItemType = 0 And masspe.ExcelGanttRows(i).TimeItemTFloat = 0 And masspe.ExcelGanttRows(i).TimeItemRelation <> "" Then
-                drawlayout = masspe.TimeItemLayouts.GetFromName("首尾锁定预留")
+            If planDraw.ExcelGanttRows(i).TimeItemType = 0 And planDraw.ExcelGanttRows(i).TimeItemTFloat = 0 And planDraw.ExcelGanttRows(i).TimeItemRelation <> "" Then
+                drawlayout = planDraw.TimeItemLayouts.GetFromName("首尾锁定预留")
 
             End If
             ' Bar height follows the row height scaled by GanttBili. For example, 20 × 0.6
@@ -942,14 +942,14 @@ Public Class RtfWriter
 
             ' Cell index relative to the first time column. A task that starts past the last
             ' time column gets no bar.
-            Dim starteach = GetGridNumAccordTime(masspe, Me.starttime1, Me.EndTime1, masspe.ExcelGanttRows(i).TimeItemEStarTime, Me.TimeResL)
+            Dim starteach = GetGridNumAccordTime(planDraw, Me.starttime1, Me.EndTime1, planDraw.ExcelGanttRows(i).TimeItemEStarTime, Me.TimeResL)
 
-            If Not (starteach > frozencol - masspe.outwordcol.Length) Then
+            If Not (starteach > frozencol - planDraw.outwordcol.Length) Then
 
-                Dim ganttconntinue = GetGridNumAccordTime(masspe, Me.starttime1, Me.EndTime1, masspe.ExcelGanttRows(i).TimeItemEEndTime, Me.TimeResL)
+                Dim ganttconntinue = GetGridNumAccordTime(planDraw, Me.starttime1, Me.EndTime1, planDraw.ExcelGanttRows(i).TimeItemEEndTime, Me.TimeResL)
                 ' The end is clipped to the last time column, so a bar never runs past the
                 ' table edge.
-                If ganttconntinue > frozencol - masspe.outwordcol.Length Then ganttconntinue = frozencol - masspe.outwordcol.Length
+                If ganttconntinue > frozencol - planDraw.outwordcol.Length Then ganttconntinue = frozencol - planDraw.outwordcol.Length
 
                 Dim longganttbarlong As Integer = fuvr
 
@@ -957,7 +957,7 @@ Public Class RtfWriter
                 ' Width is the number of cells spanned times the cell width. Types 2 and 3 are
                 ' drawn square, as wide as they are high.
                 Dim ouirectw As Integer = (ganttconntinue - starteach) * Me.columnwidth
-                If masspe.ExcelGanttRows(i).TimeItemType = 2 Or masspe.ExcelGanttRows(i).TimeItemType = 3 Then ouirectw = longganttbarlong
+                If planDraw.ExcelGanttRows(i).TimeItemType = 2 Or planDraw.ExcelGanttRows(i).TimeItemType = 3 Then ouirectw = longganttbarlong
 
                 ' A bar whose end does not come after its start, or whose height is not
                 ' positive, is skipped. Its rows are still counted.
@@ -982,16 +982,16 @@ Public Class RtfWriter
                             extimage.Margins(Direction.Left) -= x
                     End Select
 
-                    If masspe.DrawActualBar Then
+                    If planDraw.DrawActualBar Then
 
 
                         ' The actual bar goes in the second row of the task, measured from the
                         ' actual start and end times, and uses the layout named by
                         ' DrawActualBarStyleName.
-                        Dim ouirectstart = GetGridNumAccordTime(masspe, Me.starttime1, Me.EndTime1, masspe.ExcelGanttRows(i).TimeItemActualStarttime, Me.TimeResL)
-                        If Not (ouirectstart > frozencol - masspe.outwordcol.Length) Then
-                            Dim ganttw = GetGridNumAccordTime(masspe, Me.starttime1, Me.EndTime1, masspe.ExcelGanttRows(i).TimeItemActualEndtime, Me.TimeResL) - ouirectstart
-                            If ouirectstart + ganttw > frozencol - masspe.outwordcol.Length Then ganttw = frozencol - masspe.outwordcol.Length - ouirectstart
+                        Dim ouirectstart = GetGridNumAccordTime(planDraw, Me.starttime1, Me.EndTime1, planDraw.ExcelGanttRows(i).TimeItemActualStarttime, Me.TimeResL)
+                        If Not (ouirectstart > frozencol - planDraw.outwordcol.Length) Then
+                            Dim ganttw = GetGridNumAccordTime(planDraw, Me.starttime1, Me.EndTime1, planDraw.ExcelGanttRows(i).TimeItemActualEndtime, Me.TimeResL) - ouirectstart
+                            If ouirectstart + ganttw > frozencol - planDraw.outwordcol.Length Then ganttw = frozencol - planDraw.outwordcol.Length - ouirectstart
 
                             Dim longganttbarhigh As Single = fuvr
                             ganttw *= Me.columnwidth
@@ -1023,7 +1023,7 @@ Public Class RtfWriter
 
             ' Moves the cursor past this task's one or two rows even when no bar was drawn, so
             ' rows stay aligned with outgJLLevel.
-            startgantt += 1 * IIf(masspe.DrawActualBar, 2, 1)
+            startgantt += 1 * IIf(planDraw.DrawActualBar, 2, 1)
 
         Next
     End Sub
