@@ -54,7 +54,7 @@ Public Class RtfWriter
 
     Private paperbottommargin1 As Integer
 
-    Private addrowtxt As RtfTable
+    Private table As RtfTable
 
     ''' <summary>
     ''' Scales an Excel column width into the width units used by setColWidth and paperwidth.
@@ -318,16 +318,16 @@ Public Class RtfWriter
         ' Each task takes two rows when actual bars are drawn (planned, then actual),
         ' otherwise one. Two more rows hold the time-scale header. For example, 5 tasks with
         ' actual bars give 12 rows.
-        addrowtxt = rtfdoc.addTable((planDraw.ExcelGanttRows.Count * IIf(planDraw.DrawActualBar, 2, 1)) + 2, Me.frozencol)
-        addrowtxt.setInnerBorder(BorderStyle.Single, 1.5!)
-        addrowtxt.setOuterBorder(BorderStyle.Single, 3!)
-        addrowtxt.Alignment = Align.None
+        table = rtfdoc.addTable((planDraw.ExcelGanttRows.Count * IIf(planDraw.DrawActualBar, 2, 1)) + 2, Me.frozencol)
+        table.setInnerBorder(BorderStyle.Single, 1.5!)
+        table.setOuterBorder(BorderStyle.Single, 3!)
+        table.Alignment = Align.None
         Dim ouimetempwidth As Single
         ' After the check above, frozencol is never below the text column count, so every
         ' exported column gets its sheet width.
         For i As Integer = 0 To Math.Min(planDraw.outwordcol.Length, frozencol) - 1
             ouimetempwidth = planDraw.GanttworkSheet.Range(RowColToExcelRange(1, planDraw.outwordcol(i) + planDraw.hidecol, 0, 0), Missing.Value).ColumnWidth * colwidthfactor
-            addrowtxt.setColWidth(i, ouimetempwidth)
+            table.setColWidth(i, ouimetempwidth)
 
             tablewidth += ouimetempwidth
         Next
@@ -341,22 +341,22 @@ Public Class RtfWriter
             Me.columnwidth = 0
         End If
         For i As Integer = planDraw.outwordcol.Length To Me.frozencol - 1
-            addrowtxt.setColWidth(i, Me.columnwidth)
+            table.setColWidth(i, Me.columnwidth)
             tablewidth += Me.columnwidth
 
         Next
 
         ' Every row, header rows included, gets the same height, which is also the basis for
         ' bar height.
-        For j As Integer = 0 To addrowtxt.RowCount - 1
-            addrowtxt.setRowHeight(j, rowsheight1)
+        For j As Integer = 0 To table.RowCount - 1
+            table.setRowHeight(j, rowsheight1)
         Next
 
         setheadtxt()
         ' startgantt is a shared row cursor. outgJLLevel advances it past the task rows, so it
         ' is set to 0 here for the header rows and set back to 2 before the bars are drawn.
         startgantt = 2
-        addrowtxt.TitleRowCount = 2
+        table.TitleRowCount = 2
         outgJLLevel()
         drawganttline()
         If Me.frozencol > planDraw.outwordcol.Length Then
@@ -374,8 +374,8 @@ Public Class RtfWriter
             ' bar is then one image in that cell, placed by its left margin rather than by
             ' column. Rows 2 to RowCount-1 are merged, and the two header rows keep their
             ' separate cells.
-            For inextg As Integer = 1 To addrowtxt.RowCount - 2
-                addrowtxt.merge(inextg + 1, planDraw.outwordcol.Length, 1, Me.frozencol - planDraw.outwordcol.Length)
+            For inextg As Integer = 1 To table.RowCount - 2
+                table.merge(inextg + 1, planDraw.outwordcol.Length, 1, Me.frozencol - planDraw.outwordcol.Length)
             Next
 
         End If
@@ -408,20 +408,20 @@ Public Class RtfWriter
         ' Each text column's header spans both header rows. Its text and font come from the
         ' sheet's header row, startganttrownum.
         For i As Integer = 0 To Math.Min(planDraw.outwordcol.Length - 1, Me.frozencol - 1)
-            addrowtxt.merge(0, i, 2, 1)
+            table.merge(0, i, 2, 1)
 
             Dim oucrgrow = planDraw.GanttworkSheet.Range(RowColToExcelRange(planDraw.startganttrownum, planDraw.hidecol + planDraw.outwordcol.GetValue(i), 0, 0), Missing.Value)
-            addrowtxt.cell(0, i).addParagraph().Text = oucrgrow.Text
-            addrowtxt.cell(0, i).Alignment = Align.Center
-            addrowtxt.cell(0, i).AlignmentVertical = AlignVertical.Middle
-            addrowtxt.cell(0, i).DefaultCharFormat.Font = rtfdoc.createFont(oucrgrow.Font.Name)
-            addrowtxt.cell(0, i).DefaultCharFormat.FontSize = oucrgrow.Font.Size
-            If oucrgrow.Font.Bold Then addrowtxt.cell(0, i).DefaultCharFormat.FontStyle.addStyle(FontStyleFlag.Bold)
-            If oucrgrow.Font.Italic Then addrowtxt.cell(0, i).DefaultCharFormat.FontStyle.addStyle(FontStyleFlag.Italic)
-            If oucrgrow.Font.Strikethrough Then addrowtxt.cell(0, i).DefaultCharFormat.FontStyle.addStyle(FontStyleFlag.Strike)
+            table.cell(0, i).addParagraph().Text = oucrgrow.Text
+            table.cell(0, i).Alignment = Align.Center
+            table.cell(0, i).AlignmentVertical = AlignVertical.Middle
+            table.cell(0, i).DefaultCharFormat.Font = rtfdoc.createFont(oucrgrow.Font.Name)
+            table.cell(0, i).DefaultCharFormat.FontSize = oucrgrow.Font.Size
+            If oucrgrow.Font.Bold Then table.cell(0, i).DefaultCharFormat.FontStyle.addStyle(FontStyleFlag.Bold)
+            If oucrgrow.Font.Italic Then table.cell(0, i).DefaultCharFormat.FontStyle.addStyle(FontStyleFlag.Italic)
+            If oucrgrow.Font.Strikethrough Then table.cell(0, i).DefaultCharFormat.FontStyle.addStyle(FontStyleFlag.Strike)
             If oucrgrow.Font.Underline <> Microsoft.Office.Interop.Excel.XlUnderlineStyle.xlUnderlineStyleNone Then
 
-                addrowtxt.cell(0, i).DefaultCharFormat.FontStyle.addStyle(FontStyleFlag.Underline)
+                table.cell(0, i).DefaultCharFormat.FontStyle.addStyle(FontStyleFlag.Underline)
 
             End If
 
@@ -437,33 +437,33 @@ Public Class RtfWriter
 
                 ' Task text spans both of the task's rows when actual bars are drawn, so the
                 ' text columns line up with the planned and actual rows.
-                addrowtxt.merge(startgantt, i, IIf(planDraw.DrawActualBar, 2, 1), 1)
-                addrowtxt.cell(startgantt, i).addParagraph().Text = (oucrgrow.Text)
+                table.merge(startgantt, i, IIf(planDraw.DrawActualBar, 2, 1), 1)
+                table.cell(startgantt, i).addParagraph().Text = (oucrgrow.Text)
 
-                addrowtxt.cell(startgantt, i).DefaultCharFormat.Font = rtfdoc.createFont(oucrgrow.Font.Name)
-                addrowtxt.cell(startgantt, i).DefaultCharFormat.FontSize = oucrgrow.Font.Size
-                If oucrgrow.Font.Bold Then addrowtxt.cell(startgantt, i).DefaultCharFormat.FontStyle.addStyle(FontStyleFlag.Bold)
-                If oucrgrow.Font.Italic Then addrowtxt.cell(startgantt, i).DefaultCharFormat.FontStyle.addStyle(FontStyleFlag.Italic)
-                If oucrgrow.Font.Underline <> Microsoft.Office.Interop.Excel.XlUnderlineStyle.xlUnderlineStyleNone Then addrowtxt.cell(startgantt, i).DefaultCharFormat.FontStyle.addStyle(FontStyleFlag.Underline)
+                table.cell(startgantt, i).DefaultCharFormat.Font = rtfdoc.createFont(oucrgrow.Font.Name)
+                table.cell(startgantt, i).DefaultCharFormat.FontSize = oucrgrow.Font.Size
+                If oucrgrow.Font.Bold Then table.cell(startgantt, i).DefaultCharFormat.FontStyle.addStyle(FontStyleFlag.Bold)
+                If oucrgrow.Font.Italic Then table.cell(startgantt, i).DefaultCharFormat.FontStyle.addStyle(FontStyleFlag.Italic)
+                If oucrgrow.Font.Underline <> Microsoft.Office.Interop.Excel.XlUnderlineStyle.xlUnderlineStyleNone Then table.cell(startgantt, i).DefaultCharFormat.FontStyle.addStyle(FontStyleFlag.Underline)
 
-                If oucrgrow.Font.Strikethrough Then addrowtxt.cell(startgantt, i).DefaultCharFormat.FontStyle.addStyle(FontStyleFlag.Strike)
+                If oucrgrow.Font.Strikethrough Then table.cell(startgantt, i).DefaultCharFormat.FontStyle.addStyle(FontStyleFlag.Strike)
                 ' Only left, centre and right alignment are copied from Excel. Any other
                 ' alignment leaves the cell's default.
                 Select Case (oucrgrow.HorizontalAlignment)
                     Case Microsoft.Office.Interop.Excel.Constants.xlLeft
-                        addrowtxt.cell(startgantt, i).Alignment = Align.Left
+                        table.cell(startgantt, i).Alignment = Align.Left
                     Case Microsoft.Office.Interop.Excel.Constants.xlCenter
-                        addrowtxt.cell(startgantt, i).Alignment = Align.Center
+                        table.cell(startgantt, i).Alignment = Align.Center
                     Case Microsoft.Office.Interop.Excel.Constants.xlRight
-                        addrowtxt.cell(startgantt, i).Alignment = Align.Right
+                        table.cell(startgantt, i).Alignment = Align.Right
                 End Select
                 Select Case (oucrgrow.VerticalAlignment)
                     Case Microsoft.Office.Interop.Excel.Constants.xlTop
-                        addrowtxt.cell(startgantt, i).AlignmentVertical = AlignVertical.Top
+                        table.cell(startgantt, i).AlignmentVertical = AlignVertical.Top
                     Case Microsoft.Office.Interop.Excel.Constants.xlCenter
-                        addrowtxt.cell(startgantt, i).AlignmentVertical = AlignVertical.Middle
+                        table.cell(startgantt, i).AlignmentVertical = AlignVertical.Middle
                     Case Microsoft.Office.Interop.Excel.Constants.xlBottom
-                        addrowtxt.cell(startgantt, i).AlignmentVertical = AlignVertical.Bottom
+                        table.cell(startgantt, i).AlignmentVertical = AlignVertical.Bottom
                 End Select
 
 
@@ -490,13 +490,13 @@ Public Class RtfWriter
             ' Only the time columns of the two header rows take the date-scale marker font and
             ' colour. The loop is empty when no time column fits.
             For i As Integer = planDraw.outwordcol.Length To Me.frozencol - 1
-                addrowtxt.cell(j, i).DefaultCharFormat.Font = ouigridfont
-                addrowtxt.cell(j, i).DefaultCharFormat.FontSize = planDraw.DateScaler.MarkerTextFont.Size
-                If planDraw.DateScaler.MarkerTextFont.Bold Then addrowtxt.cell(j, i).DefaultCharFormat.FontStyle.addStyle(FontStyleFlag.Bold)
-                If planDraw.DateScaler.MarkerTextFont.Italic Then addrowtxt.cell(j, i).DefaultCharFormat.FontStyle.addStyle(FontStyleFlag.Italic)
-                If planDraw.DateScaler.MarkerTextFont.Underline Then addrowtxt.cell(j, i).DefaultCharFormat.FontStyle.addStyle(FontStyleFlag.Underline)
-                If planDraw.DateScaler.MarkerTextFont.Strikeout Then addrowtxt.cell(j, i).DefaultCharFormat.FontStyle.addStyle(FontStyleFlag.Strike)
-                addrowtxt.cell(j, i).DefaultCharFormat.FgColor = rtfdoc.createColor(New Color(planDraw.DateScaler.MarkerTextColor.R, planDraw.DateScaler.MarkerTextColor.G, planDraw.DateScaler.MarkerTextColor.B))
+                table.cell(j, i).DefaultCharFormat.Font = ouigridfont
+                table.cell(j, i).DefaultCharFormat.FontSize = planDraw.DateScaler.MarkerTextFont.Size
+                If planDraw.DateScaler.MarkerTextFont.Bold Then table.cell(j, i).DefaultCharFormat.FontStyle.addStyle(FontStyleFlag.Bold)
+                If planDraw.DateScaler.MarkerTextFont.Italic Then table.cell(j, i).DefaultCharFormat.FontStyle.addStyle(FontStyleFlag.Italic)
+                If planDraw.DateScaler.MarkerTextFont.Underline Then table.cell(j, i).DefaultCharFormat.FontStyle.addStyle(FontStyleFlag.Underline)
+                If planDraw.DateScaler.MarkerTextFont.Strikeout Then table.cell(j, i).DefaultCharFormat.FontStyle.addStyle(FontStyleFlag.Strike)
+                table.cell(j, i).DefaultCharFormat.FgColor = rtfdoc.createColor(New Color(planDraw.DateScaler.MarkerTextColor.R, planDraw.DateScaler.MarkerTextColor.G, planDraw.DateScaler.MarkerTextColor.B))
             Next
 
         Next
@@ -520,16 +520,16 @@ Public Class RtfWriter
 
                 ' The opening upper-row label is written before the loop so the first cells
                 ' have a group label even when the range starts mid-group.
-                addrowtxt.cell(startgantt, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, TimeResolution.years20, planDraw.DateScaler)
-                addrowtxt.cell(startgantt, startgantt2 + r).Alignment = Align.Center
-                addrowtxt.cell(startgantt, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
+                table.cell(startgantt, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, TimeResolution.years20, planDraw.DateScaler)
+                table.cell(startgantt, startgantt2 + r).Alignment = Align.Center
+                table.cell(startgantt, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
 
                 Do While ouinextyr < Me.EndTime1
 
-                    addrowtxt.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, TimeResolution.years10, planDraw.DateScaler)
+                    table.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, TimeResolution.years10, planDraw.DateScaler)
 
-                    addrowtxt.cell(startgantt + 1, startgantt2 + r).Alignment = Align.Center
-                    addrowtxt.cell(startgantt + 1, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
+                    table.cell(startgantt + 1, startgantt2 + r).Alignment = Align.Center
+                    table.cell(startgantt + 1, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
 
 
                     If ouinextyr.Year Mod 100 = 0 Then
@@ -538,12 +538,12 @@ Public Class RtfWriter
                         If extrowb > Me.frozencol - 1 Then extrowb = Me.frozencol - 1
                         ' At a year divisible by 100 the upper row gets a range label starting
                         ' at this cell, and the merge is clipped to the last column.
-                        addrowtxt.cell(startgantt, extcola).addParagraph().Text = GetDateTimeLable(ouinextyr, TimeResolution.years20, planDraw.DateScaler) & "至" & GetDateTimeLable(ouinextyr.AddYears(99), TimeResolution.years20, planDraw.DateScaler)
+                        table.cell(startgantt, extcola).addParagraph().Text = GetDateTimeLable(ouinextyr, TimeResolution.years20, planDraw.DateScaler) & "至" & GetDateTimeLable(ouinextyr.AddYears(99), TimeResolution.years20, planDraw.DateScaler)
 
-                        addrowtxt.cell(startgantt, extcola).Alignment = Align.Center
-                        addrowtxt.cell(startgantt, extcola).AlignmentVertical = AlignVertical.Middle
+                        table.cell(startgantt, extcola).Alignment = Align.Center
+                        table.cell(startgantt, extcola).AlignmentVertical = AlignVertical.Middle
                         If extrowb > extcola Then
-                            addrowtxt.merge(startgantt, (extcola), 1, extrowb - extcola + 1)
+                            table.merge(startgantt, (extcola), 1, extrowb - extcola + 1)
                         End If
                     End If
                     r = (r + 1)
@@ -555,18 +555,18 @@ Public Class RtfWriter
 
             Case TimeResolution.years
 
-                addrowtxt.cell(startgantt, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler)
+                table.cell(startgantt, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler)
 
-                addrowtxt.cell(startgantt, startgantt2 + r).Alignment = Align.Center
-                addrowtxt.cell(startgantt, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
+                table.cell(startgantt, startgantt2 + r).Alignment = Align.Center
+                table.cell(startgantt, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
 
                 Do While ouinextyr < Me.EndTime1
 
 
-                    addrowtxt.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, Me.TimeResL, planDraw.DateScaler)
+                    table.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, Me.TimeResL, planDraw.DateScaler)
 
-                    addrowtxt.cell(startgantt + 1, startgantt2 + r).Alignment = Align.Center
-                    addrowtxt.cell(startgantt + 1, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
+                    table.cell(startgantt + 1, startgantt2 + r).Alignment = Align.Center
+                    table.cell(startgantt + 1, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
 
 
                     ' A year divisible by 10 starts an upper-row group of up to 10 yearly
@@ -579,12 +579,12 @@ Public Class RtfWriter
                         ' only when the group spans more than one column.
                         If extrowb > Me.frozencol - 1 Then extrowb = Me.frozencol - 1
 
-                        addrowtxt.cell(startgantt, extcola).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler) & "至" & GetDateTimeLable(ouinextyr.AddYears(9), CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler)
+                        table.cell(startgantt, extcola).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler) & "至" & GetDateTimeLable(ouinextyr.AddYears(9), CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler)
 
-                        addrowtxt.cell(startgantt, extcola).Alignment = Align.Center
-                        addrowtxt.cell(startgantt, extcola).AlignmentVertical = AlignVertical.Middle
+                        table.cell(startgantt, extcola).Alignment = Align.Center
+                        table.cell(startgantt, extcola).AlignmentVertical = AlignVertical.Middle
                         If extrowb > extcola Then
-                            addrowtxt.merge(startgantt, (extcola), 1, extrowb - extcola + 1)
+                            table.merge(startgantt, (extcola), 1, extrowb - extcola + 1)
                         End If
                     End If
 
@@ -597,34 +597,34 @@ Public Class RtfWriter
             Case TimeResolution.quarters
 
 
-                addrowtxt.cell(startgantt, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler)
+                table.cell(startgantt, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler)
 
-                addrowtxt.cell(startgantt, startgantt2 + r).Alignment = Align.Center
-                addrowtxt.cell(startgantt, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
+                table.cell(startgantt, startgantt2 + r).Alignment = Align.Center
+                table.cell(startgantt, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
 
                 Do While ouinextyr < Me.EndTime1
 
-                    addrowtxt.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, Me.TimeResL, planDraw.DateScaler)
+                    table.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, Me.TimeResL, planDraw.DateScaler)
 
-                    addrowtxt.cell(startgantt + 1, startgantt2 + r).Alignment = Align.Center
-                    addrowtxt.cell(startgantt + 1, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
+                    table.cell(startgantt + 1, startgantt2 + r).Alignment = Align.Center
+                    table.cell(startgantt + 1, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
 
                     ' Each January starts an upper-row year group of 4 quarterly cells.
                     If ouinextyr.Month = 1 Then
                         ' When the first January comes after one to three leading cells, those
                         ' cells are merged under the opening label written before the loop.
-                        If r < 4 And r > 0 Then addrowtxt.merge(startgantt, startgantt2, 1, r)
+                        If r < 4 And r > 0 Then table.merge(startgantt, startgantt2, 1, r)
 
                         Dim extcola As Integer = startgantt2 + r - ganttline
                         Dim extrowb As Integer = extcola + 3
                         If extrowb > Me.frozencol - 1 Then extrowb = Me.frozencol - 1
 
-                        addrowtxt.cell(startgantt, extcola).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler)
+                        table.cell(startgantt, extcola).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler)
 
-                        addrowtxt.cell(startgantt, extcola).Alignment = Align.Center
-                        addrowtxt.cell(startgantt, extcola).AlignmentVertical = AlignVertical.Middle
+                        table.cell(startgantt, extcola).Alignment = Align.Center
+                        table.cell(startgantt, extcola).AlignmentVertical = AlignVertical.Middle
                         If extrowb > extcola Then
-                            addrowtxt.merge(startgantt, extcola, 1, extrowb - extcola + 1)
+                            table.merge(startgantt, extcola, 1, extrowb - extcola + 1)
                         End If
 
                     End If
@@ -636,36 +636,36 @@ Public Class RtfWriter
             Case TimeResolution.months
 
 
-                addrowtxt.cell(startgantt, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler)
+                table.cell(startgantt, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler)
 
-                addrowtxt.cell(startgantt, startgantt2 + r).Alignment = Align.Center
-                addrowtxt.cell(startgantt, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
+                table.cell(startgantt, startgantt2 + r).Alignment = Align.Center
+                table.cell(startgantt, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
 
                 Do While ouinextyr < Me.EndTime1
 
 
-                    addrowtxt.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, Me.TimeResL, planDraw.DateScaler)
+                    table.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, Me.TimeResL, planDraw.DateScaler)
 
-                    addrowtxt.cell(startgantt + 1, startgantt2 + r).Alignment = Align.Center
-                    addrowtxt.cell(startgantt + 1, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
+                    table.cell(startgantt + 1, startgantt2 + r).Alignment = Align.Center
+                    table.cell(startgantt + 1, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
 
                     ' Each quarter start starts an upper-row group of 3 monthly cells. One or
                     ' two leading cells before the first quarter start are merged under the
                     ' opening label.
                     If ouinextyr.Month = 1 Or ouinextyr.Month = 4 Or
                           ouinextyr.Month = 7 Or ouinextyr.Month = 10 Then
-                        If r < 3 And r > 0 Then addrowtxt.merge(startgantt, startgantt2, 1, r)
+                        If r < 3 And r > 0 Then table.merge(startgantt, startgantt2, 1, r)
 
                         Dim extcola As Integer = startgantt2 + r
                         Dim extrowb As Integer = extcola + 2
                         If extrowb > Me.frozencol - 1 Then extrowb = Me.frozencol - 1
 
-                        addrowtxt.cell(startgantt, extcola).addParagraph().Text =
+                        table.cell(startgantt, extcola).addParagraph().Text =
                         GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler)
-                        addrowtxt.cell(startgantt, extcola).Alignment = Align.Center
-                        addrowtxt.cell(startgantt, extcola).AlignmentVertical = AlignVertical.Middle
+                        table.cell(startgantt, extcola).Alignment = Align.Center
+                        table.cell(startgantt, extcola).AlignmentVertical = AlignVertical.Middle
                         If extrowb > extcola Then
-                            addrowtxt.merge(startgantt, (extcola), 1, extrowb - extcola + 1)
+                            table.merge(startgantt, (extcola), 1, extrowb - extcola + 1)
                         End If
                     End If
                     r = (r + 1)
@@ -677,17 +677,17 @@ Public Class RtfWriter
 
             Case TimeResolution.weeks
             Case TimeResolution.days
-                addrowtxt.cell(startgantt, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler)
+                table.cell(startgantt, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler)
 
-                addrowtxt.cell(startgantt, startgantt2 + r).Alignment = Align.Center
-                addrowtxt.cell(startgantt, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
+                table.cell(startgantt, startgantt2 + r).Alignment = Align.Center
+                table.cell(startgantt, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
                 ' Only visible weekdays get a cell, and r advances only on those days. Hidden
                 ' days take no column but still move the date forward.
                 Do While ouinextyr < Me.EndTime1
                     If planDraw.DateScaler.VisibleDays.Contains(ouinextyr.DayOfWeek) Then
-                        addrowtxt.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, Me.TimeResL, planDraw.DateScaler)
-                        addrowtxt.cell(startgantt + 1, startgantt2 + r).Alignment = Align.Center
-                        addrowtxt.cell(startgantt + 1, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
+                        table.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, Me.TimeResL, planDraw.DateScaler)
+                        table.cell(startgantt + 1, startgantt2 + r).Alignment = Align.Center
+                        table.cell(startgantt + 1, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
                     End If
                     ' A week boundary opens a new upper-row group spanning VisibleDays.Count
                     ' cells, clipped to the last column.
@@ -704,19 +704,19 @@ Public Class RtfWriter
                                     lngdw += 1
                                 End If
                             Next
-                            If r > 0 Then addrowtxt.merge(startgantt, startgantt2, 1, lngdw)
+                            If r > 0 Then table.merge(startgantt, startgantt2, 1, lngdw)
                         End If
                         Dim extcola As Integer = startgantt2 + r - ganttline
                         Dim lngdw2 As Integer = 0
                         lngdw2 = planDraw.DateScaler.VisibleDays.Count
                         Dim extrowb As Integer = extcola + lngdw2 - 1
                         If extrowb > Me.frozencol - 1 Then extrowb = Me.frozencol - 1
-                        addrowtxt.cell(startgantt, extcola).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler)
+                        table.cell(startgantt, extcola).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler)
 
-                        addrowtxt.cell(startgantt, extcola).Alignment = Align.Center
-                        addrowtxt.cell(startgantt, extcola).AlignmentVertical = AlignVertical.Middle
+                        table.cell(startgantt, extcola).Alignment = Align.Center
+                        table.cell(startgantt, extcola).AlignmentVertical = AlignVertical.Middle
                         If extrowb > extcola Then
-                            addrowtxt.merge(startgantt, (extcola), 1, extrowb - extcola + 1)
+                            table.merge(startgantt, (extcola), 1, extrowb - extcola + 1)
                         End If
                     End If
                     If planDraw.DateScaler.VisibleDays.Contains(ouinextyr.DayOfWeek) Then r = (r + 1)
@@ -726,30 +726,30 @@ Public Class RtfWriter
                 Loop
 
             Case TimeResolution.hours6
-                addrowtxt.cell(startgantt, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler)
+                table.cell(startgantt, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler)
 
-                addrowtxt.cell(startgantt, startgantt2 + r).Alignment = Align.Center
-                addrowtxt.cell(startgantt, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
+                table.cell(startgantt, startgantt2 + r).Alignment = Align.Center
+                table.cell(startgantt, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
                 Do While ouinextyr < Me.EndTime1
                     If planDraw.DateScaler.VisibleDays.Contains(ouinextyr.DayOfWeek) Then
-                        addrowtxt.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, Me.TimeResL, planDraw.DateScaler)
-                        addrowtxt.cell(startgantt + 1, startgantt2 + r).Alignment = Align.Center
-                        addrowtxt.cell(startgantt + 1, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
+                        table.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, Me.TimeResL, planDraw.DateScaler)
+                        table.cell(startgantt + 1, startgantt2 + r).Alignment = Align.Center
+                        table.cell(startgantt + 1, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
 
                         ' At midnight of a visible day an upper-row day group of 4 six-hour
                         ' cells starts. One or two leading cells are merged under the opening
                         ' label.
                         If ouinextyr.Hour = 0 Then
-                            If r < 3 And r > 0 Then addrowtxt.merge(startgantt, startgantt2, 1, r)
+                            If r < 3 And r > 0 Then table.merge(startgantt, startgantt2, 1, r)
                             Dim extcola As Integer = startgantt2 + r - ganttline
                             Dim extrowb As Integer = extcola + 3
                             If extrowb > Me.frozencol - 1 Then extrowb = Me.frozencol - 1
-                            addrowtxt.cell(startgantt, extcola).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler)
+                            table.cell(startgantt, extcola).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler)
 
-                            addrowtxt.cell(startgantt, extcola).Alignment = Align.Center
-                            addrowtxt.cell(startgantt, extcola).AlignmentVertical = AlignVertical.Middle
+                            table.cell(startgantt, extcola).Alignment = Align.Center
+                            table.cell(startgantt, extcola).AlignmentVertical = AlignVertical.Middle
                             If extrowb > extcola Then
-                                addrowtxt.merge(startgantt, (extcola), 1, extrowb - extcola + 1)
+                                table.merge(startgantt, (extcola), 1, extrowb - extcola + 1)
                             End If
                         End If
                     End If
@@ -759,29 +759,29 @@ Public Class RtfWriter
                 Loop
 
             Case TimeResolution.hours3
-                addrowtxt.cell(startgantt, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 2, TimeResolution), planDraw.DateScaler)
+                table.cell(startgantt, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 2, TimeResolution), planDraw.DateScaler)
 
-                addrowtxt.cell(startgantt, startgantt2 + r).Alignment = Align.Center
-                addrowtxt.cell(startgantt, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
+                table.cell(startgantt, startgantt2 + r).Alignment = Align.Center
+                table.cell(startgantt, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
                 Do While ouinextyr < Me.EndTime1
                     If planDraw.DateScaler.VisibleDays.Contains(ouinextyr.DayOfWeek) Then
-                        addrowtxt.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, Me.TimeResL, planDraw.DateScaler)
-                        addrowtxt.cell(startgantt + 1, startgantt2 + r).Alignment = Align.Center
-                        addrowtxt.cell(startgantt + 1, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
+                        table.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, Me.TimeResL, planDraw.DateScaler)
+                        table.cell(startgantt + 1, startgantt2 + r).Alignment = Align.Center
+                        table.cell(startgantt + 1, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
 
                         ' Day groups here span 8 three-hour cells. Up to 6 leading cells are
                         ' merged under the opening label.
                         If ouinextyr.Hour = 0 Then
-                            If r < 7 And r > 0 Then addrowtxt.merge(startgantt, startgantt2, 1, r)
+                            If r < 7 And r > 0 Then table.merge(startgantt, startgantt2, 1, r)
                             Dim extcola As Integer = startgantt2 + r - ganttline
                             Dim extrowb As Integer = extcola + 7
                             If extrowb > Me.frozencol - 1 Then extrowb = Me.frozencol - 1
-                            addrowtxt.cell(startgantt, extcola).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 2, TimeResolution), planDraw.DateScaler)
+                            table.cell(startgantt, extcola).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 2, TimeResolution), planDraw.DateScaler)
 
-                            addrowtxt.cell(startgantt, extcola).Alignment = Align.Center
-                            addrowtxt.cell(startgantt, extcola).AlignmentVertical = AlignVertical.Middle
+                            table.cell(startgantt, extcola).Alignment = Align.Center
+                            table.cell(startgantt, extcola).AlignmentVertical = AlignVertical.Middle
                             If extrowb > extcola Then
-                                addrowtxt.merge(startgantt, (extcola), 1, extrowb - extcola + 1)
+                                table.merge(startgantt, (extcola), 1, extrowb - extcola + 1)
                             End If
                         End If
                     End If
@@ -791,34 +791,34 @@ Public Class RtfWriter
                 Loop
 
             Case TimeResolution.hours
-                addrowtxt.cell(startgantt, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 3, TimeResolution), planDraw.DateScaler)
+                table.cell(startgantt, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 3, TimeResolution), planDraw.DateScaler)
 
-                addrowtxt.cell(startgantt, startgantt2 + r).Alignment = Align.Center
-                addrowtxt.cell(startgantt, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
+                table.cell(startgantt, startgantt2 + r).Alignment = Align.Center
+                table.cell(startgantt, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
                 Do While ouinextyr < Me.EndTime1
                     ' At this unit a cell needs both a visible day and a visible hour, and r
                     ' advances under the same test.
                     If planDraw.DateScaler.VisibleDays.Contains(ouinextyr.DayOfWeek) And
                             planDraw.DateScaler.VisibleHours.Contains(ouinextyr.Hour) Then
-                        addrowtxt.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, Me.TimeResL, planDraw.DateScaler)
-                        addrowtxt.cell(startgantt + 1, startgantt2 + r).Alignment = Align.Center
-                        addrowtxt.cell(startgantt + 1, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
+                        table.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, Me.TimeResL, planDraw.DateScaler)
+                        table.cell(startgantt + 1, startgantt2 + r).Alignment = Align.Center
+                        table.cell(startgantt + 1, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
                     End If
                     If planDraw.DateScaler.VisibleDays.Contains(ouinextyr.DayOfWeek) Then
                         ' A day group spans VisibleHours.Count cells. Leading cells are merged
                         ' only when the first midnight is less than a day after the start.
                         If ouinextyr.Hour = 0 Then
-                            If (ouinextyr.Subtract(Me.starttime1)).TotalDays < 1 And r > 0 Then addrowtxt.merge(startgantt, startgantt2, 1, r)
+                            If (ouinextyr.Subtract(Me.starttime1)).TotalDays < 1 And r > 0 Then table.merge(startgantt, startgantt2, 1, r)
                             Dim extcola As Integer = startgantt2 + r - ganttline
                             Dim lngdh As Integer = planDraw.DateScaler.VisibleHours.Count
                             Dim extrowb As Integer = extcola + lngdh - 1
                             If extrowb > Me.frozencol - 1 Then extrowb = Me.frozencol - 1
-                            addrowtxt.cell(startgantt, extcola).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 3, TimeResolution), planDraw.DateScaler)
+                            table.cell(startgantt, extcola).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 3, TimeResolution), planDraw.DateScaler)
 
-                            addrowtxt.cell(startgantt, extcola).Alignment = Align.Center
-                            addrowtxt.cell(startgantt, extcola).AlignmentVertical = AlignVertical.Middle
+                            table.cell(startgantt, extcola).Alignment = Align.Center
+                            table.cell(startgantt, extcola).AlignmentVertical = AlignVertical.Middle
                             If extrowb > extcola Then
-                                addrowtxt.merge(startgantt, (extcola), 1, extrowb - extcola + 1)
+                                table.merge(startgantt, (extcola), 1, extrowb - extcola + 1)
                             End If
                         End If
                     End If
@@ -829,30 +829,30 @@ Public Class RtfWriter
                 Loop
 
             Case TimeResolution.minutes10
-                addrowtxt.cell(startgantt, startgantt2 + r).addParagraph().Text = ouinextyr.ToString("H:mm")
+                table.cell(startgantt, startgantt2 + r).addParagraph().Text = ouinextyr.ToString("H:mm")
 
-                addrowtxt.cell(startgantt, startgantt2 + r).Alignment = Align.Center
-                addrowtxt.cell(startgantt, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
+                table.cell(startgantt, startgantt2 + r).Alignment = Align.Center
+                table.cell(startgantt, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
                 Do While ouinextyr < Me.EndTime1
                     If planDraw.DateScaler.VisibleDays.Contains(ouinextyr.DayOfWeek) And
                             planDraw.DateScaler.VisibleHours.Contains(ouinextyr.Hour) Then
-                        addrowtxt.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, Me.TimeResL, planDraw.DateScaler)
-                        addrowtxt.cell(startgantt + 1, startgantt2 + r).Alignment = Align.Center
-                        addrowtxt.cell(startgantt + 1, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
+                        table.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, Me.TimeResL, planDraw.DateScaler)
+                        table.cell(startgantt + 1, startgantt2 + r).Alignment = Align.Center
+                        table.cell(startgantt + 1, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
 
                         ' Each full hour starts an upper-row group of 6 ten-minute cells,
                         ' labelled with the hour and minute.
                         If ouinextyr.Minute = 0 Then
-                            If (ouinextyr.Subtract(Me.starttime1)).TotalHours < 1 And r > 0 Then addrowtxt.merge(startgantt, startgantt2, 1, r)
+                            If (ouinextyr.Subtract(Me.starttime1)).TotalHours < 1 And r > 0 Then table.merge(startgantt, startgantt2, 1, r)
                             Dim extcola As Integer = startgantt2 + r - ganttline
                             Dim extrowb As Integer = extcola + 5
                             If extrowb > Me.frozencol - 1 Then extrowb = Me.frozencol - 1
-                            addrowtxt.cell(startgantt, extcola).addParagraph().Text = ouinextyr.ToString("H:mm")
+                            table.cell(startgantt, extcola).addParagraph().Text = ouinextyr.ToString("H:mm")
 
-                            addrowtxt.cell(startgantt, extcola).Alignment = Align.Center
-                            addrowtxt.cell(startgantt, extcola).AlignmentVertical = AlignVertical.Middle
+                            table.cell(startgantt, extcola).Alignment = Align.Center
+                            table.cell(startgantt, extcola).AlignmentVertical = AlignVertical.Middle
                             If extrowb > extcola Then
-                                addrowtxt.merge(startgantt, (extcola), 1, extrowb - extcola + 1)
+                                table.merge(startgantt, (extcola), 1, extrowb - extcola + 1)
                             End If
                         End If
                     End If
@@ -863,31 +863,31 @@ Public Class RtfWriter
                 Loop
 
             Case TimeResolution.minutes
-                addrowtxt.cell(startgantt, startgantt2 + r).addParagraph().Text = ouinextyr.ToString("H:mm")
+                table.cell(startgantt, startgantt2 + r).addParagraph().Text = ouinextyr.ToString("H:mm")
 
-                addrowtxt.cell(startgantt, startgantt2 + r).Alignment = Align.Center
-                addrowtxt.cell(startgantt, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
+                table.cell(startgantt, startgantt2 + r).Alignment = Align.Center
+                table.cell(startgantt, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
                 Do While ouinextyr < Me.EndTime1
                     If planDraw.DateScaler.VisibleDays.Contains(ouinextyr.DayOfWeek) And
                             planDraw.DateScaler.VisibleHours.Contains(ouinextyr.Hour) Then
-                        addrowtxt.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, Me.TimeResL, planDraw.DateScaler)
-                        addrowtxt.cell(startgantt + 1, startgantt2 + r).Alignment = Align.Center
-                        addrowtxt.cell(startgantt + 1, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
+                        table.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, Me.TimeResL, planDraw.DateScaler)
+                        table.cell(startgantt + 1, startgantt2 + r).Alignment = Align.Center
+                        table.cell(startgantt + 1, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
 
                         ' Each full and half hour starts an upper-row group of 30 one-minute
                         ' cells. Leading cells are merged only when the first boundary is less
                         ' than half an hour after the start.
                         If ouinextyr.Minute = 0 Or ouinextyr.Minute = 30 Then
-                            If (ouinextyr.Subtract(Me.starttime1)).TotalHours < 0.5 And r > 0 Then addrowtxt.merge(startgantt, startgantt2, 1, r)
+                            If (ouinextyr.Subtract(Me.starttime1)).TotalHours < 0.5 And r > 0 Then table.merge(startgantt, startgantt2, 1, r)
                             Dim extcola As Integer = startgantt2 + r - ganttline
                             Dim extrowb As Integer = extcola + 29
                             If extrowb > Me.frozencol - 1 Then extrowb = Me.frozencol - 1
-                            addrowtxt.cell(startgantt, extcola).addParagraph().Text = ouinextyr.ToString("H:mm")
+                            table.cell(startgantt, extcola).addParagraph().Text = ouinextyr.ToString("H:mm")
 
-                            addrowtxt.cell(startgantt, extcola).Alignment = Align.Center
-                            addrowtxt.cell(startgantt, extcola).AlignmentVertical = AlignVertical.Middle
+                            table.cell(startgantt, extcola).Alignment = Align.Center
+                            table.cell(startgantt, extcola).AlignmentVertical = AlignVertical.Middle
                             If extrowb > extcola Then
-                                addrowtxt.merge(startgantt, (extcola), 1, extrowb - extcola + 1)
+                                table.merge(startgantt, (extcola), 1, extrowb - extcola + 1)
                             End If
                         End If
                     End If
@@ -962,7 +962,7 @@ Public Class RtfWriter
                 ' A bar whose end does not come after its start, or whose height is not
                 ' positive, is skipped. Its rows are still counted.
                 If Not (ouirectw <= 0 Or longganttbarlong <= 0) Then
-                    Dim extimage = addrowtxt.cell(startgantt, startgantt2).addImage(GetGanttBarPicture(drawlayout, 0, 0, ouirectw, longganttbarlong))
+                    Dim extimage = table.cell(startgantt, startgantt2).addImage(GetGanttBarPicture(drawlayout, 0, 0, ouirectw, longganttbarlong))
                     ' Bars are positioned inside the merged time cell by left margin. The top
                     ' margin centres the bar vertically in the row.
                     extimage.Margins(Direction.Left) = starteach * Me.columnwidth
@@ -997,7 +997,7 @@ Public Class RtfWriter
                             ganttw *= Me.columnwidth
                             If Not (ganttw <= 0.0! Or longganttbarhigh <= 0.0!) Then
 
-                                extimage = addrowtxt.cell(startgantt + 1, startgantt2).addImage(GetGanttBarPicture(useproject, 0, 0, ganttw, longganttbarhigh))
+                                extimage = table.cell(startgantt + 1, startgantt2).addImage(GetGanttBarPicture(useproject, 0, 0, ganttw, longganttbarhigh))
                                 extimage.Margins(Direction.Left) = ouirectstart * Me.columnwidth
                                 extimage.Margins(Direction.Top) = (rowsheight1 * (1.0! - GanttBili)) / 2.0!
                                 Select Case useproject._timeItemStyle
@@ -1012,9 +1012,9 @@ Public Class RtfWriter
                                 End Select
                                 ' The border between a task's planned and actual rows is
                                 ' dotted only when an actual bar was drawn.
-                                addrowtxt.cell(startgantt, startgantt2).Borders(Direction.Bottom).Style = BorderStyle.Dotted
+                                table.cell(startgantt, startgantt2).Borders(Direction.Bottom).Style = BorderStyle.Dotted
 
-                                addrowtxt.cell(startgantt + 1, startgantt2).Borders(Direction.Top).Style = BorderStyle.Dotted
+                                table.cell(startgantt + 1, startgantt2).Borders(Direction.Top).Style = BorderStyle.Dotted
                             End If
                         End If
                     End If
@@ -1056,10 +1056,10 @@ Public Class RtfWriter
     End Sub
 
     Private Sub drawganttbar()
-        addrowtxt = rtfdoc.addTable(5, 5)
-        addrowtxt.setInnerBorder(BorderStyle.Single, 1.5!)
-        addrowtxt.setOuterBorder(BorderStyle.Single, 3!)
-        addrowtxt.Alignment = Align.None
+        table = rtfdoc.addTable(5, 5)
+        table.setInnerBorder(BorderStyle.Single, 1.5!)
+        table.setOuterBorder(BorderStyle.Single, 3!)
+        table.Alignment = Align.None
 
     End Sub
 
