@@ -512,7 +512,7 @@ Public Class RtfWriter
     Dim startgantt2 As Integer = 1
     Private Sub drawwetimeline()
 
-        Dim ouinextyr As Date = Me.starttime1
+        Dim cellTime As Date = Me.starttime1
         Dim r As Integer = 0
         Dim ganttline As Integer = 0
         Select Case Me.TimeResL
@@ -520,50 +520,50 @@ Public Class RtfWriter
 
                 ' The opening upper-row label is written before the loop so the first cells
                 ' have a group label even when the range starts mid-group.
-                table.cell(startgantt, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, TimeResolution.years20, planDraw.DateScaler)
+                table.cell(startgantt, startgantt2 + r).addParagraph().Text = GetDateTimeLable(cellTime, TimeResolution.years20, planDraw.DateScaler)
                 table.cell(startgantt, startgantt2 + r).Alignment = Align.Center
                 table.cell(startgantt, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
 
-                Do While ouinextyr < Me.EndTime1
+                Do While cellTime < Me.EndTime1
 
-                    table.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, TimeResolution.years10, planDraw.DateScaler)
+                    table.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(cellTime, TimeResolution.years10, planDraw.DateScaler)
 
                     table.cell(startgantt + 1, startgantt2 + r).Alignment = Align.Center
                     table.cell(startgantt + 1, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
 
 
-                    If ouinextyr.Year Mod 100 = 0 Then
-                        Dim extcola As Integer = startgantt2 + r - ganttline
-                        Dim extrowb As Integer = extcola + 9
-                        If extrowb > Me.frozencol - 1 Then extrowb = Me.frozencol - 1
+                    If cellTime.Year Mod 100 = 0 Then
+                        Dim mergeStartCol As Integer = startgantt2 + r - ganttline
+                        Dim mergeEndCol As Integer = mergeStartCol + 9
+                        If mergeEndCol > Me.frozencol - 1 Then mergeEndCol = Me.frozencol - 1
                         ' At a year divisible by 100 the upper row gets a range label starting
                         ' at this cell, and the merge is clipped to the last column.
-                        table.cell(startgantt, extcola).addParagraph().Text = GetDateTimeLable(ouinextyr, TimeResolution.years20, planDraw.DateScaler) & "至" & GetDateTimeLable(ouinextyr.AddYears(99), TimeResolution.years20, planDraw.DateScaler)
+                        table.cell(startgantt, mergeStartCol).addParagraph().Text = GetDateTimeLable(cellTime, TimeResolution.years20, planDraw.DateScaler) & "至" & GetDateTimeLable(cellTime.AddYears(99), TimeResolution.years20, planDraw.DateScaler)
 
-                        table.cell(startgantt, extcola).Alignment = Align.Center
-                        table.cell(startgantt, extcola).AlignmentVertical = AlignVertical.Middle
-                        If extrowb > extcola Then
-                            table.merge(startgantt, (extcola), 1, extrowb - extcola + 1)
+                        table.cell(startgantt, mergeStartCol).Alignment = Align.Center
+                        table.cell(startgantt, mergeStartCol).AlignmentVertical = AlignVertical.Middle
+                        If mergeEndCol > mergeStartCol Then
+                            table.merge(startgantt, (mergeStartCol), 1, mergeEndCol - mergeStartCol + 1)
                         End If
                     End If
                     r = (r + 1)
                     ' The scale stops at the last table column even if EndTime lies further
                     ' on, so a long range is cut at the page width.
                     If Me.frozencol - 1 < startgantt2 + r Then Exit Do
-                    ouinextyr = ouinextyr.AddYears(10)
+                    cellTime = cellTime.AddYears(10)
                 Loop
 
             Case TimeResolution.years
 
-                table.cell(startgantt, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler)
+                table.cell(startgantt, startgantt2 + r).addParagraph().Text = GetDateTimeLable(cellTime, CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler)
 
                 table.cell(startgantt, startgantt2 + r).Alignment = Align.Center
                 table.cell(startgantt, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
 
-                Do While ouinextyr < Me.EndTime1
+                Do While cellTime < Me.EndTime1
 
 
-                    table.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, Me.TimeResL, planDraw.DateScaler)
+                    table.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(cellTime, Me.TimeResL, planDraw.DateScaler)
 
                     table.cell(startgantt + 1, startgantt2 + r).Alignment = Align.Center
                     table.cell(startgantt + 1, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
@@ -572,79 +572,79 @@ Public Class RtfWriter
                     ' A year divisible by 10 starts an upper-row group of up to 10 yearly
                     ' cells. For example, year 2030 reached at r=4 with startgantt2=3 labels
                     ' column 7 and merges 7 to 16, or up to frozencol-1.
-                    If ouinextyr.Year Mod 10 = 0 Then
-                        Dim extcola As Integer = startgantt2 + r - ganttline
-                        Dim extrowb As Integer = extcola + 9
+                    If cellTime.Year Mod 10 = 0 Then
+                        Dim mergeStartCol As Integer = startgantt2 + r - ganttline
+                        Dim mergeEndCol As Integer = mergeStartCol + 9
                         ' Clipping keeps every merge inside the table, and a merge is made
                         ' only when the group spans more than one column.
-                        If extrowb > Me.frozencol - 1 Then extrowb = Me.frozencol - 1
+                        If mergeEndCol > Me.frozencol - 1 Then mergeEndCol = Me.frozencol - 1
 
-                        table.cell(startgantt, extcola).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler) & "至" & GetDateTimeLable(ouinextyr.AddYears(9), CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler)
+                        table.cell(startgantt, mergeStartCol).addParagraph().Text = GetDateTimeLable(cellTime, CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler) & "至" & GetDateTimeLable(cellTime.AddYears(9), CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler)
 
-                        table.cell(startgantt, extcola).Alignment = Align.Center
-                        table.cell(startgantt, extcola).AlignmentVertical = AlignVertical.Middle
-                        If extrowb > extcola Then
-                            table.merge(startgantt, (extcola), 1, extrowb - extcola + 1)
+                        table.cell(startgantt, mergeStartCol).Alignment = Align.Center
+                        table.cell(startgantt, mergeStartCol).AlignmentVertical = AlignVertical.Middle
+                        If mergeEndCol > mergeStartCol Then
+                            table.merge(startgantt, (mergeStartCol), 1, mergeEndCol - mergeStartCol + 1)
                         End If
                     End If
 
                     r = (r + 1)
                     If Me.frozencol - 1 < startgantt2 + r Then Exit Do
-                    ouinextyr = ouinextyr.AddYears(1)
+                    cellTime = cellTime.AddYears(1)
 
                 Loop
 
             Case TimeResolution.quarters
 
 
-                table.cell(startgantt, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler)
+                table.cell(startgantt, startgantt2 + r).addParagraph().Text = GetDateTimeLable(cellTime, CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler)
 
                 table.cell(startgantt, startgantt2 + r).Alignment = Align.Center
                 table.cell(startgantt, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
 
-                Do While ouinextyr < Me.EndTime1
+                Do While cellTime < Me.EndTime1
 
-                    table.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, Me.TimeResL, planDraw.DateScaler)
+                    table.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(cellTime, Me.TimeResL, planDraw.DateScaler)
 
                     table.cell(startgantt + 1, startgantt2 + r).Alignment = Align.Center
                     table.cell(startgantt + 1, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
 
                     ' Each January starts an upper-row year group of 4 quarterly cells.
-                    If ouinextyr.Month = 1 Then
+                    If cellTime.Month = 1 Then
                         ' When the first January comes after one to three leading cells, those
                         ' cells are merged under the opening label written before the loop.
                         If r < 4 And r > 0 Then table.merge(startgantt, startgantt2, 1, r)
 
-                        Dim extcola As Integer = startgantt2 + r - ganttline
-                        Dim extrowb As Integer = extcola + 3
-                        If extrowb > Me.frozencol - 1 Then extrowb = Me.frozencol - 1
+                        Dim mergeStartCol As Integer = startgantt2 + r - ganttline
+                        Dim mergeEndCol As Integer = mergeStartCol + 3
+                        If mergeEndCol > Me.frozencol - 1 Then mergeEndCol = Me.frozencol - 1
 
-                        table.cell(startgantt, extcola).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler)
+                        table.cell(startgantt, mergeStartCol).addParagraph().Text = GetDateTimeLable(cellTime, CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler)
 
-                        table.cell(startgantt, extcola).Alignment = Align.Center
-                        table.cell(startgantt, extcola).AlignmentVertical = AlignVertical.Middle
-                        If extrowb > extcola Then
-                            table.merge(startgantt, extcola, 1, extrowb - extcola + 1)
+                        table.cell(startgantt, mergeStartCol).Alignment = Align.Center
+                        table.cell(startgantt, mergeStartCol).AlignmentVertical = AlignVertical.Middle
+                        If mergeEndCol > mergeStartCol Then
+                            table.merge(startgantt, mergeStartCol, 1, mergeEndCol - mergeStartCol + 1)
                         End If
 
                     End If
                     r = (r + 1)
                     If Me.frozencol - 1 < startgantt2 + r Then Exit Do
-                    ouinextyr = ouinextyr.AddMonths(3)
+                    cellTime = cellTime.AddMonths(3)
                 Loop
 
             Case TimeResolution.months
 
 
-                table.cell(startgantt, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler)
+                table.cell(startgantt, startgantt2 + r).addParagraph().Text = GetDateTimeLable(cellTime, CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler)
 
                 table.cell(startgantt, startgantt2 + r).Alignment = Align.Center
                 table.cell(startgantt, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
 
-                Do While ouinextyr < Me.EndTime1
+                Do While cellTime < Me.EndTime1
 
 
-                    table.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, Me.TimeResL, planDraw.DateScaler)
+                    table.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(cellTime, Me.TimeResL, planDraw.DateScaler)
 
                     table.cell(startgantt + 1, startgantt2 + r).Alignment = Align.Center
                     table.cell(startgantt + 1, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
@@ -652,249 +652,249 @@ Public Class RtfWriter
                     ' Each quarter start starts an upper-row group of 3 monthly cells. One or
                     ' two leading cells before the first quarter start are merged under the
                     ' opening label.
-                    If ouinextyr.Month = 1 Or ouinextyr.Month = 4 Or
-                          ouinextyr.Month = 7 Or ouinextyr.Month = 10 Then
+                    If cellTime.Month = 1 Or cellTime.Month = 4 Or
+                          cellTime.Month = 7 Or cellTime.Month = 10 Then
                         If r < 3 And r > 0 Then table.merge(startgantt, startgantt2, 1, r)
 
-                        Dim extcola As Integer = startgantt2 + r
-                        Dim extrowb As Integer = extcola + 2
-                        If extrowb > Me.frozencol - 1 Then extrowb = Me.frozencol - 1
+                        Dim mergeStartCol As Integer = startgantt2 + r
+                        Dim mergeEndCol As Integer = mergeStartCol + 2
+                        If mergeEndCol > Me.frozencol - 1 Then mergeEndCol = Me.frozencol - 1
 
-                        table.cell(startgantt, extcola).addParagraph().Text =
-                        GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler)
-                        table.cell(startgantt, extcola).Alignment = Align.Center
-                        table.cell(startgantt, extcola).AlignmentVertical = AlignVertical.Middle
-                        If extrowb > extcola Then
-                            table.merge(startgantt, (extcola), 1, extrowb - extcola + 1)
+                        table.cell(startgantt, mergeStartCol).addParagraph().Text =
+                        GetDateTimeLable(cellTime, CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler)
+                        table.cell(startgantt, mergeStartCol).Alignment = Align.Center
+                        table.cell(startgantt, mergeStartCol).AlignmentVertical = AlignVertical.Middle
+                        If mergeEndCol > mergeStartCol Then
+                            table.merge(startgantt, (mergeStartCol), 1, mergeEndCol - mergeStartCol + 1)
                         End If
                     End If
                     r = (r + 1)
                     If Me.frozencol - 1 < startgantt2 + r Then Exit Do
-                    ouinextyr = ouinextyr.AddMonths(1)
+                    cellTime = cellTime.AddMonths(1)
 
                 Loop
 
 
             Case TimeResolution.weeks
             Case TimeResolution.days
-                table.cell(startgantt, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler)
+                table.cell(startgantt, startgantt2 + r).addParagraph().Text = GetDateTimeLable(cellTime, CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler)
 
                 table.cell(startgantt, startgantt2 + r).Alignment = Align.Center
                 table.cell(startgantt, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
                 ' Only visible weekdays get a cell, and r advances only on those days. Hidden
                 ' days take no column but still move the date forward.
-                Do While ouinextyr < Me.EndTime1
-                    If planDraw.DateScaler.VisibleDays.Contains(ouinextyr.DayOfWeek) Then
-                        table.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, Me.TimeResL, planDraw.DateScaler)
+                Do While cellTime < Me.EndTime1
+                    If planDraw.DateScaler.VisibleDays.Contains(cellTime.DayOfWeek) Then
+                        table.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(cellTime, Me.TimeResL, planDraw.DateScaler)
                         table.cell(startgantt + 1, startgantt2 + r).Alignment = Align.Center
                         table.cell(startgantt + 1, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
                     End If
                     ' A week boundary opens a new upper-row group spanning VisibleDays.Count
                     ' cells, clipped to the last column.
-                    If ouinextyr.DayOfWeek = planDraw.DateScaler.StartOfWeek Then
+                    If cellTime.DayOfWeek = planDraw.DateScaler.StartOfWeek Then
                         ' Within the first week, the visible days between the start and this
                         ' boundary are counted, and that many leading cells are merged under
                         ' the opening label. For example, a Wednesday start with Monday as
                         ' StartOfWeek and Monday to Friday visible counts Wednesday to Friday,
                         ' so 3 cells are merged.
-                        If ouinextyr.Subtract(Me.starttime1).TotalDays < 7 Then
-                            Dim lngdw As Integer = 0
-                            For i2 As Integer = 0 To ouinextyr.Subtract(Me.starttime1).TotalDays - 1
+                        If cellTime.Subtract(Me.starttime1).TotalDays < 7 Then
+                            Dim leadingDays As Integer = 0
+                            For i2 As Integer = 0 To cellTime.Subtract(Me.starttime1).TotalDays - 1
                                 If planDraw.DateScaler.VisibleDays.Contains(Me.starttime1.AddDays(i2).DayOfWeek) Then
-                                    lngdw += 1
+                                    leadingDays += 1
                                 End If
                             Next
-                            If r > 0 Then table.merge(startgantt, startgantt2, 1, lngdw)
+                            If r > 0 Then table.merge(startgantt, startgantt2, 1, leadingDays)
                         End If
-                        Dim extcola As Integer = startgantt2 + r - ganttline
-                        Dim lngdw2 As Integer = 0
-                        lngdw2 = planDraw.DateScaler.VisibleDays.Count
-                        Dim extrowb As Integer = extcola + lngdw2 - 1
-                        If extrowb > Me.frozencol - 1 Then extrowb = Me.frozencol - 1
-                        table.cell(startgantt, extcola).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler)
+                        Dim mergeStartCol As Integer = startgantt2 + r - ganttline
+                        Dim visibleDayCount As Integer = 0
+                        visibleDayCount = planDraw.DateScaler.VisibleDays.Count
+                        Dim mergeEndCol As Integer = mergeStartCol + visibleDayCount - 1
+                        If mergeEndCol > Me.frozencol - 1 Then mergeEndCol = Me.frozencol - 1
+                        table.cell(startgantt, mergeStartCol).addParagraph().Text = GetDateTimeLable(cellTime, CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler)
 
-                        table.cell(startgantt, extcola).Alignment = Align.Center
-                        table.cell(startgantt, extcola).AlignmentVertical = AlignVertical.Middle
-                        If extrowb > extcola Then
-                            table.merge(startgantt, (extcola), 1, extrowb - extcola + 1)
+                        table.cell(startgantt, mergeStartCol).Alignment = Align.Center
+                        table.cell(startgantt, mergeStartCol).AlignmentVertical = AlignVertical.Middle
+                        If mergeEndCol > mergeStartCol Then
+                            table.merge(startgantt, (mergeStartCol), 1, mergeEndCol - mergeStartCol + 1)
                         End If
                     End If
-                    If planDraw.DateScaler.VisibleDays.Contains(ouinextyr.DayOfWeek) Then r = (r + 1)
+                    If planDraw.DateScaler.VisibleDays.Contains(cellTime.DayOfWeek) Then r = (r + 1)
                     If Me.frozencol - 1 < startgantt2 + r Then Exit Do
-                    ouinextyr = ouinextyr.AddDays(1)
+                    cellTime = cellTime.AddDays(1)
 
                 Loop
 
             Case TimeResolution.hours6
-                table.cell(startgantt, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler)
+                table.cell(startgantt, startgantt2 + r).addParagraph().Text = GetDateTimeLable(cellTime, CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler)
 
                 table.cell(startgantt, startgantt2 + r).Alignment = Align.Center
                 table.cell(startgantt, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
-                Do While ouinextyr < Me.EndTime1
-                    If planDraw.DateScaler.VisibleDays.Contains(ouinextyr.DayOfWeek) Then
-                        table.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, Me.TimeResL, planDraw.DateScaler)
+                Do While cellTime < Me.EndTime1
+                    If planDraw.DateScaler.VisibleDays.Contains(cellTime.DayOfWeek) Then
+                        table.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(cellTime, Me.TimeResL, planDraw.DateScaler)
                         table.cell(startgantt + 1, startgantt2 + r).Alignment = Align.Center
                         table.cell(startgantt + 1, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
 
                         ' At midnight of a visible day an upper-row day group of 4 six-hour
                         ' cells starts. One or two leading cells are merged under the opening
                         ' label.
-                        If ouinextyr.Hour = 0 Then
+                        If cellTime.Hour = 0 Then
                             If r < 3 And r > 0 Then table.merge(startgantt, startgantt2, 1, r)
-                            Dim extcola As Integer = startgantt2 + r - ganttline
-                            Dim extrowb As Integer = extcola + 3
-                            If extrowb > Me.frozencol - 1 Then extrowb = Me.frozencol - 1
-                            table.cell(startgantt, extcola).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler)
+                            Dim mergeStartCol As Integer = startgantt2 + r - ganttline
+                            Dim mergeEndCol As Integer = mergeStartCol + 3
+                            If mergeEndCol > Me.frozencol - 1 Then mergeEndCol = Me.frozencol - 1
+                            table.cell(startgantt, mergeStartCol).addParagraph().Text = GetDateTimeLable(cellTime, CType(Me.TimeResL + 1, TimeResolution), planDraw.DateScaler)
 
-                            table.cell(startgantt, extcola).Alignment = Align.Center
-                            table.cell(startgantt, extcola).AlignmentVertical = AlignVertical.Middle
-                            If extrowb > extcola Then
-                                table.merge(startgantt, (extcola), 1, extrowb - extcola + 1)
+                            table.cell(startgantt, mergeStartCol).Alignment = Align.Center
+                            table.cell(startgantt, mergeStartCol).AlignmentVertical = AlignVertical.Middle
+                            If mergeEndCol > mergeStartCol Then
+                                table.merge(startgantt, (mergeStartCol), 1, mergeEndCol - mergeStartCol + 1)
                             End If
                         End If
                     End If
-                    If planDraw.DateScaler.VisibleDays.Contains(ouinextyr.DayOfWeek) Then r = (r + 1)
+                    If planDraw.DateScaler.VisibleDays.Contains(cellTime.DayOfWeek) Then r = (r + 1)
                     If Me.frozencol - 1 < startgantt2 + r Then Exit Do
-                    ouinextyr = ouinextyr.AddHours(6)
+                    cellTime = cellTime.AddHours(6)
                 Loop
 
             Case TimeResolution.hours3
-                table.cell(startgantt, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 2, TimeResolution), planDraw.DateScaler)
+                table.cell(startgantt, startgantt2 + r).addParagraph().Text = GetDateTimeLable(cellTime, CType(Me.TimeResL + 2, TimeResolution), planDraw.DateScaler)
 
                 table.cell(startgantt, startgantt2 + r).Alignment = Align.Center
                 table.cell(startgantt, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
-                Do While ouinextyr < Me.EndTime1
-                    If planDraw.DateScaler.VisibleDays.Contains(ouinextyr.DayOfWeek) Then
-                        table.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, Me.TimeResL, planDraw.DateScaler)
+                Do While cellTime < Me.EndTime1
+                    If planDraw.DateScaler.VisibleDays.Contains(cellTime.DayOfWeek) Then
+                        table.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(cellTime, Me.TimeResL, planDraw.DateScaler)
                         table.cell(startgantt + 1, startgantt2 + r).Alignment = Align.Center
                         table.cell(startgantt + 1, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
 
                         ' Day groups here span 8 three-hour cells. Up to 6 leading cells are
                         ' merged under the opening label.
-                        If ouinextyr.Hour = 0 Then
+                        If cellTime.Hour = 0 Then
                             If r < 7 And r > 0 Then table.merge(startgantt, startgantt2, 1, r)
-                            Dim extcola As Integer = startgantt2 + r - ganttline
-                            Dim extrowb As Integer = extcola + 7
-                            If extrowb > Me.frozencol - 1 Then extrowb = Me.frozencol - 1
-                            table.cell(startgantt, extcola).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 2, TimeResolution), planDraw.DateScaler)
+                            Dim mergeStartCol As Integer = startgantt2 + r - ganttline
+                            Dim mergeEndCol As Integer = mergeStartCol + 7
+                            If mergeEndCol > Me.frozencol - 1 Then mergeEndCol = Me.frozencol - 1
+                            table.cell(startgantt, mergeStartCol).addParagraph().Text = GetDateTimeLable(cellTime, CType(Me.TimeResL + 2, TimeResolution), planDraw.DateScaler)
 
-                            table.cell(startgantt, extcola).Alignment = Align.Center
-                            table.cell(startgantt, extcola).AlignmentVertical = AlignVertical.Middle
-                            If extrowb > extcola Then
-                                table.merge(startgantt, (extcola), 1, extrowb - extcola + 1)
+                            table.cell(startgantt, mergeStartCol).Alignment = Align.Center
+                            table.cell(startgantt, mergeStartCol).AlignmentVertical = AlignVertical.Middle
+                            If mergeEndCol > mergeStartCol Then
+                                table.merge(startgantt, (mergeStartCol), 1, mergeEndCol - mergeStartCol + 1)
                             End If
                         End If
                     End If
-                    If planDraw.DateScaler.VisibleDays.Contains(ouinextyr.DayOfWeek) Then r = (r + 1)
+                    If planDraw.DateScaler.VisibleDays.Contains(cellTime.DayOfWeek) Then r = (r + 1)
                     If Me.frozencol - 1 < startgantt2 + r Then Exit Do
-                    ouinextyr = ouinextyr.AddHours(3)
+                    cellTime = cellTime.AddHours(3)
                 Loop
 
             Case TimeResolution.hours
-                table.cell(startgantt, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 3, TimeResolution), planDraw.DateScaler)
+                table.cell(startgantt, startgantt2 + r).addParagraph().Text = GetDateTimeLable(cellTime, CType(Me.TimeResL + 3, TimeResolution), planDraw.DateScaler)
 
                 table.cell(startgantt, startgantt2 + r).Alignment = Align.Center
                 table.cell(startgantt, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
-                Do While ouinextyr < Me.EndTime1
+                Do While cellTime < Me.EndTime1
                     ' At this unit a cell needs both a visible day and a visible hour, and r
                     ' advances under the same test.
-                    If planDraw.DateScaler.VisibleDays.Contains(ouinextyr.DayOfWeek) And
-                            planDraw.DateScaler.VisibleHours.Contains(ouinextyr.Hour) Then
-                        table.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, Me.TimeResL, planDraw.DateScaler)
+                    If planDraw.DateScaler.VisibleDays.Contains(cellTime.DayOfWeek) And
+                            planDraw.DateScaler.VisibleHours.Contains(cellTime.Hour) Then
+                        table.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(cellTime, Me.TimeResL, planDraw.DateScaler)
                         table.cell(startgantt + 1, startgantt2 + r).Alignment = Align.Center
                         table.cell(startgantt + 1, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
                     End If
-                    If planDraw.DateScaler.VisibleDays.Contains(ouinextyr.DayOfWeek) Then
+                    If planDraw.DateScaler.VisibleDays.Contains(cellTime.DayOfWeek) Then
                         ' A day group spans VisibleHours.Count cells. Leading cells are merged
                         ' only when the first midnight is less than a day after the start.
-                        If ouinextyr.Hour = 0 Then
-                            If (ouinextyr.Subtract(Me.starttime1)).TotalDays < 1 And r > 0 Then table.merge(startgantt, startgantt2, 1, r)
-                            Dim extcola As Integer = startgantt2 + r - ganttline
-                            Dim lngdh As Integer = planDraw.DateScaler.VisibleHours.Count
-                            Dim extrowb As Integer = extcola + lngdh - 1
-                            If extrowb > Me.frozencol - 1 Then extrowb = Me.frozencol - 1
-                            table.cell(startgantt, extcola).addParagraph().Text = GetDateTimeLable(ouinextyr, CType(Me.TimeResL + 3, TimeResolution), planDraw.DateScaler)
+                        If cellTime.Hour = 0 Then
+                            If (cellTime.Subtract(Me.starttime1)).TotalDays < 1 And r > 0 Then table.merge(startgantt, startgantt2, 1, r)
+                            Dim mergeStartCol As Integer = startgantt2 + r - ganttline
+                            Dim visibleHourCount As Integer = planDraw.DateScaler.VisibleHours.Count
+                            Dim mergeEndCol As Integer = mergeStartCol + visibleHourCount - 1
+                            If mergeEndCol > Me.frozencol - 1 Then mergeEndCol = Me.frozencol - 1
+                            table.cell(startgantt, mergeStartCol).addParagraph().Text = GetDateTimeLable(cellTime, CType(Me.TimeResL + 3, TimeResolution), planDraw.DateScaler)
 
-                            table.cell(startgantt, extcola).Alignment = Align.Center
-                            table.cell(startgantt, extcola).AlignmentVertical = AlignVertical.Middle
-                            If extrowb > extcola Then
-                                table.merge(startgantt, (extcola), 1, extrowb - extcola + 1)
+                            table.cell(startgantt, mergeStartCol).Alignment = Align.Center
+                            table.cell(startgantt, mergeStartCol).AlignmentVertical = AlignVertical.Middle
+                            If mergeEndCol > mergeStartCol Then
+                                table.merge(startgantt, (mergeStartCol), 1, mergeEndCol - mergeStartCol + 1)
                             End If
                         End If
                     End If
-                    If planDraw.DateScaler.VisibleDays.Contains(ouinextyr.DayOfWeek) And
-                            planDraw.DateScaler.VisibleHours.Contains(ouinextyr.Hour) Then r = (r + 1)
+                    If planDraw.DateScaler.VisibleDays.Contains(cellTime.DayOfWeek) And
+                            planDraw.DateScaler.VisibleHours.Contains(cellTime.Hour) Then r = (r + 1)
                     If Me.frozencol - 1 < startgantt2 + r Then Exit Do
-                    ouinextyr = ouinextyr.AddHours(1)
+                    cellTime = cellTime.AddHours(1)
                 Loop
 
             Case TimeResolution.minutes10
-                table.cell(startgantt, startgantt2 + r).addParagraph().Text = ouinextyr.ToString("H:mm")
+                table.cell(startgantt, startgantt2 + r).addParagraph().Text = cellTime.ToString("H:mm")
 
                 table.cell(startgantt, startgantt2 + r).Alignment = Align.Center
                 table.cell(startgantt, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
-                Do While ouinextyr < Me.EndTime1
-                    If planDraw.DateScaler.VisibleDays.Contains(ouinextyr.DayOfWeek) And
-                            planDraw.DateScaler.VisibleHours.Contains(ouinextyr.Hour) Then
-                        table.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, Me.TimeResL, planDraw.DateScaler)
+                Do While cellTime < Me.EndTime1
+                    If planDraw.DateScaler.VisibleDays.Contains(cellTime.DayOfWeek) And
+                            planDraw.DateScaler.VisibleHours.Contains(cellTime.Hour) Then
+                        table.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(cellTime, Me.TimeResL, planDraw.DateScaler)
                         table.cell(startgantt + 1, startgantt2 + r).Alignment = Align.Center
                         table.cell(startgantt + 1, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
 
                         ' Each full hour starts an upper-row group of 6 ten-minute cells,
                         ' labelled with the hour and minute.
-                        If ouinextyr.Minute = 0 Then
-                            If (ouinextyr.Subtract(Me.starttime1)).TotalHours < 1 And r > 0 Then table.merge(startgantt, startgantt2, 1, r)
-                            Dim extcola As Integer = startgantt2 + r - ganttline
-                            Dim extrowb As Integer = extcola + 5
-                            If extrowb > Me.frozencol - 1 Then extrowb = Me.frozencol - 1
-                            table.cell(startgantt, extcola).addParagraph().Text = ouinextyr.ToString("H:mm")
+                        If cellTime.Minute = 0 Then
+                            If (cellTime.Subtract(Me.starttime1)).TotalHours < 1 And r > 0 Then table.merge(startgantt, startgantt2, 1, r)
+                            Dim mergeStartCol As Integer = startgantt2 + r - ganttline
+                            Dim mergeEndCol As Integer = mergeStartCol + 5
+                            If mergeEndCol > Me.frozencol - 1 Then mergeEndCol = Me.frozencol - 1
+                            table.cell(startgantt, mergeStartCol).addParagraph().Text = cellTime.ToString("H:mm")
 
-                            table.cell(startgantt, extcola).Alignment = Align.Center
-                            table.cell(startgantt, extcola).AlignmentVertical = AlignVertical.Middle
-                            If extrowb > extcola Then
-                                table.merge(startgantt, (extcola), 1, extrowb - extcola + 1)
+                            table.cell(startgantt, mergeStartCol).Alignment = Align.Center
+                            table.cell(startgantt, mergeStartCol).AlignmentVertical = AlignVertical.Middle
+                            If mergeEndCol > mergeStartCol Then
+                                table.merge(startgantt, (mergeStartCol), 1, mergeEndCol - mergeStartCol + 1)
                             End If
                         End If
                     End If
-                    If planDraw.DateScaler.VisibleDays.Contains(ouinextyr.DayOfWeek) And
-                            planDraw.DateScaler.VisibleHours.Contains(ouinextyr.Hour) Then r = (r + 1)
+                    If planDraw.DateScaler.VisibleDays.Contains(cellTime.DayOfWeek) And
+                            planDraw.DateScaler.VisibleHours.Contains(cellTime.Hour) Then r = (r + 1)
                     If Me.frozencol - 1 < startgantt2 + r Then Exit Do
-                    ouinextyr = ouinextyr.AddMinutes(10)
+                    cellTime = cellTime.AddMinutes(10)
                 Loop
 
             Case TimeResolution.minutes
-                table.cell(startgantt, startgantt2 + r).addParagraph().Text = ouinextyr.ToString("H:mm")
+                table.cell(startgantt, startgantt2 + r).addParagraph().Text = cellTime.ToString("H:mm")
 
                 table.cell(startgantt, startgantt2 + r).Alignment = Align.Center
                 table.cell(startgantt, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
-                Do While ouinextyr < Me.EndTime1
-                    If planDraw.DateScaler.VisibleDays.Contains(ouinextyr.DayOfWeek) And
-                            planDraw.DateScaler.VisibleHours.Contains(ouinextyr.Hour) Then
-                        table.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(ouinextyr, Me.TimeResL, planDraw.DateScaler)
+                Do While cellTime < Me.EndTime1
+                    If planDraw.DateScaler.VisibleDays.Contains(cellTime.DayOfWeek) And
+                            planDraw.DateScaler.VisibleHours.Contains(cellTime.Hour) Then
+                        table.cell(startgantt + 1, startgantt2 + r).addParagraph().Text = GetDateTimeLable(cellTime, Me.TimeResL, planDraw.DateScaler)
                         table.cell(startgantt + 1, startgantt2 + r).Alignment = Align.Center
                         table.cell(startgantt + 1, startgantt2 + r).AlignmentVertical = AlignVertical.Middle
 
                         ' Each full and half hour starts an upper-row group of 30 one-minute
                         ' cells. Leading cells are merged only when the first boundary is less
                         ' than half an hour after the start.
-                        If ouinextyr.Minute = 0 Or ouinextyr.Minute = 30 Then
-                            If (ouinextyr.Subtract(Me.starttime1)).TotalHours < 0.5 And r > 0 Then table.merge(startgantt, startgantt2, 1, r)
-                            Dim extcola As Integer = startgantt2 + r - ganttline
-                            Dim extrowb As Integer = extcola + 29
-                            If extrowb > Me.frozencol - 1 Then extrowb = Me.frozencol - 1
-                            table.cell(startgantt, extcola).addParagraph().Text = ouinextyr.ToString("H:mm")
+                        If cellTime.Minute = 0 Or cellTime.Minute = 30 Then
+                            If (cellTime.Subtract(Me.starttime1)).TotalHours < 0.5 And r > 0 Then table.merge(startgantt, startgantt2, 1, r)
+                            Dim mergeStartCol As Integer = startgantt2 + r - ganttline
+                            Dim mergeEndCol As Integer = mergeStartCol + 29
+                            If mergeEndCol > Me.frozencol - 1 Then mergeEndCol = Me.frozencol - 1
+                            table.cell(startgantt, mergeStartCol).addParagraph().Text = cellTime.ToString("H:mm")
 
-                            table.cell(startgantt, extcola).Alignment = Align.Center
-                            table.cell(startgantt, extcola).AlignmentVertical = AlignVertical.Middle
-                            If extrowb > extcola Then
-                                table.merge(startgantt, (extcola), 1, extrowb - extcola + 1)
+                            table.cell(startgantt, mergeStartCol).Alignment = Align.Center
+                            table.cell(startgantt, mergeStartCol).AlignmentVertical = AlignVertical.Middle
+                            If mergeEndCol > mergeStartCol Then
+                                table.merge(startgantt, (mergeStartCol), 1, mergeEndCol - mergeStartCol + 1)
                             End If
                         End If
                     End If
-                    If planDraw.DateScaler.VisibleDays.Contains(ouinextyr.DayOfWeek) And
-                            planDraw.DateScaler.VisibleHours.Contains(ouinextyr.Hour) Then r = (r + 1)
+                    If planDraw.DateScaler.VisibleDays.Contains(cellTime.DayOfWeek) And
+                            planDraw.DateScaler.VisibleHours.Contains(cellTime.Hour) Then r = (r + 1)
                     If Me.frozencol - 1 < startgantt2 + r Then Exit Do
-                    ouinextyr = ouinextyr.AddMinutes(1)
+                    cellTime = cellTime.AddMinutes(1)
                 Loop
 
         End Select
