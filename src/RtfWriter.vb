@@ -247,7 +247,7 @@ Public Class RtfWriter
 
     Private ganttrowstart As Integer = 1
 
-    Private inextnowrows As Integer
+    Private fittingColumnCount As Integer
 
     Private frozencol As Integer
 
@@ -286,27 +286,27 @@ Public Class RtfWriter
         rtfdoc.Margins(Direction.Right) = paperrightmargin1
         rtfdoc.Margins(Direction.Bottom) = paperbottommargin1
         GetWidth()
-        Dim ouimeTitle = rtfdoc.addParagraph()
+        Dim title = rtfdoc.addParagraph()
         ' The document title is taken from cell B1, with its font name.
-        ouimeTitle.DefaultCharFormat.Font = rtfdoc.createFont(planDraw.GanttworkSheet.Range("B1").Font.Name)
-        ouimeTitle.Text = planDraw.GanttworkSheet.Range("B1").Value
-        ouimeTitle.Alignment = Align.Center
+        title.DefaultCharFormat.Font = rtfdoc.createFont(planDraw.GanttworkSheet.Range("B1").Font.Name)
+        title.Text = planDraw.GanttworkSheet.Range("B1").Value
+        title.Alignment = Align.Center
 
-        Dim inextscroll As Integer
+        Dim textColumnsWidth As Integer
         For i As Integer = 0 To planDraw.outwordcol.Length - 1
             ' Excel column widths are scaled by colwidthfactor into table width units. hidecol
             ' is added to each exported column index to find the sheet column.
-            inextscroll += planDraw.GanttworkSheet.Columns(planDraw.outwordcol(i) + planDraw.hidecol).ColumnWidth * colwidthfactor
+            textColumnsWidth += planDraw.GanttworkSheet.Columns(planDraw.outwordcol(i) + planDraw.hidecol).ColumnWidth * colwidthfactor
         Next
         ' Estimates how many table columns fit across the page: the exported text columns plus
         ' as many time cells of ColWidth as fit in the width left over. For example, a width
         ' of 849, text columns totalling 300 and margins of 20 and 29 leave 500. At ColWidth
         ' 20 that is 25 time cells, so 3 text columns give 28. CInt rounds to the nearest
         ' integer.
-        inextnowrows = CInt(planDraw.outwordcol.Length + (Me.paperwidth - inextscroll - Me.paperleftmargin1 - Me.paperrightmargin1) / Me.columnwidth)
+        fittingColumnCount = CInt(planDraw.outwordcol.Length + (Me.paperwidth - textColumnsWidth - Me.paperleftmargin1 - Me.paperrightmargin1) / Me.columnwidth)
         ' Caps the column count at the number of time cells the snapped range needs, so a
         ' short range does not stretch the table to the page width.
-        Me.frozencol = CInt(Math.Min(CSng(inextnowrows), planDraw.outwordcol.Length + GetGridNumAccordTime(planDraw, Me.starttime1, Me.EndTime1, Me.EndTime1, Me.TimeResL)))
+        Me.frozencol = CInt(Math.Min(CSng(fittingColumnCount), planDraw.outwordcol.Length + GetGridNumAccordTime(planDraw, Me.starttime1, Me.EndTime1, Me.EndTime1, Me.TimeResL)))
 
 
         ' Leaves before any table is built when the page cannot even hold the text columns. In
@@ -322,21 +322,21 @@ Public Class RtfWriter
         table.setInnerBorder(BorderStyle.Single, 1.5!)
         table.setOuterBorder(BorderStyle.Single, 3!)
         table.Alignment = Align.None
-        Dim ouimetempwidth As Single
+        Dim textColWidth As Single
         ' After the check above, frozencol is never below the text column count, so every
         ' exported column gets its sheet width.
         For i As Integer = 0 To Math.Min(planDraw.outwordcol.Length, frozencol) - 1
-            ouimetempwidth = planDraw.GanttworkSheet.Range(RowColToExcelRange(1, planDraw.outwordcol(i) + planDraw.hidecol, 0, 0), Missing.Value).ColumnWidth * colwidthfactor
-            table.setColWidth(i, ouimetempwidth)
+            textColWidth = planDraw.GanttworkSheet.Range(RowColToExcelRange(1, planDraw.outwordcol(i) + planDraw.hidecol, 0, 0), Missing.Value).ColumnWidth * colwidthfactor
+            table.setColWidth(i, textColWidth)
 
-            tablewidth += ouimetempwidth
+            tablewidth += textColWidth
         Next
         If Me.frozencol > planDraw.outwordcol.Length Then
             ' Recomputes the time-cell width by spreading the free width evenly over the time
             ' columns actually used. With 500 free and 25 time columns each cell is 20 wide.
             ' This overwrites the caller's ColWidth. The bar positions and widths below are
             ' multiples of this value.
-            Me.columnwidth = CInt((Me.paperwidth - inextscroll - Me.paperleftmargin1 - Me.paperrightmargin1) / (Me.frozencol - planDraw.outwordcol.Length))
+            Me.columnwidth = CInt((Me.paperwidth - textColumnsWidth - Me.paperleftmargin1 - Me.paperrightmargin1) / (Me.frozencol - planDraw.outwordcol.Length))
         Else
             Me.columnwidth = 0
         End If
@@ -374,8 +374,8 @@ Public Class RtfWriter
             ' bar is then one image in that cell, placed by its left margin rather than by
             ' column. Rows 2 to RowCount-1 are merged, and the two header rows keep their
             ' separate cells.
-            For inextg As Integer = 1 To table.RowCount - 2
-                table.merge(inextg + 1, planDraw.outwordcol.Length, 1, Me.frozencol - planDraw.outwordcol.Length)
+            For i As Integer = 1 To table.RowCount - 2
+                table.merge(i + 1, planDraw.outwordcol.Length, 1, Me.frozencol - planDraw.outwordcol.Length)
             Next
 
         End If
