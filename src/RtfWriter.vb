@@ -273,9 +273,9 @@ Public Class RtfWriter
         rtfdoc = New RtfDocument(papersize1, paperorient, Lcid.SimplifiedChinese)
         ' A reversed range is swapped so the start always precedes the end before snapping.
         If Me.starttime1 > Me.EndTime1 Then
-            Dim ouimeDate = Me.EndTime1.AddTicks(0)
+            Dim earlier = Me.EndTime1
             Me.EndTime1 = Me.starttime1
-            Me.starttime1 = ouimeDate
+            Me.starttime1 = earlier
         End If
         ' The range is snapped to the time unit before any cell count is taken.
         ' GetGridNumAccordTime and the time-scale loops all measure from these snapped bounds.
