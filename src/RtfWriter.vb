@@ -410,16 +410,16 @@ Public Class RtfWriter
         For i As Integer = 0 To Math.Min(planDraw.outwordcol.Length - 1, Me.frozencol - 1)
             table.merge(0, i, 2, 1)
 
-            Dim oucrgrow = planDraw.GanttworkSheet.Range(RowColToExcelRange(planDraw.startganttrownum, planDraw.hidecol + planDraw.outwordcol.GetValue(i), 0, 0), Missing.Value)
-            table.cell(0, i).addParagraph().Text = oucrgrow.Text
+            Dim sheetCell = planDraw.GanttworkSheet.Range(RowColToExcelRange(planDraw.startganttrownum, planDraw.hidecol + planDraw.outwordcol.GetValue(i), 0, 0), Missing.Value)
+            table.cell(0, i).addParagraph().Text = sheetCell.Text
             table.cell(0, i).Alignment = Align.Center
             table.cell(0, i).AlignmentVertical = AlignVertical.Middle
-            table.cell(0, i).DefaultCharFormat.Font = rtfdoc.createFont(oucrgrow.Font.Name)
-            table.cell(0, i).DefaultCharFormat.FontSize = oucrgrow.Font.Size
-            If oucrgrow.Font.Bold Then table.cell(0, i).DefaultCharFormat.FontStyle.addStyle(FontStyleFlag.Bold)
-            If oucrgrow.Font.Italic Then table.cell(0, i).DefaultCharFormat.FontStyle.addStyle(FontStyleFlag.Italic)
-            If oucrgrow.Font.Strikethrough Then table.cell(0, i).DefaultCharFormat.FontStyle.addStyle(FontStyleFlag.Strike)
-            If oucrgrow.Font.Underline <> Microsoft.Office.Interop.Excel.XlUnderlineStyle.xlUnderlineStyleNone Then
+            table.cell(0, i).DefaultCharFormat.Font = rtfdoc.createFont(sheetCell.Font.Name)
+            table.cell(0, i).DefaultCharFormat.FontSize = sheetCell.Font.Size
+            If sheetCell.Font.Bold Then table.cell(0, i).DefaultCharFormat.FontStyle.addStyle(FontStyleFlag.Bold)
+            If sheetCell.Font.Italic Then table.cell(0, i).DefaultCharFormat.FontStyle.addStyle(FontStyleFlag.Italic)
+            If sheetCell.Font.Strikethrough Then table.cell(0, i).DefaultCharFormat.FontStyle.addStyle(FontStyleFlag.Strike)
+            If sheetCell.Font.Underline <> Microsoft.Office.Interop.Excel.XlUnderlineStyle.xlUnderlineStyleNone Then
 
                 table.cell(0, i).DefaultCharFormat.FontStyle.addStyle(FontStyleFlag.Underline)
 
@@ -430,26 +430,26 @@ Public Class RtfWriter
     End Sub
 
     Private Sub outgJLLevel()
-        Dim oucrgrow As Microsoft.Office.Interop.Excel.Range
+        Dim sheetCell As Microsoft.Office.Interop.Excel.Range
         For j As Integer = 0 To planDraw.ExcelGanttRows.Count - 1
             For i As Integer = 0 To Math.Min(planDraw.outwordcol.Length - 1, Me.frozencol - 1)
-                oucrgrow = planDraw.GanttworkSheet.Range(RowColToExcelRange(planDraw.ExcelGanttRows(j).TimeItemRowNum, planDraw.hidecol + planDraw.outwordcol.GetValue(i), 0, 0), Missing.Value)
+                sheetCell = planDraw.GanttworkSheet.Range(RowColToExcelRange(planDraw.ExcelGanttRows(j).TimeItemRowNum, planDraw.hidecol + planDraw.outwordcol.GetValue(i), 0, 0), Missing.Value)
 
                 ' Task text spans both of the task's rows when actual bars are drawn, so the
                 ' text columns line up with the planned and actual rows.
                 table.merge(startgantt, i, IIf(planDraw.DrawActualBar, 2, 1), 1)
-                table.cell(startgantt, i).addParagraph().Text = (oucrgrow.Text)
+                table.cell(startgantt, i).addParagraph().Text = (sheetCell.Text)
 
-                table.cell(startgantt, i).DefaultCharFormat.Font = rtfdoc.createFont(oucrgrow.Font.Name)
-                table.cell(startgantt, i).DefaultCharFormat.FontSize = oucrgrow.Font.Size
-                If oucrgrow.Font.Bold Then table.cell(startgantt, i).DefaultCharFormat.FontStyle.addStyle(FontStyleFlag.Bold)
-                If oucrgrow.Font.Italic Then table.cell(startgantt, i).DefaultCharFormat.FontStyle.addStyle(FontStyleFlag.Italic)
-                If oucrgrow.Font.Underline <> Microsoft.Office.Interop.Excel.XlUnderlineStyle.xlUnderlineStyleNone Then table.cell(startgantt, i).DefaultCharFormat.FontStyle.addStyle(FontStyleFlag.Underline)
+                table.cell(startgantt, i).DefaultCharFormat.Font = rtfdoc.createFont(sheetCell.Font.Name)
+                table.cell(startgantt, i).DefaultCharFormat.FontSize = sheetCell.Font.Size
+                If sheetCell.Font.Bold Then table.cell(startgantt, i).DefaultCharFormat.FontStyle.addStyle(FontStyleFlag.Bold)
+                If sheetCell.Font.Italic Then table.cell(startgantt, i).DefaultCharFormat.FontStyle.addStyle(FontStyleFlag.Italic)
+                If sheetCell.Font.Underline <> Microsoft.Office.Interop.Excel.XlUnderlineStyle.xlUnderlineStyleNone Then table.cell(startgantt, i).DefaultCharFormat.FontStyle.addStyle(FontStyleFlag.Underline)
 
-                If oucrgrow.Font.Strikethrough Then table.cell(startgantt, i).DefaultCharFormat.FontStyle.addStyle(FontStyleFlag.Strike)
+                If sheetCell.Font.Strikethrough Then table.cell(startgantt, i).DefaultCharFormat.FontStyle.addStyle(FontStyleFlag.Strike)
                 ' Only left, centre and right alignment are copied from Excel. Any other
                 ' alignment leaves the cell's default.
-                Select Case (oucrgrow.HorizontalAlignment)
+                Select Case (sheetCell.HorizontalAlignment)
                     Case Microsoft.Office.Interop.Excel.Constants.xlLeft
                         table.cell(startgantt, i).Alignment = Align.Left
                     Case Microsoft.Office.Interop.Excel.Constants.xlCenter
@@ -457,7 +457,7 @@ Public Class RtfWriter
                     Case Microsoft.Office.Interop.Excel.Constants.xlRight
                         table.cell(startgantt, i).Alignment = Align.Right
                 End Select
-                Select Case (oucrgrow.VerticalAlignment)
+                Select Case (sheetCell.VerticalAlignment)
                     Case Microsoft.Office.Interop.Excel.Constants.xlTop
                         table.cell(startgantt, i).AlignmentVertical = AlignVertical.Top
                     Case Microsoft.Office.Interop.Excel.Constants.xlCenter
@@ -485,12 +485,12 @@ Public Class RtfWriter
     ''' <remarks></remarks>
     Private Sub drawganttline()
 
-        Dim ouigridfont As FontDescriptor = rtfdoc.createFont(planDraw.DateScaler.MarkerTextFont.Name)
+        Dim scaleFont As FontDescriptor = rtfdoc.createFont(planDraw.DateScaler.MarkerTextFont.Name)
         For j As Integer = 0 To 1
             ' Only the time columns of the two header rows take the date-scale marker font and
             ' colour. The loop is empty when no time column fits.
             For i As Integer = planDraw.outwordcol.Length To Me.frozencol - 1
-                table.cell(j, i).DefaultCharFormat.Font = ouigridfont
+                table.cell(j, i).DefaultCharFormat.Font = scaleFont
                 table.cell(j, i).DefaultCharFormat.FontSize = planDraw.DateScaler.MarkerTextFont.Size
                 If planDraw.DateScaler.MarkerTextFont.Bold Then table.cell(j, i).DefaultCharFormat.FontStyle.addStyle(FontStyleFlag.Bold)
                 If planDraw.DateScaler.MarkerTextFont.Italic Then table.cell(j, i).DefaultCharFormat.FontStyle.addStyle(FontStyleFlag.Italic)
