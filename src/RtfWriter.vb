@@ -404,7 +404,6 @@ Public Class RtfWriter
 
     End Sub
     Private Sub setheadtxt()
-        Dim ouimecol As FontDescriptor
         ' Each text column's header spans both header rows. Its text and font come from the
         ' sheet's header row, startganttrownum.
         For i As Integer = 0 To Math.Min(planDraw.outwordcol.Length - 1, Me.frozencol - 1)
