@@ -386,7 +386,7 @@ Public Class RtfWriter
         If Me.frozencol > planDraw.outwordcol.Length Then
             ' Bars are added to the column at startgantt2, which exists only when there is at
             ' least one time column.
-            ouitemptrows()
+            AddGanttBarImages()
         End If
         drawganttbar()
 
@@ -470,7 +470,7 @@ Public Class RtfWriter
 
             Next
             ' The cursor moves 2 rows per task with actual bars and 1 without. outgJLLevel and
-            ' ouitemptrows must advance it in the same steps.
+            ' AddGanttBarImages must advance it in the same steps.
             startgantt += 1 * IIf(planDraw.DrawActualBar, 2, 1)
 
         Next
@@ -900,7 +900,7 @@ Public Class RtfWriter
 
     End Sub
 
-    Private Sub ouitemptrows()
+    Private Sub AddGanttBarImages()
 
         Dim useproject As TimeItemLayout = Nothing
 
@@ -927,56 +927,56 @@ Public Class RtfWriter
             ' Bar height follows the row height scaled by GanttBili. For example, 20 × 0.6
             ' gives 12. A layout's fixed height overrides this, and the result is never below
             ' 1.
-            Dim fuvr As Integer = rowsheight1
-            fuvr = CInt(fuvr * GanttBili)
+            Dim barHeight As Integer = rowsheight1
+            barHeight = CInt(barHeight * GanttBili)
 
-            If drawlayout._FixedHeightUse Then fuvr = drawlayout._FixedHeight
+            If drawlayout._FixedHeightUse Then barHeight = drawlayout._FixedHeight
 
 
-            If fuvr < 1 Then
+            If barHeight < 1 Then
 
-                fuvr = 1
+                barHeight = 1
 
             End If
 
             ' Cell index relative to the first time column. A task that starts past the last
             ' time column gets no bar.
-            Dim starteach = GetGridNumAccordTime(planDraw, Me.starttime1, Me.EndTime1, planDraw.ExcelGanttRows(i).TimeItemEStarTime, Me.TimeResL)
+            Dim startCell = GetGridNumAccordTime(planDraw, Me.starttime1, Me.EndTime1, planDraw.ExcelGanttRows(i).TimeItemEStarTime, Me.TimeResL)
 
-            If Not (starteach > frozencol - planDraw.outwordcol.Length) Then
+            If Not (startCell > frozencol - planDraw.outwordcol.Length) Then
 
-                Dim ganttconntinue = GetGridNumAccordTime(planDraw, Me.starttime1, Me.EndTime1, planDraw.ExcelGanttRows(i).TimeItemEEndTime, Me.TimeResL)
+                Dim endCell = GetGridNumAccordTime(planDraw, Me.starttime1, Me.EndTime1, planDraw.ExcelGanttRows(i).TimeItemEEndTime, Me.TimeResL)
                 ' The end is clipped to the last time column, so a bar never runs past the
                 ' table edge.
-                If ganttconntinue > frozencol - planDraw.outwordcol.Length Then ganttconntinue = frozencol - planDraw.outwordcol.Length
+                If endCell > frozencol - planDraw.outwordcol.Length Then endCell = frozencol - planDraw.outwordcol.Length
 
-                Dim longganttbarlong As Integer = fuvr
+                Dim longganttbarlong As Integer = barHeight
 
 
                 ' Width is the number of cells spanned times the cell width. Types 2 and 3 are
                 ' drawn square, as wide as they are high.
-                Dim ouirectw As Integer = (ganttconntinue - starteach) * Me.columnwidth
-                If planDraw.ExcelGanttRows(i).TimeItemType = 2 Or planDraw.ExcelGanttRows(i).TimeItemType = 3 Then ouirectw = longganttbarlong
+                Dim barWidth As Integer = (endCell - startCell) * Me.columnwidth
+                If planDraw.ExcelGanttRows(i).TimeItemType = 2 Or planDraw.ExcelGanttRows(i).TimeItemType = 3 Then barWidth = longganttbarlong
 
                 ' A bar whose end does not come after its start, or whose height is not
                 ' positive, is skipped. Its rows are still counted.
-                If Not (ouirectw <= 0 Or longganttbarlong <= 0) Then
-                    Dim extimage = table.cell(startgantt, startgantt2).addImage(GetGanttBarPicture(drawlayout, 0, 0, ouirectw, longganttbarlong))
+                If Not (barWidth <= 0 Or longganttbarlong <= 0) Then
+                    Dim extimage = table.cell(startgantt, startgantt2).addImage(GetGanttBarPicture(drawlayout, 0, 0, barWidth, longganttbarlong))
                     ' Bars are positioned inside the merged time cell by left margin. The top
                     ' margin centres the bar vertically in the row.
-                    extimage.Margins(Direction.Left) = starteach * Me.columnwidth
+                    extimage.Margins(Direction.Left) = startCell * Me.columnwidth
                     extimage.Margins(Direction.Top) = (rowsheight1 * (1.0! - GanttBili)) / 2.0!
                     Select Case drawlayout._timeItemStyle
                         Case TimeItemStyle.SpanWithTimeInPoint
                             ' Arrow shapes are shifted left by the smaller of a third of the
                             ' height and a quarter of the width. For example, height 12 and
                             ' width 80 give 4.
-                            Dim leftoffset As Integer = Math.Min(CInt(longganttbarlong / 3), CInt(ouirectw / 4))
+                            Dim leftoffset As Integer = Math.Min(CInt(longganttbarlong / 3), CInt(barWidth / 4))
                             extimage.Margins(Direction.Left) -= leftoffset
                         Case TimeItemStyle.Romb
                             ' Diamond shapes are shifted left by half the smaller of height
                             ' and width, divided by 0.866.
-                            Dim x As Integer = CInt(Math.Min(longganttbarlong / 2, ouirectw / 2))
+                            Dim x As Integer = CInt(Math.Min(longganttbarlong / 2, barWidth / 2))
                             x = CInt(x / 0.866)
                             extimage.Margins(Direction.Left) -= x
                     End Select
@@ -987,17 +987,17 @@ Public Class RtfWriter
                         ' The actual bar goes in the second row of the task, measured from the
                         ' actual start and end times, and uses the layout named by
                         ' DrawActualBarStyleName.
-                        Dim ouirectstart = GetGridNumAccordTime(planDraw, Me.starttime1, Me.EndTime1, planDraw.ExcelGanttRows(i).TimeItemActualStarttime, Me.TimeResL)
-                        If Not (ouirectstart > frozencol - planDraw.outwordcol.Length) Then
-                            Dim ganttw = GetGridNumAccordTime(planDraw, Me.starttime1, Me.EndTime1, planDraw.ExcelGanttRows(i).TimeItemActualEndtime, Me.TimeResL) - ouirectstart
-                            If ouirectstart + ganttw > frozencol - planDraw.outwordcol.Length Then ganttw = frozencol - planDraw.outwordcol.Length - ouirectstart
+                        Dim actualStartCell = GetGridNumAccordTime(planDraw, Me.starttime1, Me.EndTime1, planDraw.ExcelGanttRows(i).TimeItemActualStarttime, Me.TimeResL)
+                        If Not (actualStartCell > frozencol - planDraw.outwordcol.Length) Then
+                            Dim ganttw = GetGridNumAccordTime(planDraw, Me.starttime1, Me.EndTime1, planDraw.ExcelGanttRows(i).TimeItemActualEndtime, Me.TimeResL) - actualStartCell
+                            If actualStartCell + ganttw > frozencol - planDraw.outwordcol.Length Then ganttw = frozencol - planDraw.outwordcol.Length - actualStartCell
 
-                            Dim longganttbarhigh As Single = fuvr
+                            Dim longganttbarhigh As Single = barHeight
                             ganttw *= Me.columnwidth
                             If Not (ganttw <= 0.0! Or longganttbarhigh <= 0.0!) Then
 
                                 extimage = table.cell(startgantt + 1, startgantt2).addImage(GetGanttBarPicture(useproject, 0, 0, ganttw, longganttbarhigh))
-                                extimage.Margins(Direction.Left) = ouirectstart * Me.columnwidth
+                                extimage.Margins(Direction.Left) = actualStartCell * Me.columnwidth
                                 extimage.Margins(Direction.Top) = (rowsheight1 * (1.0! - GanttBili)) / 2.0!
                                 Select Case useproject._timeItemStyle
                                     Case TimeItemStyle.SpanWithTimeInPoint
