@@ -902,9 +902,9 @@ Public Class RtfWriter
 
     Private Sub AddGanttBarImages()
 
-        Dim useproject As TimeItemLayout = Nothing
+        Dim actualBarLayout As TimeItemLayout = Nothing
 
-        useproject = planDraw.TimeItemLayouts.GetFromName(planDraw.DrawActualBarStyleName)
+        actualBarLayout = planDraw.TimeItemLayouts.GetFromName(planDraw.DrawActualBarStyleName)
 
         For i As Integer = 0 To planDraw.ExcelGanttRows.Count - 1
             ' With licright below 2, bar drawing stops once the row cursor reaches 10. That is
@@ -996,10 +996,10 @@ Public Class RtfWriter
                             ganttw *= Me.columnwidth
                             If Not (ganttw <= 0.0! Or longganttbarhigh <= 0.0!) Then
 
-                                extimage = table.cell(startgantt + 1, startgantt2).addImage(GetGanttBarPicture(useproject, 0, 0, ganttw, longganttbarhigh))
+                                extimage = table.cell(startgantt + 1, startgantt2).addImage(GetGanttBarPicture(actualBarLayout, 0, 0, ganttw, longganttbarhigh))
                                 extimage.Margins(Direction.Left) = actualStartCell * Me.columnwidth
                                 extimage.Margins(Direction.Top) = (rowsheight1 * (1.0! - GanttBili)) / 2.0!
-                                Select Case useproject._timeItemStyle
+                                Select Case actualBarLayout._timeItemStyle
                                     Case TimeItemStyle.SpanWithTimeInPoint
                                         Dim leftoffset = Math.Min(longganttbarhigh / 3.0!, ganttw / 4.0!)
                                         extimage.Margins(Direction.Left) -= leftoffset
