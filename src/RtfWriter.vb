@@ -1044,12 +1044,12 @@ Public Class RtfWriter
                 paperwidth = 849
                 pagelong = 600
         End Select
-        Dim ouxiaolixue As Integer
+        Dim swap As Integer
 
         If paperorient = PaperOrientation.Portrait Then
-            ouxiaolixue = paperwidth
+            swap = paperwidth
             paperwidth = pagelong
-            pagelong = ouxiaolixue
+            pagelong = swap
         End If
 
     End Sub
