@@ -918,9 +918,9 @@ Public Class RtfWriter
             Dim drawlayout = planDraw.TimeItemLayouts.GetFromName(planDraw.ExcelGanttRows(i).TimeItemLayoutName)
 
 
-            ' Tasks with TimeItemType 0, TimeItemTFloat 0 and a non-empty TimeItemRelation are
+            ' Tasks of type NormalTimeItem with TimeItemTFloat 0 and a non-empty TimeItemRelation are
             ' drawn with the fixed layout of that name, whatever layout the row names.
-            If planDraw.ExcelGanttRows(i).TimeItemType = 0 And planDraw.ExcelGanttRows(i).TimeItemTFloat = 0 And planDraw.ExcelGanttRows(i).TimeItemRelation <> "" Then
+            If planDraw.ExcelGanttRows(i).TimeItemType = TimeItemTypeEnum.NormalTimeItem And planDraw.ExcelGanttRows(i).TimeItemTFloat = 0 And planDraw.ExcelGanttRows(i).TimeItemRelation <> "" Then
                 drawlayout = planDraw.TimeItemLayouts.GetFromName("首尾锁定预留")
 
             End If
@@ -953,10 +953,10 @@ Public Class RtfWriter
                 Dim longganttbarlong As Integer = barHeight
 
 
-                ' Width is the number of cells spanned times the cell width. Types 2 and 3 are
-                ' drawn square, as wide as they are high.
+                ' Width is the number of cells spanned times the cell width. Milestones
+                ' (Milestone_Start and Milestone_End) are drawn square, as wide as they are high.
                 Dim barWidth As Integer = (endCell - startCell) * Me.columnwidth
-                If planDraw.ExcelGanttRows(i).TimeItemType = 2 Or planDraw.ExcelGanttRows(i).TimeItemType = 3 Then barWidth = longganttbarlong
+                If planDraw.ExcelGanttRows(i).TimeItemType = TimeItemTypeEnum.Milestone_Start Or planDraw.ExcelGanttRows(i).TimeItemType = TimeItemTypeEnum.Milestone_End Then barWidth = longganttbarlong
 
                 ' A bar whose end does not come after its start, or whose height is not
                 ' positive, is skipped. Its rows are still counted.
