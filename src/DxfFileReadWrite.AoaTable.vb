@@ -52,29 +52,29 @@ Partial Public Class DxfFileReadWrite
         l1.Layer.Color = New netDxf.AciColor(_lineColor)
         l1.Lineweight = Me._baseLayer2.Lineweight
         _document.AddEntity(l1)
-        Dim Shei As SizeF = Canvas.MeasureString(Global.ResourceStrings2.StringResources.StringValue28, _planDrawer.AOAClassref(0).Font)
+        Dim titleSize As SizeF = Canvas.MeasureString(Global.ResourceStrings2.StringResources.StringValue28, _planDrawer.AOAClassref(0).Font)
         ' i is never assigned, so it is 0: the font comes from the cell of the first export
         ' column in the start row.
         Dim astyle As New netDxf.Tables.TextStyle(Global.ResourceStrings3.StringTable.Get(34040), _planDrawer.GanttworkSheet.Range(RowColToExcelRange(_planDrawer.startganttrownum, _planDrawer.outcadcol(i) + _planDrawer.hidecol, 0, 0)).Font.Name)
-        If Shei.Width > _maxTextWidth Then
+        If titleSize.Width > _maxTextWidth Then
             ' Height is scaled before width because the width is part of the ratio; swapping
             ' the two lines would leave the height unchanged. Example: 200 by 20 with a limit
             ' of 100 becomes 100 by 10.
-            Shei.Height = Shei.Height * (_maxTextWidth / Shei.Width)
-            Shei.Width = Shei.Width * (_maxTextWidth / Shei.Width)
+            titleSize.Height = titleSize.Height * (_maxTextWidth / titleSize.Width)
+            titleSize.Width = titleSize.Width * (_maxTextWidth / titleSize.Width)
         End If
         ' _currentX already includes the class column width, so this centres the text in that
         ' column. Column 120, text 40, scale 1 and a start of 0 give x 40, so the text spans
         ' 40 to 80.
-        Dim taost As Integer = CInt(_currentX - (_planDrawer.AOAPlan.AOAItems.MaxLayer * Me._aoaClassWidth + Shei.Width) * Me._scale / 2)
+        Dim titleX As Integer = CInt(_currentX - (_planDrawer.AOAPlan.AOAItems.MaxLayer * Me._aoaClassWidth + titleSize.Width) * Me._scale / 2)
         ' With bottom-left alignment, taking off half the text height centres the text
         ' vertically in the header band of _lineSlots units.
-        Dim taoen As Integer = CInt(_originY2 - (_lineSlots + Shei.Height) * Me._scale / 2)
-        Dim ttt1 As New netDxf.Entities.Text(Global.ResourceStrings2.StringResources.StringValue28, New netDxf.Vector3(taost, taoen, 0), Shei.Height * Me._textHeightRatio * Me._scale, astyle)
-        ttt1.Layer = New netDxf.Tables.Layer(Global.ResourceStrings3.StringTable.Get(34110))
-        ttt1.Layer.Color = New netDxf.AciColor(_planDrawer.AOAClassref(0).Color.R, _planDrawer.AOAClassref(0).Color.G, _planDrawer.AOAClassref(0).Color.B)
-        ttt1.Alignment = netDxf.Entities.TextAlignment.BottomLeft
-        _document.AddEntity(ttt1)
+        Dim titleY As Integer = CInt(_originY2 - (_lineSlots + titleSize.Height) * Me._scale / 2)
+        Dim titleText As New netDxf.Entities.Text(Global.ResourceStrings2.StringResources.StringValue28, New netDxf.Vector3(titleX, titleY, 0), titleSize.Height * Me._textHeightRatio * Me._scale, astyle)
+        titleText.Layer = New netDxf.Tables.Layer(Global.ResourceStrings3.StringTable.Get(34110))
+        titleText.Layer.Color = New netDxf.AciColor(_planDrawer.AOAClassref(0).Color.R, _planDrawer.AOAClassref(0).Color.G, _planDrawer.AOAClassref(0).Color.B)
+        titleText.Alignment = netDxf.Entities.TextAlignment.BottomLeft
+        _document.AddEntity(titleText)
 
         ' Spans the full width from _originX to _borderRightX at the header's bottom, measured
         ' from _originY rather than _originY2.
@@ -276,9 +276,9 @@ Partial Public Class DxfFileReadWrite
                                 ' 123.46 becomes 1235 and then 123.5. The third argument is
                                 ' scaled the same way; it is at least 4 units, or the
                                 ' background height if that is larger.
-                                Dim apx() As Point = GetWaveLines(New Point(the10 * 10, aoaEndY * 10), New Point(the13 * 10, aoaEndY * 10), tnum * _scale * 10)
-                                For i1 = 0 To apx.Length - 1
-                                    l1.Vertexes.Add(New netDxf.Entities.LwPolylineVertex(apx(i1).X / 10, apx(i1).Y / 10, 0))
+                                Dim wavePoints() As Point = GetWaveLines(New Point(the10 * 10, aoaEndY * 10), New Point(the13 * 10, aoaEndY * 10), tnum * _scale * 10)
+                                For i1 = 0 To wavePoints.Length - 1
+                                    l1.Vertexes.Add(New netDxf.Entities.LwPolylineVertex(wavePoints(i1).X / 10, wavePoints(i1).Y / 10, 0))
                                 Next
                                 Select Case astyle.LineStyle
                                     Case DashStyle.Solid
