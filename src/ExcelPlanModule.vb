@@ -172,10 +172,10 @@ Public Module ExcelPlanModule
     Public Function IsExcelPlan(ByVal WB As Excel.Workbook) As Boolean
         Try
             If WB.Sheets("ExcelPlan").Range("B7", "B7").Value = "ExcelPlandata" Then
-                Dim awks As Excel.Worksheet
+                Dim sheet As Excel.Worksheet
 
-                For Each awks In WB.Worksheets
-                    If awks.CodeName = "ExcelPlan" Then
+                For Each sheet In WB.Worksheets
+                    If sheet.CodeName = "ExcelPlan" Then
                         IsExcelPlan = True
                         Exit Function
                     End If
@@ -359,7 +359,7 @@ Public Module ExcelPlanModule
         Dim i As Integer
         Dim mx As Integer = 1
         Dim aa(25) As String
-        Dim naa As String = ""
+        Dim colName As String = ""
         Dim bn As Integer
         Dim mn As Single
 
@@ -391,25 +391,25 @@ Public Module ExcelPlanModule
                 If mn > 0 Then
 
                     If bn Mod (26 ^ (i - 1)) = 0 Then
-                        naa = naa & aa(mn - 1)
+                        colName = colName & aa(mn - 1)
                         bn = bn - (mn - 1) * (26 ^ (i - 1))
                     Else
-                        naa = naa & aa(mn)
+                        colName = colName & aa(mn)
                         bn = bn - mn * (26 ^ (i - 1))
                     End If
                 Else
-                    naa = naa & "A"
+                    colName = colName & "A"
                     bn = bn
                 End If
             Next
         End If
         If bn = 0 Then
-            naa = naa & "Z"
+            colName = colName & "Z"
         Else
-            naa = naa & aa(bn - 1)
+            colName = colName & aa(bn - 1)
 
         End If
-        Return naa
+        Return colName
 
     End Function
     ''' <summary>
@@ -1614,7 +1614,7 @@ Public Module ExcelPlanModule
         Dim tshps As Excel.Shapes
         Dim tfree As Excel.FreeformBuilder
         Dim leng As Integer
-        Dim hnospight As Integer
+        Dim halfHeight As Integer
         Dim ppoint() As Drawing.Point
         Dim Width1 As Integer
 
@@ -1658,19 +1658,19 @@ Public Module ExcelPlanModule
 
             Case Is = TimeItemStyle.Span
 
-                hnospight = height / 2
-                Width1 = Math.Min(2 * hnospight / 3, width / 4)   ' '计算箭头的宽度
+                halfHeight = height / 2
+                Width1 = Math.Min(2 * halfHeight / 3, width / 4)   ' '计算箭头的宽度
 
 
                 ReDim ppoint(8)
                 ppoint(0) = New Point(x, y)
                 ppoint(1) = New Point(x + width, y)
-                ppoint(2) = New Point(x + width, y + height - hnospight)
+                ppoint(2) = New Point(x + width, y + height - halfHeight)
                 ppoint(3) = New Point(x + width - Width1, y + height)
-                ppoint(4) = New Point(x + width - 2 * Width1, y + height - hnospight)
-                ppoint(5) = New Point(x + 2 * Width1, y + height - hnospight)
+                ppoint(4) = New Point(x + width - 2 * Width1, y + height - halfHeight)
+                ppoint(5) = New Point(x + 2 * Width1, y + height - halfHeight)
                 ppoint(6) = New Point(x + Width1, y + height)
-                ppoint(7) = New Point(x, y + height - hnospight)
+                ppoint(7) = New Point(x, y + height - halfHeight)
                 ppoint(8) = New Point(x, y)
 
                 tfree = tshps.BuildFreeform(Microsoft.Office.Core.MsoEditingType.msoEditingCorner, ppoint(0).X, ppoint(0).Y)
@@ -1711,23 +1711,23 @@ Public Module ExcelPlanModule
                 tshp.Delete()
                 Return My.Computer.Clipboard.GetImage()
             Case Is = TimeItemStyle.SpanWithTimeInPoint
-                hnospight = height / 2
-                Width1 = Math.Min(2 * hnospight / 3, width / 4)   ' '计算箭头的宽度
+                halfHeight = height / 2
+                Width1 = Math.Min(2 * halfHeight / 3, width / 4)   ' '计算箭头的宽度
                 x = x - Width1
                 width = width + Width1 * 2
                 ReDim ppoint(8)
                 ppoint(0) = New Point(x, y)
 
                 ppoint(1) = New Point(x + width, y)
-                ppoint(2) = New Point(x + width, y + height - hnospight)
+                ppoint(2) = New Point(x + width, y + height - halfHeight)
 
                 ppoint(3) = New Point(x + width - Width1, y + height)
-                ppoint(4) = New Point(x + width - 2 * Width1, y + height - hnospight)
+                ppoint(4) = New Point(x + width - 2 * Width1, y + height - halfHeight)
 
-                ppoint(5) = New Point(x + 2 * Width1, y + height - hnospight)
+                ppoint(5) = New Point(x + 2 * Width1, y + height - halfHeight)
 
                 ppoint(6) = New Point(x + Width1, y + height)
-                ppoint(7) = New Point(x, y + height - hnospight)
+                ppoint(7) = New Point(x, y + height - halfHeight)
                 ppoint(8) = New Point(x, y)
 
                 tfree = tshps.BuildFreeform(Microsoft.Office.Core.MsoEditingType.msoEditingCorner, ppoint(0).X, ppoint(0).Y)
@@ -1994,15 +1994,15 @@ Public Module ExcelPlanModule
                     If barlayout.UseLayout = 0 Then
                         barlayout.UseImage.Save(barfilename)
                     Else
-                        Dim abgt As Bitmap = New Bitmap(width, height)
-                        Dim abg As Graphics = Graphics.FromImage(abgt)
+                        Dim barBitmap As Bitmap = New Bitmap(width, height)
+                        Dim barGraphics As Graphics = Graphics.FromImage(barBitmap)
 
                         Dim awidthratio As Single = height / barlayout.UseImage.Height
                         Dim awidthnum As Integer
                         For awidthnum = 0 To width / (barlayout.UseImage.Width * awidthratio)
-                            abg.DrawImage(barlayout.UseImage, awidthnum * (barlayout.UseImage.Width * awidthratio), 0, barlayout.UseImage.Width * awidthratio, height)
+                            barGraphics.DrawImage(barlayout.UseImage, awidthnum * (barlayout.UseImage.Width * awidthratio), 0, barlayout.UseImage.Width * awidthratio, height)
                         Next
-                        abgt.Save(barfilename)
+                        barBitmap.Save(barfilename)
                     End If
 
 
