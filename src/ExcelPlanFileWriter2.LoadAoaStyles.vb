@@ -16,10 +16,10 @@ Partial Public Class ExcelPlanFileWriter2
     ''' </summary>
     Private Sub LoadAoaPlanStyles()
         Dim sAOARowNum As Integer
-        Dim tttname As String
-        Dim ttfontsize As Single
-        Dim ttfontsize1 As Integer
-        Dim ttfontsize11 As FontStyle
+        Dim fontName As String
+        Dim fontSize As Single
+        Dim fontStyleCode As Integer
+        Dim textStyle As FontStyle
         Try
             ' Match with 0 finds an exact title and returns its 1-based position within the title
             ' range. That position is used directly as the sheet row, so the title range must
@@ -36,29 +36,29 @@ Partial Public Class ExcelPlanFileWriter2
 
             _planDraw.AOAPlan.AOATimeItemStyles(0).ShapeName = CStr(_planDraw.InteropSheet.Range("F" & sAOARowNum.ToString).Value)
 
-            tttname = _planDraw.InteropSheet.Range("G" & sAOARowNum.ToString).Value
-            ttfontsize = _planDraw.InteropSheet.Range("H" & sAOARowNum.ToString).Value
-            ttfontsize1 = CInt(_planDraw.InteropSheet.Range("J" & sAOARowNum.ToString).Value)
-            ' Only 0 to 4 are mapped, each to a single style. Any other number leaves ttfontsize11
+            fontName = _planDraw.InteropSheet.Range("G" & sAOARowNum.ToString).Value
+            fontSize = _planDraw.InteropSheet.Range("H" & sAOARowNum.ToString).Value
+            fontStyleCode = CInt(_planDraw.InteropSheet.Range("J" & sAOARowNum.ToString).Value)
+            ' Only 0 to 4 are mapped, each to a single style. Any other number leaves textStyle
             ' as it was, either the style of the previous block or Regular, which is 0. For
             ' example, J = 1 gives Bold.
-            Select Case ttfontsize1
+            Select Case fontStyleCode
                 Case 0
-                    ttfontsize11 = FontStyle.Regular
+                    textStyle = FontStyle.Regular
                 Case 1
-                    ttfontsize11 = FontStyle.Bold
+                    textStyle = FontStyle.Bold
                 Case 2
-                    ttfontsize11 = FontStyle.Italic
+                    textStyle = FontStyle.Italic
                 Case 3
-                    ttfontsize11 = FontStyle.Underline
+                    textStyle = FontStyle.Underline
                 Case 4
-                    ttfontsize11 = FontStyle.Strikeout
+                    textStyle = FontStyle.Strikeout
             End Select
             _planDraw.AOAPlan.AOATimeItemStyles(0).TextFontColor = CType(Color.FromName(_planDraw.InteropSheet.Range("I" & sAOARowNum.ToString).Value), Color)
             ' An empty or zero size in column H makes the Font constructor throw. That skips this
             ' font and also the plan flag and background fields below it. The text color set just
             ' before survives.
-            _planDraw.AOAPlan.AOATimeItemStyles(0).TextFont = New Font(tttname, ttfontsize, ttfontsize11)
+            _planDraw.AOAPlan.AOATimeItemStyles(0).TextFont = New Font(fontName, fontSize, textStyle)
             ' Column K of styles 0, 2 and 3 sets a flag on the whole plan, not a field of the
             ' style. An empty cell does not equal 1 and so gives False.
             _planDraw.AOAPlan.ALineWriteName = IIf(_planDraw.InteropSheet.Range("K" & sAOARowNum.ToString).Value = 1, True, False)
@@ -155,23 +155,23 @@ Partial Public Class ExcelPlanFileWriter2
             _planDraw.AOAPlan.AOATimeItemStyles(2).LineColor = Color.FromName(_planDraw.InteropSheet.Range("E" & sAOARowNum.ToString).Value)
             _planDraw.AOAPlan.AOATimeItemStyles(2).ShapeName = CStr(_planDraw.InteropSheet.Range("F" & sAOARowNum.ToString).Value)
 
-            tttname = _planDraw.InteropSheet.Range("G" & sAOARowNum.ToString).Value
-            ttfontsize = _planDraw.InteropSheet.Range("H" & sAOARowNum.ToString).Value
-            ttfontsize1 = CInt(_planDraw.InteropSheet.Range("J" & sAOARowNum.ToString).Value)
-            Select Case ttfontsize1
+            fontName = _planDraw.InteropSheet.Range("G" & sAOARowNum.ToString).Value
+            fontSize = _planDraw.InteropSheet.Range("H" & sAOARowNum.ToString).Value
+            fontStyleCode = CInt(_planDraw.InteropSheet.Range("J" & sAOARowNum.ToString).Value)
+            Select Case fontStyleCode
                 Case 0
-                    ttfontsize11 = FontStyle.Regular
+                    textStyle = FontStyle.Regular
                 Case 1
-                    ttfontsize11 = FontStyle.Bold
+                    textStyle = FontStyle.Bold
                 Case 2
-                    ttfontsize11 = FontStyle.Italic
+                    textStyle = FontStyle.Italic
                 Case 3
-                    ttfontsize11 = FontStyle.Underline
+                    textStyle = FontStyle.Underline
                 Case 4
-                    ttfontsize11 = FontStyle.Strikeout
+                    textStyle = FontStyle.Strikeout
             End Select
             _planDraw.AOAPlan.AOATimeItemStyles(2).TextFontColor = Color.FromName(_planDraw.InteropSheet.Range("I" & sAOARowNum.ToString).Value)
-            _planDraw.AOAPlan.AOATimeItemStyles(2).TextFont = New Font(tttname, ttfontsize, ttfontsize11)
+            _planDraw.AOAPlan.AOATimeItemStyles(2).TextFont = New Font(fontName, fontSize, textStyle)
             _planDraw.AOAPlan.TLineWriteName = IIf(_planDraw.InteropSheet.Range("K" & sAOARowNum.ToString).Value = 1, True, False)
             _planDraw.AOAPlan.AOATimeItemStyles(2).IsUseBackGrand = IIf(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 12, 0, 0)).Value = 1, True, False)
             _planDraw.AOAPlan.AOATimeItemStyles(2).BackgrandStyle = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 13, 0, 0)).Value)
@@ -203,24 +203,24 @@ Partial Public Class ExcelPlanFileWriter2
             _planDraw.AOAPlan.AOATimeItemStyles(3).LineColor = Color.FromName(_planDraw.InteropSheet.Range("E" & sAOARowNum.ToString).Value)
             _planDraw.AOAPlan.AOATimeItemStyles(3).ShapeName = CStr(_planDraw.InteropSheet.Range("F" & sAOARowNum.ToString).Value)
 
-            tttname = _planDraw.InteropSheet.Range("G" & sAOARowNum.ToString).Value
-            ttfontsize = _planDraw.InteropSheet.Range("H" & sAOARowNum.ToString).Value
-            ttfontsize1 = CInt(_planDraw.InteropSheet.Range("J" & sAOARowNum.ToString).Value)
-            Select Case ttfontsize1
+            fontName = _planDraw.InteropSheet.Range("G" & sAOARowNum.ToString).Value
+            fontSize = _planDraw.InteropSheet.Range("H" & sAOARowNum.ToString).Value
+            fontStyleCode = CInt(_planDraw.InteropSheet.Range("J" & sAOARowNum.ToString).Value)
+            Select Case fontStyleCode
                 Case 0
-                    ttfontsize11 = FontStyle.Regular
+                    textStyle = FontStyle.Regular
                 Case 1
-                    ttfontsize11 = FontStyle.Bold
+                    textStyle = FontStyle.Bold
                 Case 2
-                    ttfontsize11 = FontStyle.Italic
+                    textStyle = FontStyle.Italic
                 Case 3
-                    ttfontsize11 = FontStyle.Underline
+                    textStyle = FontStyle.Underline
                 Case 4
-                    ttfontsize11 = FontStyle.Strikeout
+                    textStyle = FontStyle.Strikeout
             End Select
 
             _planDraw.AOAPlan.AOATimeItemStyles(3).TextFontColor = Color.FromName(_planDraw.InteropSheet.Range("I" & sAOARowNum.ToString).Value)
-            _planDraw.AOAPlan.AOATimeItemStyles(3).TextFont = New Font(tttname, ttfontsize, ttfontsize11)
+            _planDraw.AOAPlan.AOATimeItemStyles(3).TextFont = New Font(fontName, fontSize, textStyle)
             _planDraw.AOAPlan.KLineWriteName = IIf(_planDraw.InteropSheet.Range("K" & sAOARowNum.ToString).Value = 1, True, False)
             _planDraw.AOAPlan.AOATimeItemStyles(3).IsUseBackGrand = IIf(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 12, 0, 0)).Value = 1, True, False)
             _planDraw.AOAPlan.AOATimeItemStyles(3).BackgrandStyle = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 13, 0, 0)).Value)
@@ -295,22 +295,22 @@ Partial Public Class ExcelPlanFileWriter2
             _planDraw.AOAPlan.ItemPointStyle.Region = New Point(CInt(_planDraw.InteropSheet.Range("F" & sAOARowNum.ToString).Value), CInt(_planDraw.InteropSheet.Range("F" & sAOARowNum.ToString).Value))
 
             _planDraw.AOAPlan.ItemPointStyle.TextColor = CType(Color.FromName(_planDraw.InteropSheet.Range("I" & sAOARowNum.ToString).Value), Color)
-            tttname = _planDraw.InteropSheet.Range("G" & sAOARowNum.ToString).Value
-            ttfontsize = _planDraw.InteropSheet.Range("H" & sAOARowNum.ToString).Value
-            ttfontsize1 = CInt(_planDraw.InteropSheet.Range("J" & sAOARowNum.ToString).Value)
-            Select Case ttfontsize1
+            fontName = _planDraw.InteropSheet.Range("G" & sAOARowNum.ToString).Value
+            fontSize = _planDraw.InteropSheet.Range("H" & sAOARowNum.ToString).Value
+            fontStyleCode = CInt(_planDraw.InteropSheet.Range("J" & sAOARowNum.ToString).Value)
+            Select Case fontStyleCode
                 Case 0
-                    ttfontsize11 = FontStyle.Regular
+                    textStyle = FontStyle.Regular
                 Case 1
-                    ttfontsize11 = FontStyle.Bold
+                    textStyle = FontStyle.Bold
                 Case 2
-                    ttfontsize11 = FontStyle.Italic
+                    textStyle = FontStyle.Italic
                 Case 3
-                    ttfontsize11 = FontStyle.Underline
+                    textStyle = FontStyle.Underline
                 Case 4
-                    ttfontsize11 = FontStyle.Strikeout
+                    textStyle = FontStyle.Strikeout
             End Select
-            _planDraw.AOAPlan.ItemPointStyle.TextFont = New Font(tttname, ttfontsize, ttfontsize11)
+            _planDraw.AOAPlan.ItemPointStyle.TextFont = New Font(fontName, fontSize, textStyle)
             _planDraw.AOAPlan.ItemPointStyle.CodingStyle = CInt(_planDraw.InteropSheet.Range("K" & sAOARowNum.ToString).Value)
         Catch ex As Exception
             MsgBox("节点样式读取失败", 0, Nothing)
@@ -357,15 +357,15 @@ Partial Public Class ExcelPlanFileWriter2
             For i = 0 To 7
                 ' The titles matched are "文本布局0" through "文本布局7", built from the loop index.
                 sAOARowNum = _planDraw.excelapp.WorksheetFunction.Match("文本布局" & i.ToString, _planDraw.InteropSheet.Range(rwt.GetResString(rwt.SSN.TitleCol)), 0)
-                tttname = CStr(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 2, 0, 0)).Value)
+                fontName = CStr(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 2, 0, 0)).Value)
                 ' CInt rounds the size to a whole number using banker's rounding. For example,
                 ' 10.5 becomes 10 and 11.5 becomes 12.
-                ttfontsize = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 3, 0, 0)).Value)
+                fontSize = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 3, 0, 0)).Value)
                 ' Unlike column J above, this cell is cast straight to the FontStyle flags, so
                 ' values combine. For example, 3 gives Bold plus Italic, where column J maps 3 to
                 ' Underline.
-                ttfontsize11 = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 4, 0, 0)).Value)
-                _planDraw.AOAClassref(i).Font = New Font(tttname, ttfontsize, ttfontsize11)
+                textStyle = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 4, 0, 0)).Value)
+                _planDraw.AOAClassref(i).Font = New Font(fontName, fontSize, textStyle)
                 _planDraw.AOAClassref(i).Color = Color.FromName(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 5, 0, 0)).Value)
                 _planDraw.AOAClassref(i).Backcolor = Color.FromName(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 6, 0, 0)).Value)
                 _planDraw.AOAClassref(i).HorzAlign = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 7, 0, 0)).Value)
