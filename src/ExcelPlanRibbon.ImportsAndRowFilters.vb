@@ -109,8 +109,8 @@ Partial Public Class ExcelPlanRibbon
         SaveFileDialog1.Filter = "MPP file(*.mpp)|*.mpp"
 
         If (SaveFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK) Then
-            Dim edr As ExcelPlanDraw = GetActiveExcelPlanDraw()
-            Dim io As ProjectMpxjReadWrite = New ProjectMpxjReadWrite(edr, SaveFileDialog1.FileName)
+            Dim activePlan As ExcelPlanDraw = GetActiveExcelPlanDraw()
+            Dim io As ProjectMpxjReadWrite = New ProjectMpxjReadWrite(activePlan, SaveFileDialog1.FileName)
             io.WritePlanner()
             MessageBox.Show("已经写入项目文件" & SaveFileDialog1.FileName, "Excel Plan", MessageBoxButtons.OK, MessageBoxIcon.None)
         End If
@@ -118,33 +118,33 @@ Partial Public Class ExcelPlanRibbon
 
     Private Sub ShowAllWorkRows(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles ShowAllRowsBT.Click
 
-        Dim Edr As ExcelPlanDraw = GetActiveExcelPlanDraw()
-        Edr.ShowAllRows()
+        Dim activePlan As ExcelPlanDraw = GetActiveExcelPlanDraw()
+        activePlan.ShowAllRows()
     End Sub
 
     Private Sub ShowFinishedWorkRows(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles FinishWorksBT.Click
-        Dim Edr As ExcelPlanDraw = GetActiveExcelPlanDraw()
-        Edr.ShowFinishedWorkRows()
+        Dim activePlan As ExcelPlanDraw = GetActiveExcelPlanDraw()
+        activePlan.ShowFinishedWorkRows()
     End Sub
 
     Private Sub ShowUnfinishedWorkRows(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles UnFinishedWorkBT.Click
-        Dim Edr As ExcelPlanDraw = GetActiveExcelPlanDraw()
-        Edr.ShowUnFinishedWorkRows()
+        Dim activePlan As ExcelPlanDraw = GetActiveExcelPlanDraw()
+        activePlan.ShowUnFinishedWorkRows()
     End Sub
 
     Private Sub ShowTimePeriodWorkRows(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles TimeperiodBT.Click
-        Dim Edr As ExcelPlanDraw = GetActiveExcelPlanDraw()
+        Dim activePlan As ExcelPlanDraw = GetActiveExcelPlanDraw()
 
         Dim fm As New TimePeriodSelectForm
         ' Cancel leaves the current row visibility unchanged.
         If fm.ShowDialog = Windows.Forms.DialogResult.OK Then
-            Edr.ShowTimePeriodWorkRows(fm.StartTime, fm.EndTime)
+            activePlan.ShowTimePeriodWorkRows(fm.StartTime, fm.EndTime)
         End If
     End Sub
 
     Private Sub EditTimeItemTextLayout(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles TextLayoutBT.Click
-        Dim Edr As ExcelPlanDraw = GetActiveExcelPlanDraw()
-        Dim fm As New TimeItemTextLayoutName(Edr.TimeItemTextLayouts)
+        Dim activePlan As ExcelPlanDraw = GetActiveExcelPlanDraw()
+        Dim fm As New TimeItemTextLayoutName(activePlan.TimeItemTextLayouts)
         ' The dialog result is not checked, so OK and Cancel end this command the same way.
         fm.ShowDialog()
     End Sub

@@ -10,7 +10,7 @@ Partial Public Class ExcelPlanRibbon
 
     Private Sub CopySheetsToNewWorkbook(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles ExcelOutBt.Click
 
-        Dim myacGanttDraw As ExcelPlanDraw = GetActiveExcelPlanDraw()
+        Dim activePlan As ExcelPlanDraw = GetActiveExcelPlanDraw()
 
         AddInAccessor.ThisAddIn.Application.ScreenUpdating = False
         Try
@@ -18,7 +18,7 @@ Partial Public Class ExcelPlanRibbon
             mywb = AddInAccessor.ThisAddIn.Application.Workbooks.Add
             Dim GanttWs As Worksheet
             Dim n As Integer
-            For Each GanttWs In myacGanttDraw.ExcelWorkBook.Worksheets
+            For Each GanttWs In activePlan.ExcelWorkBook.Worksheets
 
                 ' Both of these sheets are left out of the copy; every other sheet is copied in
                 ' source order.
@@ -38,7 +38,7 @@ Partial Public Class ExcelPlanRibbon
             Next
             ' The ExcelPlanPara sheet is made active in the source workbook and then in the new
             ' one, so both show that sheet. The new workbook is brought to the front last.
-            For Each GanttWs In myacGanttDraw.ExcelWorkBook.Worksheets
+            For Each GanttWs In activePlan.ExcelWorkBook.Worksheets
                 If GanttWs.CodeName = "ExcelPlanPara" Then
                     GanttWs.Activate()
                     Exit For
@@ -61,7 +61,7 @@ Partial Public Class ExcelPlanRibbon
     ''' 设置菜单
     ''' </summary>
     Private Sub ShowOutputSettings(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles OutSetBt.Click
-        Dim myacGanttDraw As ExcelPlanDraw = GetActiveExcelPlanDraw()
+        Dim activePlan As ExcelPlanDraw = GetActiveExcelPlanDraw()
         Dim myOutSetting As New OutSetting
         myOutSetting.ShowDialog()
     End Sub
@@ -69,8 +69,8 @@ Partial Public Class ExcelPlanRibbon
     ''' 输出word
     ''' </summary>
     Private Sub ExportRtfFile(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles WordOutBt.Click
-        Dim myacGanttDraw As ExcelPlanDraw = GetActiveExcelPlanDraw()
-        Dim myRtfFileOut As RtfFileOut = New RtfFileOut(myacGanttDraw)
+        Dim activePlan As ExcelPlanDraw = GetActiveExcelPlanDraw()
+        Dim myRtfFileOut As RtfFileOut = New RtfFileOut(activePlan)
         myRtfFileOut.ShowDialog()
 
     End Sub
@@ -102,8 +102,8 @@ Partial Public Class ExcelPlanRibbon
     End Sub
 
     Private Sub ExportDxfFile(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles CADOutBt.Click
-        Dim myacGanttDraw As ExcelPlanDraw = GetActiveExcelPlanDraw()
-        Dim myDxfFileOut As DxfFileOut = New DxfFileOut(myacGanttDraw)
+        Dim activePlan As ExcelPlanDraw = GetActiveExcelPlanDraw()
+        Dim myDxfFileOut As DxfFileOut = New DxfFileOut(activePlan)
         myDxfFileOut.ShowDialog()
     End Sub
     ''' <summary>
@@ -111,8 +111,8 @@ Partial Public Class ExcelPlanRibbon
     ''' </summary>
     Private Sub ExportPictureFile(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles PictureoutBt.Click
         AddInAccessor.ThisAddIn.Application.ScreenUpdating = False
-        Dim myacGanttDraw As ExcelPlanDraw = GetActiveExcelPlanDraw()
-        Dim myPictureFileOut As PictureFileOut = New PictureFileOut(myacGanttDraw)
+        Dim activePlan As ExcelPlanDraw = GetActiveExcelPlanDraw()
+        Dim myPictureFileOut As PictureFileOut = New PictureFileOut(activePlan)
 
         ' An exception from the dialog is shown rather than rethrown, so screen updating, turned
         ' off above, is still restored.
@@ -126,8 +126,8 @@ Partial Public Class ExcelPlanRibbon
     End Sub
 
     Private Sub ShowAoaReference(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles AOABT.Click
-        Dim myacGanttDraw As ExcelPlanDraw = GetActiveExcelPlanDraw()
-        Dim AOARef As New AOARef(myacGanttDraw)
+        Dim activePlan As ExcelPlanDraw = GetActiveExcelPlanDraw()
+        Dim AOARef As New AOARef(activePlan)
         AOARef.ShowDialog()
     End Sub
 
@@ -135,16 +135,16 @@ Partial Public Class ExcelPlanRibbon
     ''' 任务降级
     ''' </summary>
     Private Sub IncreaseItemLevel(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles UPButton.Click
-        Dim myacGanttDraw As ExcelPlanDraw = GetActiveExcelPlanDraw()
-        If Not myacGanttDraw.SelectedTimeItem Is Nothing Then
+        Dim activePlan As ExcelPlanDraw = GetActiveExcelPlanDraw()
+        If Not activePlan.SelectedTimeItem Is Nothing Then
             ' Only items whose value is above 0 are raised. An item at 0 or below gets the message
             ' instead.
-            If myacGanttDraw.SelectedTimeItem.TimeItemJibie > 0 Then
+            If activePlan.SelectedTimeItem.TimeItemJibie > 0 Then
 
-                myacGanttDraw.SelectedTimeItem.TimeItemJibie += 1
+                activePlan.SelectedTimeItem.TimeItemJibie += 1
                 ' The changed item is written back before the whole plan is recalculated.
-                myacGanttDraw.WriteItem(myacGanttDraw.SelectedTimeItem)
-                myacGanttDraw.ReCaculateAll()
+                activePlan.WriteItem(activePlan.SelectedTimeItem)
+                activePlan.ReCaculateAll()
             Else
                 MsgBox("已最后一行了，无法降级")
             End If
@@ -155,17 +155,17 @@ Partial Public Class ExcelPlanRibbon
     ''' 任务升级
     ''' </summary>
     Private Sub DecreaseItemLevel(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles DownButton.Click
-        Dim myacGanttDraw As ExcelPlanDraw = GetActiveExcelPlanDraw()
+        Dim activePlan As ExcelPlanDraw = GetActiveExcelPlanDraw()
 
-        If Not myacGanttDraw.SelectedTimeItem Is Nothing Then
+        If Not activePlan.SelectedTimeItem Is Nothing Then
             ' The value is never lowered below 1. At exactly 1 a message is shown, and at 0 or
             ' below nothing happens.
-            If myacGanttDraw.SelectedTimeItem.TimeItemJibie > 1 Then
+            If activePlan.SelectedTimeItem.TimeItemJibie > 1 Then
 
-                myacGanttDraw.SelectedTimeItem.TimeItemJibie -= 1
-                myacGanttDraw.WriteItem(myacGanttDraw.SelectedTimeItem)
-                myacGanttDraw.ReCaculateAll()
-            ElseIf myacGanttDraw.SelectedTimeItem.TimeItemJibie = 1 Then
+                activePlan.SelectedTimeItem.TimeItemJibie -= 1
+                activePlan.WriteItem(activePlan.SelectedTimeItem)
+                activePlan.ReCaculateAll()
+            ElseIf activePlan.SelectedTimeItem.TimeItemJibie = 1 Then
                 MsgBox("已第一行了，无法升级")
             End If
 
@@ -185,15 +185,15 @@ Partial Public Class ExcelPlanRibbon
     End Sub
 
     Private Sub ShowInsetting(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles InSetBt.Click
-        Dim myacGanttDraw As ExcelPlanDraw = GetActiveExcelPlanDraw()
+        Dim activePlan As ExcelPlanDraw = GetActiveExcelPlanDraw()
         Dim myInSetting As New Insetting
         myInSetting.ShowDialog()
 
     End Sub
 
     Private Sub ShowCalendarSettings(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles CalendarBT.Click
-        Dim myacGanttDraw As ExcelPlanDraw = GetActiveExcelPlanDraw()
-        Dim mycalendar As CalendarSet = New CalendarSet(myacGanttDraw)
+        Dim activePlan As ExcelPlanDraw = GetActiveExcelPlanDraw()
+        Dim mycalendar As CalendarSet = New CalendarSet(activePlan)
         mycalendar.ShowDialog()
 
     End Sub
@@ -207,9 +207,9 @@ Partial Public Class ExcelPlanRibbon
     End Sub
 
     Private Sub ShowCalendarSheet(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles ViewCalendarBt.Click
-        Dim myacGanttDraw As ExcelPlanDraw = GetActiveExcelPlanDraw()
+        Dim activePlan As ExcelPlanDraw = GetActiveExcelPlanDraw()
         Try
-            myacGanttDraw.CalendarworkSheet.Activate()
+            activePlan.CalendarworkSheet.Activate()
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
@@ -217,19 +217,19 @@ Partial Public Class ExcelPlanRibbon
     End Sub
 
     Private Sub DrawCalendarSheet(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles ReCalendarBt.Click
-        Dim myacGanttDraw As ExcelPlanDraw = GetActiveExcelPlanDraw()
+        Dim activePlan As ExcelPlanDraw = GetActiveExcelPlanDraw()
         Try
-            myacGanttDraw.CalendarworkSheet.Activate()
+            activePlan.CalendarworkSheet.Activate()
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
         ' The calendar is redrawn even if activating its sheet failed.
-        myacGanttDraw.DrawCalendar()
+        activePlan.DrawCalendar()
     End Sub
 
     Private Sub ShowLegend(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles OutLegendSetBt.Click
-        Dim myacGanttDraw As ExcelPlanDraw = GetActiveExcelPlanDraw()
-        Dim myLegend As Legend = New Legend(myacGanttDraw)
+        Dim activePlan As ExcelPlanDraw = GetActiveExcelPlanDraw()
+        Dim myLegend As Legend = New Legend(activePlan)
         myLegend.ShowDialog()
     End Sub
     ''' <summary>
@@ -257,9 +257,9 @@ Partial Public Class ExcelPlanRibbon
                 ' looked up once the new workbook is open.
                 mywb = AddInAccessor.ThisAddIn.Application.Workbooks.Add(ExcelPlanModule.GetTemplatePath)
                 Dim myActiveExcelPlanDraw As ExcelPlanDraw = GetActiveExcelPlanDraw()
-                Dim myerecrz As New ProjectMpxjReadWrite(myActiveExcelPlanDraw, GetPanFileName.FileName)
-                myerecrz.ProjectType = ProjectMpxjReadWrite.EnumProjectType.Powerproject
-                myerecrz.ReadProject()
+                Dim projectReader As New ProjectMpxjReadWrite(myActiveExcelPlanDraw, GetPanFileName.FileName)
+                projectReader.ProjectType = ProjectMpxjReadWrite.EnumProjectType.Powerproject
+                projectReader.ReadProject()
                 ' The cut applies when licright is 2 or lower, the same level at which Primavera
                 ' export is refused.
                 If Not ExcelPlanModule.licright > 2 Then
@@ -302,9 +302,9 @@ Partial Public Class ExcelPlanRibbon
         If GetPanFileName.ShowDialog() = DialogResult.OK Then
 
             Dim myActiveExcelPlanDraw As ExcelPlanDraw = GetActiveExcelPlanDraw()
-            Dim mypmrw As New ProjectMpxjReadWrite(myActiveExcelPlanDraw, GetPanFileName.FileName)
+            Dim projectWriter As New ProjectMpxjReadWrite(myActiveExcelPlanDraw, GetPanFileName.FileName)
             ' This call has no Try, so a failed write does not reach the completion message below.
-            mypmrw.WritePrimaveraPM()
+            projectWriter.WritePrimaveraPM()
             System.Windows.Forms.MessageBox.Show("导出primavera project文件完成，路径:" & GetPanFileName.FileName, "示例软件", MessageBoxButtons.OK, MessageBoxIcon.None)
         End If
     End Sub
@@ -324,9 +324,9 @@ Partial Public Class ExcelPlanRibbon
                 Dim mywb As Workbook
                 mywb = AddInAccessor.ThisAddIn.Application.Workbooks.Add(ExcelPlanModule.GetTemplatePath)
                 Dim myActiveExcelPlanDraw As ExcelPlanDraw = GetActiveExcelPlanDraw()
-                Dim myerecrz As New ProjectMpxjReadWrite(myActiveExcelPlanDraw, GetPanFileName.FileName)
-                myerecrz.ProjectType = ProjectMpxjReadWrite.EnumProjectType.Planer
-                myerecrz.ReadProject()
+                Dim projectReader As New ProjectMpxjReadWrite(myActiveExcelPlanDraw, GetPanFileName.FileName)
+                projectReader.ProjectType = ProjectMpxjReadWrite.EnumProjectType.Planer
+                projectReader.ReadProject()
                 If Not ExcelPlanModule.licright > 2 Then
 
                     ' Same truncation as the Powerproject import: only indices 0 to 14 survive,
@@ -362,9 +362,9 @@ Partial Public Class ExcelPlanRibbon
                 Dim mywb As Workbook
                 mywb = AddInAccessor.ThisAddIn.Application.Workbooks.Add(ExcelPlanModule.GetTemplatePath)
                 Dim myActiveExcelPlanDraw As ExcelPlanDraw = GetActiveExcelPlanDraw()
-                Dim myerecrz As New ProjectMpxjReadWrite(myActiveExcelPlanDraw, GetPanFileName.FileName)
-                myerecrz.ProjectType = ProjectMpxjReadWrite.EnumProjectType.Phoenix
-                myerecrz.ReadProject()
+                Dim projectReader As New ProjectMpxjReadWrite(myActiveExcelPlanDraw, GetPanFileName.FileName)
+                projectReader.ProjectType = ProjectMpxjReadWrite.EnumProjectType.Phoenix
+                projectReader.ReadProject()
                 If Not ExcelPlanModule.licright > 2 Then
 
                     ' Same truncation as the other imports, keeping the first 15 task rows.
@@ -399,9 +399,9 @@ Partial Public Class ExcelPlanRibbon
                 Dim mywb As Workbook
                 mywb = AddInAccessor.ThisAddIn.Application.Workbooks.Add(ExcelPlanModule.GetTemplatePath)
                 Dim myActiveExcelPlanDraw As ExcelPlanDraw = GetActiveExcelPlanDraw()
-                Dim myerecrz As New ProjectMpxjReadWrite(myActiveExcelPlanDraw, GetPanFileName.FileName)
-                myerecrz.ProjectType = ProjectMpxjReadWrite.EnumProjectType.Fastrack
-                myerecrz.ReadProject()
+                Dim projectReader As New ProjectMpxjReadWrite(myActiveExcelPlanDraw, GetPanFileName.FileName)
+                projectReader.ProjectType = ProjectMpxjReadWrite.EnumProjectType.Fastrack
+                projectReader.ReadProject()
                 If Not ExcelPlanModule.licright > 2 Then
 
                     ' Same truncation as the other imports, keeping the first 15 task rows.
