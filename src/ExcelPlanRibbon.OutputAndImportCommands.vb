@@ -61,7 +61,7 @@ Partial Public Class ExcelPlanRibbon
     ''' 设置菜单
     ''' </summary>
     Private Sub ShowOutputSettings(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles OutSetBt.Click
-        Dim activePlan As ExcelPlanDraw = GetActiveExcelPlanDraw()
+        GetActiveExcelPlanDraw()
         Dim myOutSetting As New OutSetting
         myOutSetting.ShowDialog()
     End Sub
@@ -185,7 +185,7 @@ Partial Public Class ExcelPlanRibbon
     End Sub
 
     Private Sub ShowInsetting(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles InSetBt.Click
-        Dim activePlan As ExcelPlanDraw = GetActiveExcelPlanDraw()
+        GetActiveExcelPlanDraw()
         Dim myInSetting As New Insetting
         myInSetting.ShowDialog()
 
