@@ -1,6 +1,6 @@
 Public Class TimeItemSet
     Dim TimeItem As TimeItem
-    Dim Exceldraw As ExcelPlanDraw
+    Dim planDraw As ExcelPlanDraw
     Dim TabToSelect As Integer
     Dim endwithdot As String = ""
     Dim LVI As ListViewItem
@@ -38,7 +38,7 @@ Public Class TimeItemSet
         If TabToSelect > 0 Then
             Me.TabControl1.SelectTab(TabToSelect)
         End If
-        Me.Exceldraw = GetActiveExcelPlanDraw()
+        Me.planDraw = GetActiveExcelPlanDraw()
 
         Me.NameTB.Text = Me.TimeItem.TimeItemName
         ' This value is truncated to whole days. setobject overwrites it whenever the edit unit is
@@ -62,19 +62,19 @@ Public Class TimeItemSet
             Case 4
                 Me.ItemTypeCM.SelectedItem = AppInfo.StringResources.StringValue09
         End Select
-        For i As Integer = 0 To Me.Exceldraw.TimeItemLayouts.Count - 1
-            Me.BarStyleComboBox.Items.Add(Me.Exceldraw.TimeItemLayouts(i)._name)
+        For i As Integer = 0 To Me.planDraw.TimeItemLayouts.Count - 1
+            Me.BarStyleComboBox.Items.Add(Me.planDraw.TimeItemLayouts(i)._name)
         Next
         Me.BarStyleComboBox.SelectedItem = Me.TimeItem.TimeItemLayoutName
         Me.PercentTB.Text = Me.TimeItem.FinishPercentage * 100
         setobject()
 
-        Me.TimeItemPicture.Image = Exceldraw.GetItemPicture(Me.TimeItem)
+        Me.TimeItemPicture.Image = planDraw.GetItemPicture(Me.TimeItem)
         ' ImageLayoutCB has two items, so ImageLayout must be 0 or 1. Any other index throws.
         Me.ImageLayoutCB.SelectedIndex = Me.TimeItem.ImageLayout
 
         '-----------添加依赖
-        Dim alinks As ArrayList = Me.Exceldraw.ExcelGanttRows.TimeItemLinks.GetLinksFromStart(Me.TimeItem)
+        Dim alinks As ArrayList = Me.planDraw.ExcelGanttRows.TimeItemLinks.GetLinksFromStart(Me.TimeItem)
         For x As Integer = 0 To alinks.Count - 1
             Dim xx As String
             Select Case CType(alinks(x), TimeItemRelation).TimeItemLinkStyle
@@ -96,14 +96,14 @@ Public Class TimeItemSet
             Me.RelationListView.Items.Add(Me.LVI)
         Next
         '----------添加依赖
-        For DE As Integer = 0 To Exceldraw.ExcelGanttRows.Count - 1
+        For DE As Integer = 0 To planDraw.ExcelGanttRows.Count - 1
             ' Only rows with TimeItemJibie = 0 are offered as link targets. The task itself is
             ' excluded so it cannot link to itself.
-            If Exceldraw.ExcelGanttRows.Item(DE).TimeItemJibie = 0 Then
-                If Exceldraw.ExcelGanttRows.Item(DE) Is Me.TimeItem Then
+            If planDraw.ExcelGanttRows.Item(DE).TimeItemJibie = 0 Then
+                If planDraw.ExcelGanttRows.Item(DE) Is Me.TimeItem Then
 
                 Else
-                    Me.sub1 = {Exceldraw.ExcelGanttRows.Item(DE).TimeItemKey, Exceldraw.ExcelGanttRows.Item(DE).TimeItemCode, Exceldraw.ExcelGanttRows.Item(DE).TimeItemName}
+                    Me.sub1 = {planDraw.ExcelGanttRows.Item(DE).TimeItemKey, planDraw.ExcelGanttRows.Item(DE).TimeItemCode, planDraw.ExcelGanttRows.Item(DE).TimeItemName}
                     Me.LVI = New System.Windows.Forms.ListViewItem(Me.sub1)
                     Me.ItemsListview.Items.Add(Me.LVI)
                 End If
@@ -135,22 +135,22 @@ Public Class TimeItemSet
         ActualendDTP.Format = DateTimePickerFormat.Custom
         LimitedDateComboBox.Format = DateTimePickerFormat.Custom
 
-        EstartDTP.CustomFormat = GetFormatString(Exceldraw.EditTimeUnit)
-        EendDTP.CustomFormat = GetFormatString(Exceldraw.EditTimeUnit)
-        ActualstartDTP.CustomFormat = GetFormatString(Exceldraw.EditTimeUnit)
-        ActualendDTP.CustomFormat = GetFormatString(Exceldraw.EditTimeUnit)
-        LimitedDateComboBox.CustomFormat = GetFormatString(Exceldraw.EditTimeUnit)
+        EstartDTP.CustomFormat = GetFormatString(planDraw.EditTimeUnit)
+        EendDTP.CustomFormat = GetFormatString(planDraw.EditTimeUnit)
+        ActualstartDTP.CustomFormat = GetFormatString(planDraw.EditTimeUnit)
+        ActualendDTP.CustomFormat = GetFormatString(planDraw.EditTimeUnit)
+        LimitedDateComboBox.CustomFormat = GetFormatString(planDraw.EditTimeUnit)
 
         EstartDTP.Value = Me.TimeItem.TimeItemEStarTime
         EendDTP.Value = Me.TimeItem.TimeItemEEndTime
         ActualstartDTP.Value = Me.TimeItem.TimeItemActualStarttime
         ActualendDTP.Value = Me.TimeItem.TimeItemActualEndtime
-        Me.LSText.Text = Me.TimeItem.TimeItemLStarTime.ToString(GetFormatString(Exceldraw.EditTimeUnit))
-        Me.LFText.Text = Me.TimeItem.TimeItemLEndTime.ToString(GetFormatString(Exceldraw.EditTimeUnit))
+        Me.LSText.Text = Me.TimeItem.TimeItemLStarTime.ToString(GetFormatString(planDraw.EditTimeUnit))
+        Me.LFText.Text = Me.TimeItem.TimeItemLEndTime.ToString(GetFormatString(planDraw.EditTimeUnit))
         ' Floats and duration are stored in ticks and shown in the edit unit, rounded by CInt. For
         ' example, a total float of 1.5 days shows as 36 in hours. For any other unit the fields
         ' keep their earlier text.
-        Select Case Exceldraw.EditTimeUnit
+        Select Case planDraw.EditTimeUnit
             Case TimeUnitEnum.天
                 Me.FFloatText.Text = CInt(Me.TimeItem.TimeItemFFloat / TickPerDay)
                 Me.TFloatText.Text = CInt(Me.TimeItem.TimeItemTFloat / TickPerDay)
@@ -371,14 +371,14 @@ Public Class TimeItemSet
         Select Case Me.ItemTypeCM.SelectedItem.ToString
             Case AppInfo.StringResources.StringValue06
                 Me.TimeItem.TimeItemType = 0
-                Exceldraw.changeworkproperty(0)
+                planDraw.changeworkproperty(0)
             Case AppInfo.StringResources.StringValue07
                 Me.TimeItem.TimeItemType = 2
             Case AppInfo.StringResources.StringValue08
                 Me.TimeItem.TimeItemType = 3
             Case AppInfo.StringResources.StringValue09
                 Me.TimeItem.TimeItemType = 4
-                Exceldraw.changeworkproperty(1)
+                planDraw.changeworkproperty(1)
         End Select
         '工作性质列表
 
@@ -395,14 +395,14 @@ Public Class TimeItemSet
         setitembase()
         '---------添加依赖
 
-        Me.Exceldraw.ExcelGanttRows.TimeItemLinks.DelLinksFromStart(Me.TimeItem)
+        Me.planDraw.ExcelGanttRows.TimeItemLinks.DelLinksFromStart(Me.TimeItem)
         Dim link As TimeItemRelation
         Dim item As TimeItem
         For x As Integer = 0 To Me.RelationListView.Items.Count - 1
             If Me.RelationListView.Items(x).SubItems(0).Text IsNot Nothing Then
-                item = Me.Exceldraw.ExcelGanttRows.GetTimeItemFormKey(Me.RelationListView.Items(x).SubItems(0).Text)
+                item = Me.planDraw.ExcelGanttRows.GetTimeItemFormKey(Me.RelationListView.Items(x).SubItems(0).Text)
                 If item IsNot Nothing Then
-                    link = Me.Exceldraw.ExcelGanttRows.TimeItemLinks.AddLink(Me.TimeItem, item)
+                    link = Me.planDraw.ExcelGanttRows.TimeItemLinks.AddLink(Me.TimeItem, item)
                     ' The style text must match one of StringValue02..05 exactly. Otherwise the
                     ' link keeps whatever style AddLink gave it.
                     Select Case Me.RelationListView.Items(x).SubItems(3).Text
@@ -427,9 +427,9 @@ Public Class TimeItemSet
         Next
         ' The item is written before any recalculation runs. Recalculation runs only when
         ' _caculatestyle is 1.
-        Me.Exceldraw.WriteItem(Me.TimeItem)
-        If Exceldraw._caculatestyle = 1 Then
-            Me.Exceldraw.ReCaculateAll()
+        Me.planDraw.WriteItem(Me.TimeItem)
+        If planDraw._caculatestyle = 1 Then
+            Me.planDraw.ReCaculateAll()
         End If
         ' OKBt's DialogResult is OK, so a modal caller still receives OK after Dispose.
         Me.Dispose()
@@ -449,11 +449,11 @@ Public Class TimeItemSet
         ' The return value is "" for a valid link. It is "KeyNotExists" when the key is Nothing or
         ' matches no task. Any other text comes from ValidateLink and is shown to the user.
         If targetkey Is Nothing = False Then
-            Dim item2 As TimeItem = Me.Exceldraw.ExcelGanttRows.GetTimeItemFormKey(targetkey)
+            Dim item2 As TimeItem = Me.planDraw.ExcelGanttRows.GetTimeItemFormKey(targetkey)
             If item2 Is Nothing = False Then
                 Dim link As TimeItemRelation
-                link = New TimeItemRelation(Me.Exceldraw.ExcelGanttRows.TimeItemLinks, Me.TimeItem, item2, CType(style, ExcelPlanModule.TimeItemStyle))
-                Dim a As String = Me.Exceldraw.ExcelGanttRows.TimeItemLinks.ValidateLink(Me.TimeItem, item2, style)
+                link = New TimeItemRelation(Me.planDraw.ExcelGanttRows.TimeItemLinks, Me.TimeItem, item2, CType(style, ExcelPlanModule.TimeItemStyle))
+                Dim a As String = Me.planDraw.ExcelGanttRows.TimeItemLinks.ValidateLink(Me.TimeItem, item2, style)
                 Return a
             Else
                 Return "KeyNotExists"
