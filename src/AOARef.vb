@@ -44,20 +44,20 @@ Public Class AOARef
         If AOAClassLB.SelectedIndex < 0 Then
             Exit Sub
         End If
-        Dim teframe As New TextEditor
-        teframe.Text = "分类样式设置"
-        teframe.Font = planDraw.AOAClassref(AOAClassLB.SelectedIndex).Font
-        teframe.Fontcolor = planDraw.AOAClassref(AOAClassLB.SelectedIndex).Color
-        teframe.Backcolor = planDraw.AOAClassref(AOAClassLB.SelectedIndex).Backcolor
-        teframe.HorzAlign = planDraw.AOAClassref(AOAClassLB.SelectedIndex).HorzAlign
-        teframe.VertAlign = planDraw.AOAClassref(AOAClassLB.SelectedIndex).VertAlign
+        Dim editor As New TextEditor
+        editor.Text = "分类样式设置"
+        editor.Font = planDraw.AOAClassref(AOAClassLB.SelectedIndex).Font
+        editor.Fontcolor = planDraw.AOAClassref(AOAClassLB.SelectedIndex).Color
+        editor.Backcolor = planDraw.AOAClassref(AOAClassLB.SelectedIndex).Backcolor
+        editor.HorzAlign = planDraw.AOAClassref(AOAClassLB.SelectedIndex).HorzAlign
+        editor.VertAlign = planDraw.AOAClassref(AOAClassLB.SelectedIndex).VertAlign
         ' Style changes go straight to planDraw, so cancelling AOARef does not undo them.
-        If teframe.ShowDialog = System.Windows.Forms.DialogResult.OK Then
-            planDraw.AOAClassref(AOAClassLB.SelectedIndex).Font = teframe.Font
-            planDraw.AOAClassref(AOAClassLB.SelectedIndex).Color = teframe.Fontcolor
-            planDraw.AOAClassref(AOAClassLB.SelectedIndex).Backcolor = teframe.Backcolor
-            planDraw.AOAClassref(AOAClassLB.SelectedIndex).HorzAlign = teframe.HorzAlign
-            planDraw.AOAClassref(AOAClassLB.SelectedIndex).VertAlign = teframe.VertAlign
+        If editor.ShowDialog = System.Windows.Forms.DialogResult.OK Then
+            planDraw.AOAClassref(AOAClassLB.SelectedIndex).Font = editor.Font
+            planDraw.AOAClassref(AOAClassLB.SelectedIndex).Color = editor.Fontcolor
+            planDraw.AOAClassref(AOAClassLB.SelectedIndex).Backcolor = editor.Backcolor
+            planDraw.AOAClassref(AOAClassLB.SelectedIndex).HorzAlign = editor.HorzAlign
+            planDraw.AOAClassref(AOAClassLB.SelectedIndex).VertAlign = editor.VertAlign
         End If
     End Sub
 

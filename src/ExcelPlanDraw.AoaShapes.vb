@@ -142,7 +142,7 @@ Partial Public Class ExcelPlanDraw
     ''' Places a labelled node centred on (tx, ty) and sized by ItemPointStyle.Region. Any failure
     ''' is appended to _errorLog, so drawing can go on with the next item.
     ''' </summary>
-    Private Sub DrawPointItem(ByVal agrand As AOATimeItem, ByVal noderegion As ShapeComboBox.AOAPointShape, ByVal tx As Integer, ByVal ty As Integer, ByVal name As String)
+    Private Sub DrawPointItem(ByVal item As AOATimeItem, ByVal noderegion As ShapeComboBox.AOAPointShape, ByVal tx As Integer, ByVal ty As Integer, ByVal name As String)
         Try
             Select Case noderegion
                 Case ShapeComboBox.AOAPointShape.Circle
@@ -201,7 +201,7 @@ Partial Public Class ExcelPlanDraw
                     ' A value of 1 takes the item's own image. Any other value uses the style's
                     ' shared image.
                     If _aoaCode.ItemPointStyle.UseLayoutImage = 1 Then
-                        imagevalue = agrand.TimeItem.Image
+                        imagevalue = item.TimeItem.Image
                     Else
                         imagevalue = _aoaCode.ItemPointStyle.Image
                     End If

@@ -48,7 +48,7 @@ Partial Public Class ExcelPlanDraw
     End Sub
 
     Private Sub WriteCalendarSettings()
-        Dim eRowFound As Integer, ethatcell As Microsoft.Office.Interop.Excel.Range
+        Dim eRowFound As Integer, cell As Microsoft.Office.Interop.Excel.Range
 
         Try
             eRowFound = ExcelApp.WorksheetFunction.Match("日历", InteropSheet.Range(DefineColumnName), 0)
@@ -57,8 +57,8 @@ Partial Public Class ExcelPlanDraw
             ' defined column.
             eRowFound = InteropSheet.Range(DefineColumnName).End(Microsoft.Office.Interop.Excel.XlDirection.xlUp).Row
             eRowFound = eRowFound + 1
-            ethatcell = InteropSheet.Range(RowColToExcelRange(eRowFound, 1))
-            With ethatcell
+            cell = InteropSheet.Range(RowColToExcelRange(eRowFound, 1))
+            With cell
                 .Value = "日历"
                 ' The settings fill five rows from column 2. The "## End" marker goes in column 1
                 ' of the fifth row.
@@ -68,8 +68,8 @@ Partial Public Class ExcelPlanDraw
 
         ' Each value's position in the row is its only label in the sheet, so changing the Offset
         ' order changes its meaning.
-        ethatcell = InteropSheet.Range(RowColToExcelRange(eRowFound, 2))
-        With ethatcell
+        cell = InteropSheet.Range(RowColToExcelRange(eRowFound, 2))
+        With cell
             .Value = CalendarStartrow
             .Offset(0, 1).Value = CalendarStartcol
             .Offset(0, 2).Value = CalendarDayWidth
@@ -79,8 +79,8 @@ Partial Public Class ExcelPlanDraw
             .Offset(0, 6).Value = IIf(Calendar_drawnextmonth, 1, 0)
         End With
 
-        ethatcell = ethatcell.Offset(1, 0)
-        With ethatcell
+        cell = cell.Offset(1, 0)
+        With cell
             .Value = CalendarName
             .Offset(0, 1).Value = CalendarName_Height
             .Offset(0, 2).Value = Calendarname_font.Name
@@ -97,8 +97,8 @@ Partial Public Class ExcelPlanDraw
             .Offset(0, 10).Value = CalendarYearMonth_fontcolor.Name
             .Offset(0, 11).Value = CalendarYearMonth_backcolor.Name
         End With
-        ethatcell = ethatcell.Offset(1, 0)
-        With ethatcell
+        cell = cell.Offset(1, 0)
+        With cell
             .Value = CalendarWeek_Height
             .Offset(0, 1).Value = Calendarweek_font.Name
             .Offset(0, 2).Value = Calendarweek_font.Size
@@ -112,8 +112,8 @@ Partial Public Class ExcelPlanDraw
             .Offset(0, 10).Value = Calendarday_fontcolor.Name
             .Offset(0, 11).Value = Calendarday_color.Name
         End With
-        ethatcell = ethatcell.Offset(1, 0)
-        With ethatcell
+        cell = cell.Offset(1, 0)
+        With cell
             .Value = CalendarBar_Height
             .Offset(0, 1).Value = CalendarBarsHeight
             .Offset(0, 2).Value = CalendarBarText_font.Name
@@ -122,8 +122,8 @@ Partial Public Class ExcelPlanDraw
             .Offset(0, 5).Value = CalendarBarText_color.Name
             .Offset(0, 6).Value = CalendarBarsBackColor.Name
         End With
-        ethatcell = ethatcell.Offset(1, 0)
-        With ethatcell
+        cell = cell.Offset(1, 0)
+        With cell
             .Value = IIf(Calendar_print_onepagewidth, 1, 0)
             .Offset(0, 1).Value = Calendar_print_howcalendar
         End With
@@ -132,27 +132,27 @@ Partial Public Class ExcelPlanDraw
 
 
     Private Sub WriteLegend()
-        Dim eColFound As Integer, eJ As Integer, eRowFound As Integer, ethatcell As Microsoft.Office.Interop.Excel.Range
+        Dim eColFound As Integer, eJ As Integer, eRowFound As Integer, cell As Microsoft.Office.Interop.Excel.Range
 
         Try
             eRowFound = ExcelApp.WorksheetFunction.Match("时段名", InteropSheet.Range(DefineColumnName), 0)
         Catch exp As Exception
             eRowFound = InteropSheet.Range(DefineColumnName).End(Microsoft.Office.Interop.Excel.XlDirection.xlUp).Row
             eRowFound = eRowFound + 1
-            ethatcell = InteropSheet.Range(RowColToExcelRange(eRowFound, 1))
-            With ethatcell
+            cell = InteropSheet.Range(RowColToExcelRange(eRowFound, 1))
+            With cell
                 .Value = "时段名"
                 ' The legend block takes two rows, so the marker goes one row below the label.
                 .Offset(1, 0).Value = "## End"
             End With
         End Try
 
-        ethatcell = InteropSheet.Range(RowColToExcelRange(eRowFound, 2))
+        cell = InteropSheet.Range(RowColToExcelRange(eRowFound, 2))
         For eJ = 0 To LegendRef.GetUpperBound(1)
-            ethatcell.Offset(0, eJ).Value = LegendRef(0, eJ)
+            cell.Offset(0, eJ).Value = LegendRef(0, eJ)
         Next
         For eJ = 0 To LegendRef.GetUpperBound(1)
-            ethatcell.Offset(1, eJ).Value = LegendRef(1, eJ)
+            cell.Offset(1, eJ).Value = LegendRef(1, eJ)
         Next
 
         Try
@@ -161,26 +161,26 @@ Partial Public Class ExcelPlanDraw
         Catch exp As Exception
             eRowFound = InteropSheet.Range(DefineColumnName).End(Microsoft.Office.Interop.Excel.XlDirection.xlUp).Row
             eRowFound = eRowFound + 1
-            ethatcell = InteropSheet.Range(RowColToExcelRange(eRowFound, 1))
-            With ethatcell
+            cell = InteropSheet.Range(RowColToExcelRange(eRowFound, 1))
+            With cell
                 .Value = "时段"
                 .Offset(1, 0).Value = "## End"
             End With
         End Try
 
-        ethatcell = InteropSheet.Range(RowColToExcelRange(eRowFound, 2))
+        cell = InteropSheet.Range(RowColToExcelRange(eRowFound, 2))
         ' Row 1 takes LegendText columns 0 to 6 and row 2 takes columns 7 to 13, so LegendText
         ' needs 14 columns. Each group is five cells wide. Example: group 2, entry 3 goes to
         ' offset 13.
         For eColFound = 0 To 6
             For eJ = 0 To LegendText.GetUpperBound(0)
-                ethatcell.Offset(0, eColFound * 5 + eJ).Value = LegendText(eJ, eColFound)
+                cell.Offset(0, eColFound * 5 + eJ).Value = LegendText(eJ, eColFound)
             Next
         Next
 
         For eColFound = 0 To 6
             For eJ = 0 To LegendText.GetUpperBound(0)
-                ethatcell.Offset(1, eColFound * 5 + eJ).Value = LegendText(eJ, eColFound + 7)
+                cell.Offset(1, eColFound * 5 + eJ).Value = LegendText(eJ, eColFound + 7)
             Next
         Next
 
@@ -241,13 +241,13 @@ Partial Public Class ExcelPlanDraw
         End Try
     End Sub
     Public Function creatnewcode() As String
-        Dim crntr As Integer, ethisrange As String, eI As Integer
+        Dim usedRows As Integer, codeRange As String, eI As Integer
         ' Tries 伪作业1 to 伪作业n, where n is the count of used rows, and returns the first code not
         ' found in column 1.
-        crntr = Me.GanttworkSheet.UsedRange.Rows.Count
-        ethisrange = RowColToExcelRange(1, 1, crntr, 1)
-        For eI = 1 To crntr
-            If ExcelApp.WorksheetFunction.CountIf(Me.GanttworkSheet.Range(ethisrange), "伪作业" & eI.ToString) = 0 Then Return "伪作业" & eI.ToString
+        usedRows = Me.GanttworkSheet.UsedRange.Rows.Count
+        codeRange = RowColToExcelRange(1, 1, usedRows, 1)
+        For eI = 1 To usedRows
+            If ExcelApp.WorksheetFunction.CountIf(Me.GanttworkSheet.Range(codeRange), "伪作业" & eI.ToString) = 0 Then Return "伪作业" & eI.ToString
         Next
         ' Column 1 holds at most n codes, so if all n are taken, n+1 is free.
         Return "伪作业" & eI.ToString

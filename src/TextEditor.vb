@@ -30,11 +30,11 @@ Public Class TextEditor
         Try
             ' If listing the installed fonts fails, a message is shown and the dialog goes on with
             ' whatever names were added.
-            Dim ffams() As FontFamily = FontFamily.Families
-            Dim ffam As FontFamily
-            For i = 0 To ffams.Length - 1
-                ffam = ffams(i)
-                FontLB.Items.Add(ffam.Name)
+            Dim families() As FontFamily = FontFamily.Families
+            Dim family As FontFamily
+            For i = 0 To families.Length - 1
+                family = families(i)
+                FontLB.Items.Add(family.Name)
             Next i
         Catch ex As Exception
             MessageBox.Show(ex.Message)

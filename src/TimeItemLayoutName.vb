@@ -39,11 +39,11 @@ Private Sub AddButton_Click(ByVal sender As System.Object, ByVal e As System.Eve
         ' is cancelled.
         ExcelPlanDraw.TimeItemLayouts.Add(skintype)
         ListBox1.Items.Add(skintype._name)
-        Dim skeditor As TimeItemLayoutEditor = New TimeItemLayoutEditor(skintype)
-        If skeditor.ShowDialog() = DialogResult.OK Then
+        Dim editor As TimeItemLayoutEditor = New TimeItemLayoutEditor(skintype)
+        If editor.ShowDialog() = DialogResult.OK Then
 
         End If
-        skeditor.Dispose()
+        editor.Dispose()
     End If
 End Sub
 
