@@ -136,7 +136,7 @@ NextjCol:
         Dim item As TimeItemLayout = Nothing
         ' Layout used only for the actual-progress bar.
         item = Me._planDrawer.TimeItemLayouts.GetFromName(Me._planDrawer.DrawActualBarStyleName)
-        Dim flate As Single
+        Dim actualLength As Single
         Dim height As Single
         Dim startX As Single
         Dim topY As Single
@@ -187,11 +187,11 @@ NextjCol:
                         Dim actualX As Single
                         actualX = Me.DateToX(alist(nCount).TimeItemActualStarttime)
                         Dim actualY As Single = (topY - (halfSize + (barSize / 10)))
-                        flate = (Me.DateToX(alist(nCount).TimeItemActualEndtime) - actualX)
+                        actualLength = (Me.DateToX(alist(nCount).TimeItemActualEndtime) - actualX)
                         If ((alist(nCount).TimeItemType = ExcelPlanModule.TimeItemTypeEnum.Milestone_Start) Or (alist(nCount).TimeItemType = ExcelPlanModule.TimeItemTypeEnum.Milestone_End)) Then
-                            flate = halfSize
+                            actualLength = halfSize
                         End If
-                        Me.DrawBar(item, actualX, actualY, flate, halfSize)
+                        Me.DrawBar(item, actualX, actualY, actualLength, halfSize)
                         ' barSize narrows only when an actual bar was drawn. Otherwise the
                         ' progress point, percent strip and texts below still use the full size.
                         barSize = halfSize

@@ -233,7 +233,7 @@ Partial Public Class ExcelPlanDraw
         colindex = ExcelApp.WorksheetFunction.VLookup(ResourceStrings3.StringTable.Get(1748), InteropSheet.Range(ResourceStrings3.StringTable.Get(772)), 3, False)
         Dim id As Int32
         For id = DataRowStart To EndColumnNum
-            Dim _CNJD As ArrayList
+            Dim outgoingLinks As ArrayList
             Dim timeitemindex As String
             Try
                 timeitemindex = 0
@@ -247,7 +247,7 @@ Partial Public Class ExcelPlanDraw
             Catch ex As Exception
                 Continue For
             End Try
-            _CNJD = Me._ganttRows.TimeItemLinks.GetLinksFromStart(Me._ganttRows.GetTimeItemFormKey(timeitemindex))
+            outgoingLinks = Me._ganttRows.TimeItemLinks.GetLinksFromStart(Me._ganttRows.GetTimeItemFormKey(timeitemindex))
             ' Each step converts to Int32 with banker's rounding, so Y ends near the row top, not
             ' its middle. For top 100, height 15 and colindex 0, Y goes 100, then 108, then 100.
             startpoint.Y = id
@@ -255,7 +255,7 @@ Partial Public Class ExcelPlanDraw
             startpoint.Y = startpoint.Y + Me.GanttworkSheet.Range(ResourceStrings3.StringTable.Get(1946) & id.ToString).RowHeight / 2
             startpoint.Y = startpoint.Y - Math.Round(Me.GanttworkSheet.Range(ResourceStrings3.StringTable.Get(1946) & id.ToString).RowHeight / 2, colindex)
             Dim bb As TimeItemRelation
-            For Each bb In _CNJD
+            For Each bb In outgoingLinks
                 ' Match returns the position inside the searched range, so it equals a sheet row
                 ' only when that range starts at row 1. A code that is not found raises an error,
                 ' which this method does not catch.
