@@ -147,7 +147,7 @@ NextjCol:
             layout3 = Me._planDrawer.TimeItemLayouts.GetFromName(alist(nCount).TimeItemLayoutName)
             ' Normal items with TimeItemTFloat of 0 take the layout named by StringValue21 instead
             ' of their own.
-            If (((alist(nCount).TimeItemType = ExcelPlanModule.TimeItemTypeEnum.NormalTimeItem) And (alist(nCount).TimeItemTFloat = 0)) = True) Then
+            If ((alist(nCount).TimeItemType = ExcelPlanModule.TimeItemTypeEnum.NormalTimeItem) And (alist(nCount).TimeItemTFloat = 0)) Then
                 layout3 = Me._planDrawer.TimeItemLayouts.GetFromName(Global.ResourceStrings2.StringResources.StringValue21)
             End If
             barSize = (Me._rowStep * Me._scale)
