@@ -65,7 +65,7 @@ Partial Public Class ExcelPlanDraw
             TimeItemLayout = _timeItemLayouts.GetFromName(_ganttRows(i).TimeItemLayoutName)
             ' Type-0 rows with zero float that have a relation or end on the project end date use
             ' one fixed named layout instead of their own.
-            If _ganttRows.Item(i).TimeItemType = 0 And _ganttRows.Item(i).TimeItemTFloat = 0 And (_ganttRows.Item(i).TimeItemRelation <> "" Or _ganttRows.Item(i).TimeItemEEndTime = _ganttRows.ProjectEndTime) Then
+            If _ganttRows.Item(i).TimeItemType = TimeItemTypeEnum.NormalTimeItem And _ganttRows.Item(i).TimeItemTFloat = 0 And (_ganttRows.Item(i).TimeItemRelation <> "" Or _ganttRows.Item(i).TimeItemEEndTime = _ganttRows.ProjectEndTime) Then
                 TimeItemLayout = _timeItemLayouts.GetFromName(ResourceStrings3.StringTable.Get(2022))
             End If
             ' Bar height is row height less 2, times RowScale, rounded to an integer. Row 15 and
@@ -92,7 +92,7 @@ Partial Public Class ExcelPlanDraw
             Xwidth = GetColumnX(_ganttRows(i).TimeItemEEndTime, startganttcolnum) - Xoffset '画的长度
             ' Types 2 and 3 are drawn as a square as wide as the bar is high, centred on the start
             ' date. A height of 8 moves the left edge 4 points left.
-            If _ganttRows.Item(i).TimeItemType = 2 Or _ganttRows.Item(i).TimeItemType = 3 Then
+            If _ganttRows.Item(i).TimeItemType = TimeItemTypeEnum.Milestone_Start Or _ganttRows.Item(i).TimeItemType = TimeItemTypeEnum.Milestone_End Then
                 Xwidth = RowHeightHalf
                 Xoffset = Xoffset - Xwidth / 2
             End If

@@ -74,7 +74,7 @@ Partial Public Class ExcelPlanDraw
         For j = 0 To _ganttRows.Count - 1
             ' Only top-level items of type 0 widen periods. Nested rows never change column
             ' widths.
-            If _ganttRows(j).TimeItemJibie = 0 And _ganttRows(j).TimeItemType = 0 Then
+            If _ganttRows(j).TimeItemJibie = 0 And _ganttRows(j).TimeItemType = TimeItemTypeEnum.NormalTimeItem Then
                 Me.UpdateItemPeriods(_ganttRows(j))
             End If
         Next

@@ -53,13 +53,13 @@ Public Class TimeItemSet
         ' The type codes are 0, 2, 3 and 4, mapped to four list entries. Any other value leaves
         ' nothing selected.
         Select Case Me.TimeItem.TimeItemType
-            Case 0
+            Case TimeItemTypeEnum.NormalTimeItem
                 Me.ItemTypeCM.SelectedItem = AppInfo.StringResources.StringValue06
-            Case 2
+            Case TimeItemTypeEnum.Milestone_Start
                 Me.ItemTypeCM.SelectedItem = AppInfo.StringResources.StringValue07
-            Case 3
+            Case TimeItemTypeEnum.Milestone_End
                 Me.ItemTypeCM.SelectedItem = AppInfo.StringResources.StringValue08
-            Case 4
+            Case TimeItemTypeEnum.StoneTimeItem
                 Me.ItemTypeCM.SelectedItem = AppInfo.StringResources.StringValue09
         End Select
         For i As Integer = 0 To Me.planDraw.TimeItemLayouts.Count - 1
@@ -370,14 +370,14 @@ Public Class TimeItemSet
         Me.TimeItem.TimeItemCode = Me.CodeTB.Text
         Select Case Me.ItemTypeCM.SelectedItem.ToString
             Case AppInfo.StringResources.StringValue06
-                Me.TimeItem.TimeItemType = 0
+                Me.TimeItem.TimeItemType = TimeItemTypeEnum.NormalTimeItem
                 planDraw.changeworkproperty(0)
             Case AppInfo.StringResources.StringValue07
-                Me.TimeItem.TimeItemType = 2
+                Me.TimeItem.TimeItemType = TimeItemTypeEnum.Milestone_Start
             Case AppInfo.StringResources.StringValue08
-                Me.TimeItem.TimeItemType = 3
+                Me.TimeItem.TimeItemType = TimeItemTypeEnum.Milestone_End
             Case AppInfo.StringResources.StringValue09
-                Me.TimeItem.TimeItemType = 4
+                Me.TimeItem.TimeItemType = TimeItemTypeEnum.StoneTimeItem
                 planDraw.changeworkproperty(1)
         End Select
         '工作性质列表
