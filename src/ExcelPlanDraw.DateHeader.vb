@@ -25,8 +25,8 @@ Partial Public Class ExcelPlanDraw
         _caculatestyle = 0
         ' These are working copies, so the rounding below leaves _startTime and _endTime
         ' unchanged.
-        _projectStartTime = _startTime.AddTicks(0)
-        _endDate = _endTime.AddTicks(0)
+        _projectStartTime = _startTime
+        _endDate = _endTime
         Dim rangeEnd, rangeStart As String
         Dim dayCount, dayIndex, sixHourCols, threeHourCols, hourCols, tenMinuteHours, hourStep, minuteHours, hourIndex As Integer
 

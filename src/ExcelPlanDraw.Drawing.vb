@@ -76,7 +76,7 @@ Partial Public Class ExcelPlanDraw
                         If item.Stop < New DateTime(1900, 1, 1) Then item.Stop = Now
                         ' A stop before the start collapses the task to zero length at its start.
                         If item.Start > item.Stop Then
-                            item.Stop = item.Start.AddTicks(0)
+                            item.Stop = item.Start
                         End If
                     Catch ex As Exception
                     End Try

@@ -33,8 +33,8 @@ Partial Public Class ExcelPlanDraw
       oldcalclevel = _caculatestyle
       _caculatestyle = 0
 
-      _projectStartTime = _startTime.AddTicks(0)
-      _endDate = _endTime.AddTicks(0)
+      _projectStartTime = _startTime
+      _endDate = _endTime
 
       ' Drawing continues after this message. If the adjusted start is still after the adjusted
       ' end, each While below is skipped and kk stays 0.

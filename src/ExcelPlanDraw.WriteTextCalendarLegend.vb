@@ -222,7 +222,7 @@ Partial Public Class ExcelPlanDraw
         ' Swap the dates so that start is always on or before end.
         If _startTime > _endTime Then
             Dim stemp As Date
-            stemp = _endTime.AddTicks(0)
+            stemp = _endTime
             _endTime = _startTime
             _startTime = stemp
         End If

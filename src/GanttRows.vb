@@ -577,29 +577,29 @@
             Case TimeItem.TimeLimitEnum.Early
             Case TimeItem.TimeLimitEnum.Late
             Case TimeItem.TimeLimitEnum.MustStartAt
-                item.TimeItemLStarTime = item.LimitedTime.AddTicks(0)
+                item.TimeItemLStarTime = item.LimitedTime
                 item.TimeItemLEndTime = item.TimeItemLStarTime.AddTicks(item.TimeItemPeriod)
             Case TimeItem.TimeLimitEnum.MustFinishedAt
-                item.TimeItemLEndTime = item.LimitedTime.AddTicks(0)
+                item.TimeItemLEndTime = item.LimitedTime
                 item.TimeItemLStarTime = item.TimeItemLEndTime.Subtract(New TimeSpan(item.TimeItemPeriod))
             Case TimeItem.TimeLimitEnum.MustStartBefore
                 If item.TimeItemLStarTime > item.LimitedTime Then
-                    item.TimeItemLStarTime = item.LimitedTime.AddTicks(0)
+                    item.TimeItemLStarTime = item.LimitedTime
                     item.TimeItemLEndTime = item.TimeItemLStarTime.AddTicks(item.TimeItemPeriod)
                 End If
             Case TimeItem.TimeLimitEnum.MustFinishedBefore
                 If item.TimeItemLEndTime > item.LimitedTime Then
-                    item.TimeItemLEndTime = item.LimitedTime.AddTicks(0)
+                    item.TimeItemLEndTime = item.LimitedTime
                     item.TimeItemLStarTime = item.TimeItemLEndTime.Subtract(New TimeSpan(item.TimeItemPeriod))
                 End If
             Case TimeItem.TimeLimitEnum.NotEarlyStart
                 If item.TimeItemLStarTime < item.LimitedTime Then
-                    item.TimeItemLStarTime = item.LimitedTime.AddTicks(0)
+                    item.TimeItemLStarTime = item.LimitedTime
                     item.TimeItemLEndTime = item.TimeItemLStarTime.AddTicks(item.TimeItemPeriod)
                 End If
             Case TimeItem.TimeLimitEnum.NotEarlyFinished
                 If item.TimeItemLEndTime < item.LimitedTime Then
-                    item.TimeItemLEndTime = item.LimitedTime.AddTicks(0)
+                    item.TimeItemLEndTime = item.LimitedTime
                     item.TimeItemLStarTime = item.TimeItemLEndTime.Subtract(New TimeSpan(item.TimeItemPeriod))
                 End If
         End Select
@@ -617,31 +617,31 @@
             Case TimeItem.TimeLimitEnum.Early
             Case TimeItem.TimeLimitEnum.Late
             Case TimeItem.TimeLimitEnum.MustStartAt
-                item.TimeItemEStarTime = item.LimitedTime.AddTicks(0)
+                item.TimeItemEStarTime = item.LimitedTime
                 item.TimeItemEEndTime = item.TimeItemEStarTime.AddTicks(item.TimeItemPeriod)
             Case TimeItem.TimeLimitEnum.MustFinishedAt
-                item.TimeItemEEndTime = item.LimitedTime.AddTicks(0)
+                item.TimeItemEEndTime = item.LimitedTime
                 item.TimeItemEStarTime = item.TimeItemEEndTime.Subtract(New TimeSpan(item.TimeItemPeriod))
             ' Moves the start back to LimitedTime only when the start is later.
             Case TimeItem.TimeLimitEnum.MustStartBefore
                 If item.TimeItemEStarTime > item.LimitedTime Then
-                    item.TimeItemEStarTime = item.LimitedTime.AddTicks(0)
+                    item.TimeItemEStarTime = item.LimitedTime
                     item.TimeItemEEndTime = item.TimeItemEStarTime.AddTicks(item.TimeItemPeriod)
                 End If
             Case TimeItem.TimeLimitEnum.MustFinishedBefore
                 If item.TimeItemEEndTime > item.LimitedTime Then
-                    item.TimeItemEEndTime = item.LimitedTime.AddTicks(0)
+                    item.TimeItemEEndTime = item.LimitedTime
                     item.TimeItemEStarTime = item.TimeItemEEndTime.Subtract(New TimeSpan(item.TimeItemPeriod))
                 End If
             ' Moves the start forward to LimitedTime only when the start is earlier.
             Case TimeItem.TimeLimitEnum.NotEarlyStart
                 If item.TimeItemEStarTime < item.LimitedTime Then
-                    item.TimeItemEStarTime = item.LimitedTime.AddTicks(0)
+                    item.TimeItemEStarTime = item.LimitedTime
                     item.TimeItemEEndTime = item.TimeItemEStarTime.AddTicks(item.TimeItemPeriod)
                 End If
             Case TimeItem.TimeLimitEnum.NotEarlyFinished
                 If item.TimeItemEEndTime < item.LimitedTime Then
-                    item.TimeItemEEndTime = item.LimitedTime.AddTicks(0)
+                    item.TimeItemEEndTime = item.LimitedTime
                     item.TimeItemEStarTime = item.TimeItemEEndTime.Subtract(New TimeSpan(item.TimeItemPeriod))
                 End If
         End Select

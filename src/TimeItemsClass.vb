@@ -155,7 +155,7 @@ Public Class TimeItem
             ' getter then copies the early start into the field and keeps it, so later changes to
             ' the early start no longer reach this value. The constructor sets the field to Now,
             ' so this only happens after MinValue is assigned explicitly.
-            If Me._TimeItemLStarTime = #12:00:00 AM# Then Me._TimeItemLStarTime = Me._TimeItemEStarTime.AddTicks(0)
+            If Me._TimeItemLStarTime = #12:00:00 AM# Then Me._TimeItemLStarTime = Me._TimeItemEStarTime
             Return Me._TimeItemLStarTime
         End Get
         Set(ByVal value As DateTime)
@@ -167,7 +167,7 @@ Public Class TimeItem
         Get
             ' Same lazy default as the latest start: a MinValue latest end takes the early end
             ' once, and that value stays fixed after the first read.
-            If Me._TimeItemLEndTime = #12:00:00 AM# Then Me._TimeItemLEndTime = Me._TimeItemEEndTime.AddTicks(0)
+            If Me._TimeItemLEndTime = #12:00:00 AM# Then Me._TimeItemLEndTime = Me._TimeItemEEndTime
             Return Me._TimeItemLEndTime
         End Get
         Set(ByVal value As DateTime)
