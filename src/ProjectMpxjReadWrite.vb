@@ -20,7 +20,7 @@ Partial Public Class ProjectMpxjReadWrite
     ''' EnumProjectType value, and the other formats of MSProject, Primavera, PrimaveraNet and
     ''' Powerproject follow SDEF.
     ''' </summary>
-    Public Enum enstojibunaka
+    Public Enum EnumFileFormat
         mpp = EnumProjectType.MSProject
         PrimaveraXer = EnumProjectType.Primavera
         primaveraNet = EnumProjectType.PrimaveraNet
@@ -73,7 +73,7 @@ Partial Public Class ProjectMpxjReadWrite
     Private mpxjfile As net.sf.mpxj.ProjectFile
 
     Private _projectType As EnumProjectType
-    Private mojibunway As enstojibunaka
+    Private _fileFormat As EnumFileFormat
     Private _dataServerType As EnumDataServerType
     Private _primaveraServer As String
     Private _primaverDataBaseName As String
@@ -128,91 +128,91 @@ Partial Public Class ProjectMpxjReadWrite
         Dim susexp As String
         Try
             ' The extension picks the reader only for MSProject, Primavera and Powerproject. An
-            ' extension that matches nothing leaves mojibunway at its previous value.
+            ' extension that matches nothing leaves _fileFormat at its previous value.
             Select Case Me.ProjectType
                 Case EnumProjectType.MSProject
                     susexp = CStr(fianals.GetValue(fianals.Length - 1)).ToLower
                     If susexp = "mpp" Then
-                        mojibunway = enstojibunaka.mpp
+                        _fileFormat = EnumFileFormat.mpp
                     ElseIf susexp = "mpt" Then
-                        mojibunway = enstojibunaka.mpp
+                        _fileFormat = EnumFileFormat.mpp
                     ElseIf susexp = "mpx" Then
-                        mojibunway = enstojibunaka.MPX
+                        _fileFormat = EnumFileFormat.MPX
                     ElseIf susexp = "xml" Then
-                        mojibunway = enstojibunaka.XML
+                        _fileFormat = EnumFileFormat.XML
                     ElseIf susexp = "mpd" Then
-                        mojibunway = enstojibunaka.mpd
+                        _fileFormat = EnumFileFormat.mpd
                     End If
                 Case EnumProjectType.Primavera
                     susexp = CStr(fianals.GetValue(fianals.Length - 1)).ToLower
                     If susexp = "xer" Then
-                        mojibunway = enstojibunaka.PrimaveraXer
+                        _fileFormat = EnumFileFormat.PrimaveraXer
                     ElseIf susexp = "mpt" Then
-                        mojibunway = enstojibunaka.PrimaveraPMdb
+                        _fileFormat = EnumFileFormat.PrimaveraPMdb
                     End If
                 Case EnumProjectType.PrimaveraNet
                     Select Case Me.DataServerType
                         Case EnumDataServerType.MSSQL
-                            mojibunway = enstojibunaka.primaveraNet
+                            _fileFormat = EnumFileFormat.primaveraNet
                         Case EnumDataServerType.ORACLE
-                            mojibunway = enstojibunaka.primaveraNetOracle
+                            _fileFormat = EnumFileFormat.primaveraNetOracle
                     End Select
                 Case EnumProjectType.PrimaveraSqlite
-                    mojibunway = enstojibunaka.ssrcADO
+                    _fileFormat = EnumFileFormat.ssrcADO
                 Case EnumProjectType.Powerproject
                     susexp = CStr(fianals.GetValue(fianals.Length - 1)).ToLower
                     If susexp = "ppw" Then
-                        mojibunway = enstojibunaka.Asta
+                        _fileFormat = EnumFileFormat.Asta
                     ElseIf susexp = "mdb" Then
-                        mojibunway = enstojibunaka.AstaDataBase
+                        _fileFormat = EnumFileFormat.AstaDataBase
                     End If
                 Case EnumProjectType.Planer
-                    mojibunway = enstojibunaka.PlannerXml
+                    _fileFormat = EnumFileFormat.PlannerXml
                 Case EnumProjectType.Phoenix
-                    mojibunway = enstojibunaka.phoenix
+                    _fileFormat = EnumFileFormat.phoenix
                 Case EnumProjectType.Fastrack
-                    mojibunway = enstojibunaka.fastrack
+                    _fileFormat = EnumFileFormat.fastrack
                 Case EnumProjectType.GanttProject
-                    mojibunway = enstojibunaka.GanttProjectXml
+                    _fileFormat = EnumFileFormat.GanttProjectXml
                 Case EnumProjectType.TurboProject
-                    mojibunway = enstojibunaka.TurboProject
+                    _fileFormat = EnumFileFormat.TurboProject
                 Case EnumProjectType.SDEF
-                    mojibunway = enstojibunaka.SDEF
+                    _fileFormat = EnumFileFormat.SDEF
             End Select
-            Select Case mojibunway
-                Case enstojibunaka.mpp
+            Select Case _fileFormat
+                Case EnumFileFormat.mpp
                     readMPPfile()
-                Case enstojibunaka.XML
+                Case EnumFileFormat.XML
                     readXMLfile()
-                Case enstojibunaka.MPX
+                Case EnumFileFormat.MPX
                     readMPXfile()
-                Case enstojibunaka.mpd
+                Case EnumFileFormat.mpd
                     readMPDfile()
-                Case enstojibunaka.PrimaveraXer
+                Case EnumFileFormat.PrimaveraXer
                     ReadPrimaveraFile()
-                Case enstojibunaka.PrimaveraPMdb
+                Case EnumFileFormat.PrimaveraPMdb
                     ReadprimaveraPMdb()
-                Case enstojibunaka.ssrcADO
+                Case EnumFileFormat.ssrcADO
                     ReadprimaveraSSR()
-                Case enstojibunaka.primaveraNet
+                Case EnumFileFormat.primaveraNet
                     ReadprimaveraNet()
-                Case enstojibunaka.primaveraNetOracle
+                Case EnumFileFormat.primaveraNetOracle
                     ReadprimaveraNet()
-                Case enstojibunaka.Asta
+                Case EnumFileFormat.Asta
                     ReadAstadb()
-                Case enstojibunaka.AstaDataBase
+                Case EnumFileFormat.AstaDataBase
                     ReadAstaDataBase()
-                Case enstojibunaka.PlannerXml
+                Case EnumFileFormat.PlannerXml
                     ReadPlannerXML()
-                Case enstojibunaka.phoenix
+                Case EnumFileFormat.phoenix
                     ReadphoexProject()
-                Case enstojibunaka.fastrack
+                Case EnumFileFormat.fastrack
                     ReadFastrackProject()
-                Case enstojibunaka.GanttProjectXml
+                Case EnumFileFormat.GanttProjectXml
                     ReadGanttprojectProject()
-                Case enstojibunaka.TurboProject
+                Case EnumFileFormat.TurboProject
                     ReadTurboProject()
-                Case enstojibunaka.SDEF
+                Case EnumFileFormat.SDEF
             End Select
             ' Any exception from a reader lands in the Catch below, so Writeintoplan is skipped.
             Writeintoplan()
