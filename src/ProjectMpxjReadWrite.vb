@@ -124,30 +124,30 @@ Partial Public Class ProjectMpxjReadWrite
     Public Sub ReadProject()
         ' The extension is the text after the last dot. A name without a dot yields the whole
         ' name.
-        Dim fianals() As String = _filename.Split(".")
-        Dim susexp As String
+        Dim nameParts() As String = _filename.Split(".")
+        Dim extension As String
         Try
             ' The extension picks the reader only for MSProject, Primavera and Powerproject. An
             ' extension that matches nothing leaves _fileFormat at its previous value.
             Select Case Me.ProjectType
                 Case EnumProjectType.MSProject
-                    susexp = CStr(fianals.GetValue(fianals.Length - 1)).ToLower
-                    If susexp = "mpp" Then
+                    extension = CStr(nameParts.GetValue(nameParts.Length - 1)).ToLower
+                    If extension = "mpp" Then
                         _fileFormat = EnumFileFormat.mpp
-                    ElseIf susexp = "mpt" Then
+                    ElseIf extension = "mpt" Then
                         _fileFormat = EnumFileFormat.mpp
-                    ElseIf susexp = "mpx" Then
+                    ElseIf extension = "mpx" Then
                         _fileFormat = EnumFileFormat.MPX
-                    ElseIf susexp = "xml" Then
+                    ElseIf extension = "xml" Then
                         _fileFormat = EnumFileFormat.XML
-                    ElseIf susexp = "mpd" Then
+                    ElseIf extension = "mpd" Then
                         _fileFormat = EnumFileFormat.mpd
                     End If
                 Case EnumProjectType.Primavera
-                    susexp = CStr(fianals.GetValue(fianals.Length - 1)).ToLower
-                    If susexp = "xer" Then
+                    extension = CStr(nameParts.GetValue(nameParts.Length - 1)).ToLower
+                    If extension = "xer" Then
                         _fileFormat = EnumFileFormat.PrimaveraXer
-                    ElseIf susexp = "mpt" Then
+                    ElseIf extension = "mpt" Then
                         _fileFormat = EnumFileFormat.PrimaveraPMdb
                     End If
                 Case EnumProjectType.PrimaveraNet
@@ -160,10 +160,10 @@ Partial Public Class ProjectMpxjReadWrite
                 Case EnumProjectType.PrimaveraSqlite
                     _fileFormat = EnumFileFormat.ssrcADO
                 Case EnumProjectType.Powerproject
-                    susexp = CStr(fianals.GetValue(fianals.Length - 1)).ToLower
-                    If susexp = "ppw" Then
+                    extension = CStr(nameParts.GetValue(nameParts.Length - 1)).ToLower
+                    If extension = "ppw" Then
                         _fileFormat = EnumFileFormat.Asta
-                    ElseIf susexp = "mdb" Then
+                    ElseIf extension = "mdb" Then
                         _fileFormat = EnumFileFormat.AstaDataBase
                     End If
                 Case EnumProjectType.Planer
