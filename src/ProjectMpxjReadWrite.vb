@@ -80,7 +80,7 @@ Partial Public Class ProjectMpxjReadWrite
     Private _primaveraUser As String
     Private _primaveraPass As String
     Public selectedProjectID As Integer
-    Private bFeiGongwak As Boolean = True
+    Private bAlwaysResourceAllocation As Boolean = True
     Private bTaskAsFinishPercent As Boolean = False
     ''' <summary>
     ''' This name is shared by createdalender, which creates the calendar, and settaskvalue, which
@@ -100,12 +100,12 @@ Partial Public Class ProjectMpxjReadWrite
         planOwner = ownerplan
         _filename = FileName
         Try
-            Rw_inifile_get()
+            ReadIniFile()
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
     End Sub
-    Private Sub Rw_inifile_get()
+    Private Sub ReadIniFile()
         ' The ini file is read from the add-in folder. If it is missing, both flags keep their
         ' field defaults.
         Dim file As System.IO.FileInfo = New System.IO.FileInfo(ExcelPlanModule.ExcelAddinPath + "mpxj.ini") ' <---------------- The INI File Name.
@@ -116,7 +116,7 @@ Partial Public Class ProjectMpxjReadWrite
                 objReader.Close()
             End Using
             ' Any value other than exactly "false", including a missing key, keeps this True.
-            bFeiGongwak = IIf(ini.GetValue("mpxjreadwrite", "always_Resource_Allocation") = "false", False, True)
+            bAlwaysResourceAllocation = IIf(ini.GetValue("mpxjreadwrite", "always_Resource_Allocation") = "false", False, True)
             ' Only exactly "true" turns this on.
             bTaskAsFinishPercent = IIf(ini.GetValue("mpxjreadwrite", "Task_As_Finish_Percent") = "true", True, False)
         End If
@@ -231,7 +231,7 @@ Partial Public Class ProjectMpxjReadWrite
             do_outlinelevl(plane)
             ' Links are built only while always_Resource_Allocation is not exactly "false".
             ' Without them, every TimeItemRelation string stays empty.
-            If bFeiGongwak Then
+            If bAlwaysResourceAllocation Then
                 createGanttbar()
             End If
             addlinkitem()
