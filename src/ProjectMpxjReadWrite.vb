@@ -50,7 +50,7 @@ Partial Public Class ProjectMpxjReadWrite
     Private planOwner As ExcelPlanDraw
     Private _filename As String
     Private mppReader As net.sf.mpxj.mpp.MPPReader
-    Private MXPreader As net.sf.mpxj.mpx.MPXReader
+    Private MPXreader As net.sf.mpxj.mpx.MPXReader
     Private XMLreader As net.sf.mpxj.mspdi.MSPDIReader
     Private MPDReader As net.sf.mpxj.mpd.MPDDatabaseReader
     Private PlannerReader As net.sf.mpxj.planner.PlannerReader
@@ -59,11 +59,11 @@ Partial Public Class ProjectMpxjReadWrite
     Private PrimaveraPMReader As net.sf.mpxj.primavera.PrimaveraPMFileReader
     Private AstaReader As net.sf.mpxj.asta.AstaFileReader
     Private AstaDatabaseReader As net.sf.mpxj.asta.AstaDatabaseReader
-    Private phoexReader As net.sf.mpxj.phoenix.PhoenixReader
+    Private phoenixReader As net.sf.mpxj.phoenix.PhoenixReader
     Private fastrackReader As net.sf.mpxj.fasttrack.FastTrackReader
     Private GanttprojectReader As net.sf.mpxj.ganttproject.GanttProjectReader
     Private TurboProjectReader As net.sf.mpxj.turboproject.TurboProjectReader
-    Private MXPwriter As net.sf.mpxj.mpx.MPXWriter
+    Private MPXwriter As net.sf.mpxj.mpx.MPXWriter
     Private MSPDIwriter As net.sf.mpxj.mspdi.MSPDIWriter
     Private PrimaveraPMwriter As net.sf.mpxj.primavera.PrimaveraPMFileWriter
     Private PlannerWriter As net.sf.mpxj.planner.PlannerWriter
@@ -205,7 +205,7 @@ Partial Public Class ProjectMpxjReadWrite
                 Case EnumFileFormat.PlannerXml
                     ReadPlannerXML()
                 Case EnumFileFormat.phoenix
-                    ReadphoexProject()
+                    ReadPhoenixProject()
                 Case EnumFileFormat.fastrack
                     ReadFastrackProject()
                 Case EnumFileFormat.GanttProjectXml
@@ -250,8 +250,8 @@ Partial Public Class ProjectMpxjReadWrite
         plane = mpxjfile.getAllTasks()
     End Sub
     Private Sub readMPXfile()
-        MXPreader = New net.sf.mpxj.mpx.MPXReader
-        mpxjfile = MXPreader.read(_filename)
+        MPXreader = New net.sf.mpxj.mpx.MPXReader
+        mpxjfile = MPXreader.read(_filename)
         plane = mpxjfile.getAllTasks()
     End Sub
     Private Sub readXMLfile()
@@ -339,9 +339,9 @@ Partial Public Class ProjectMpxjReadWrite
         mpxjfile = PlannerReader.read(_filename)
         plane = mpxjfile.getAllTasks
     End Sub
-    Private Sub ReadphoexProject()
-        phoexReader = New net.sf.mpxj.phoenix.PhoenixReader
-        mpxjfile = phoexReader.read(_filename)
+    Private Sub ReadPhoenixProject()
+        phoenixReader = New net.sf.mpxj.phoenix.PhoenixReader
+        mpxjfile = phoenixReader.read(_filename)
         plane = mpxjfile.getAllTasks
     End Sub
     Private Sub ReadFastrackProject()
@@ -696,12 +696,12 @@ Partial Public Class ProjectMpxjReadWrite
     ''' Each export builds a new ProjectFile from the Gantt rows and writes it to _filename.
     ''' </summary>
     Public Sub WriteMPXProject()
-        MXPwriter = New net.sf.mpxj.mpx.MPXWriter
+        MPXwriter = New net.sf.mpxj.mpx.MPXWriter
         mppReader = New net.sf.mpxj.mpp.MPPReader
         mpxjfile = New net.sf.mpxj.ProjectFile
         pepairproject()
-        MXPwriter.setUseLocaleDefaults(True)
-        MXPwriter.write(mpxjfile, _filename)
+        MPXwriter.setUseLocaleDefaults(True)
+        MPXwriter.write(mpxjfile, _filename)
     End Sub
     Public Sub WriteXMLProject()
         MSPDIwriter = New net.sf.mpxj.mspdi.MSPDIWriter
