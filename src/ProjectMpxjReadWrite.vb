@@ -199,7 +199,7 @@ Partial Public Class ProjectMpxjReadWrite
                 Case EnumFileFormat.primaveraNetOracle
                     ReadprimaveraNet()
                 Case EnumFileFormat.Asta
-                    ReadAstadb()
+                    ReadAstaFile()
                 Case EnumFileFormat.AstaDataBase
                     ReadAstaDataBase()
                 Case EnumFileFormat.PlannerXml
@@ -324,7 +324,7 @@ Partial Public Class ProjectMpxjReadWrite
             End If
         End Try
     End Sub
-    Private Sub ReadAstadb()
+    Private Sub ReadAstaFile()
         AstaReader = New net.sf.mpxj.asta.AstaFileReader()
         mpxjfile = AstaReader.read(_filename)
         plane = mpxjfile.getAllTasks
