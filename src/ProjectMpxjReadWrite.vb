@@ -228,7 +228,7 @@ Partial Public Class ProjectMpxjReadWrite
     Private Sub Writeintoplan()
         Try
             setbaondarylink()
-            do_outlinelevl(plane)
+            AddRowsByOutline(plane)
             ' Links are built only while always_Resource_Allocation is not exactly "false".
             ' Without them, every TimeItemRelation string stays empty.
             If bAlwaysResourceAllocation Then
@@ -364,38 +364,38 @@ Partial Public Class ProjectMpxjReadWrite
     ''' starts only from level-1 tasks and walks their children, so rows are added depth-first with
     ''' each parent before its children. Tasks at level 0 or with no level are not added as roots.
     ''' </summary>
-    Private Sub do_outlinelevl(aa As java.util.List)
+    Private Sub AddRowsByOutline(tasks As java.util.List)
         Dim i As Integer = 0
-        Dim exproject As TimeItem
+        Dim row As TimeItem
 
-        For i = 0 To aa.size - 1
-            If Not CType(aa.[get](i), net.sf.mpxj.Task).getOutlineLevel() Is Nothing Then
-                maxtask = Math.Max(maxtask, CType(aa.[get](i), net.sf.mpxj.Task).getOutlineLevel().intValue())
+        For i = 0 To tasks.size - 1
+            If Not CType(tasks.[get](i), net.sf.mpxj.Task).getOutlineLevel() Is Nothing Then
+                maxtask = Math.Max(maxtask, CType(tasks.[get](i), net.sf.mpxj.Task).getOutlineLevel().intValue())
             End If
         Next
 
 
-        For i = 0 To aa.size - 1
-            If Not CType(aa.[get](i), net.sf.mpxj.Task).getOutlineLevel() Is Nothing Then
-                If CType(aa.[get](i), net.sf.mpxj.Task).getOutlineLevel().intValue() = 1 Then
-                    exproject = creatgantttimeitem(CType(aa.[get](i), net.sf.mpxj.Task))
-                    planOwner.ExcelGanttRows.Add(exproject)
-                    If CType(aa.[get](i), net.sf.mpxj.Task).getChildTasks().size > 0 Then
+        For i = 0 To tasks.size - 1
+            If Not CType(tasks.[get](i), net.sf.mpxj.Task).getOutlineLevel() Is Nothing Then
+                If CType(tasks.[get](i), net.sf.mpxj.Task).getOutlineLevel().intValue() = 1 Then
+                    row = CreateTimeItem(CType(tasks.[get](i), net.sf.mpxj.Task))
+                    planOwner.ExcelGanttRows.Add(row)
+                    If CType(tasks.[get](i), net.sf.mpxj.Task).getChildTasks().size > 0 Then
                         ' Summary rows count levels up from the bottom. For example, if maxtask is
                         ' 3, a level-1 summary gets 2, a level-2 summary gets 1, and every leaf
                         ' gets 0.
-                        exproject.TimeItemJibie = maxtask - CType(aa.[get](i), net.sf.mpxj.Task).getOutlineLevel().intValue()
-                        exproject.TimeItemType = ExcelPlanModule.TimeItemTypeEnum.NormalTimeItem
+                        row.TimeItemJibie = maxtask - CType(tasks.[get](i), net.sf.mpxj.Task).getOutlineLevel().intValue()
+                        row.TimeItemType = ExcelPlanModule.TimeItemTypeEnum.NormalTimeItem
                         If planOwner.TimeItemLayouts.Count >= 3 Then
-                            exproject.TimeItemLayoutName = planOwner.TimeItemLayouts(2)._name
+                            row.TimeItemLayoutName = planOwner.TimeItemLayouts(2)._name
                         End If
-                        ' Name and code are set again here because creatgantttimeitem returns
+                        ' Name and code are set again here because CreateTimeItem returns
                         ' before setting them when a task has no start date.
-                        exproject.TimeItemCode = IIf(Not CType(aa.[get](i), net.sf.mpxj.Task).getText(1) Is Nothing, CType(aa.[get](i), net.sf.mpxj.Task).getText(1), CType(aa.[get](i), net.sf.mpxj.Task).getWBS())
-                        exproject.TimeItemName = CType(aa.[get](i), net.sf.mpxj.Task).getName()
-                        do_task_level(CType(aa.[get](i), net.sf.mpxj.Task).getChildTasks())
+                        row.TimeItemCode = IIf(Not CType(tasks.[get](i), net.sf.mpxj.Task).getText(1) Is Nothing, CType(tasks.[get](i), net.sf.mpxj.Task).getText(1), CType(tasks.[get](i), net.sf.mpxj.Task).getWBS())
+                        row.TimeItemName = CType(tasks.[get](i), net.sf.mpxj.Task).getName()
+                        AddChildRows(CType(tasks.[get](i), net.sf.mpxj.Task).getChildTasks())
                     Else
-                        exproject.TimeItemJibie = 0
+                        row.TimeItemJibie = 0
                     End If
                 End If
             End If
@@ -405,25 +405,25 @@ Partial Public Class ProjectMpxjReadWrite
     ''' Recursive step for child lists. It gives the same rules as the top-level pass: leaves get 0,
     ''' summaries get maxtask minus their outline level.
     ''' </summary>
-    Private Sub do_task_level(aa As java.util.List)
+    Private Sub AddChildRows(tasks As java.util.List)
         Dim i As Integer = 0
-        Dim exproject As TimeItem
-        For i = 0 To aa.size - 1
-            exproject = creatgantttimeitem(CType(aa.[get](i), net.sf.mpxj.Task))
-            planOwner.ExcelGanttRows.Add(exproject)
+        Dim row As TimeItem
+        For i = 0 To tasks.size - 1
+            row = CreateTimeItem(CType(tasks.[get](i), net.sf.mpxj.Task))
+            planOwner.ExcelGanttRows.Add(row)
 
-            If CType(aa.[get](i), net.sf.mpxj.Task).getChildTasks().size = 0 Then
-                exproject.TimeItemJibie = 0
+            If CType(tasks.[get](i), net.sf.mpxj.Task).getChildTasks().size = 0 Then
+                row.TimeItemJibie = 0
             Else
-                exproject.TimeItemJibie = maxtask - CType(aa.[get](i), net.sf.mpxj.Task).getOutlineLevel().intValue()
-                exproject.TimeItemType = ExcelPlanModule.TimeItemTypeEnum.NormalTimeItem
+                row.TimeItemJibie = maxtask - CType(tasks.[get](i), net.sf.mpxj.Task).getOutlineLevel().intValue()
+                row.TimeItemType = ExcelPlanModule.TimeItemTypeEnum.NormalTimeItem
                 If planOwner.TimeItemLayouts.Count >= 3 Then
-                    exproject.TimeItemLayoutName = planOwner.TimeItemLayouts(2)._name
+                    row.TimeItemLayoutName = planOwner.TimeItemLayouts(2)._name
                 End If
-                exproject.TimeItemCode = IIf(Not CType(aa.[get](i), net.sf.mpxj.Task).getText(1) Is Nothing, CType(aa.[get](i), net.sf.mpxj.Task).getText(1), CType(aa.[get](i), net.sf.mpxj.Task).getWBS())
-                exproject.TimeItemName = CType(aa.[get](i), net.sf.mpxj.Task).getName()
+                row.TimeItemCode = IIf(Not CType(tasks.[get](i), net.sf.mpxj.Task).getText(1) Is Nothing, CType(tasks.[get](i), net.sf.mpxj.Task).getText(1), CType(tasks.[get](i), net.sf.mpxj.Task).getWBS())
+                row.TimeItemName = CType(tasks.[get](i), net.sf.mpxj.Task).getName()
 
-                do_task_level(CType(aa.[get](i), net.sf.mpxj.Task).getChildTasks())
+                AddChildRows(CType(tasks.[get](i), net.sf.mpxj.Task).getChildTasks())
             End If
         Next
     End Sub
@@ -434,7 +434,7 @@ Partial Public Class ProjectMpxjReadWrite
     ''' predecessors, link codes, lags in ticks and the baseline duration in hours for
     ''' createGanttbar.
     ''' </summary>
-    Private Function creatgantttimeitem(aa As net.sf.mpxj.Task) As TimeItem
+    Private Function CreateTimeItem(task As net.sf.mpxj.Task) As TimeItem
         Dim i As Integer
         Dim newTimeItem As New TimeItem(Nothing)
         Dim obj As New TaskLinkData
@@ -446,31 +446,31 @@ Partial Public Class ProjectMpxjReadWrite
         obj.BaselineDurations = New ArrayList()
         ' A task without a start still gets a TaskLinkData, so later casts of UserReference work.
         ' Its UniqueId stays 0, and it has no name or dates.
-        If aa.getStart Is Nothing Then
+        If task.getStart Is Nothing Then
             newTimeItem.UserReference = obj
             Return newTimeItem
         End If
         Try
-            newTimeItem.TimeItemName = aa.getName()
-            newTimeItem.TimeItemCode = IIf(Not aa.getText(1) Is Nothing, aa.getText(1), aa.getWBS())
+            newTimeItem.TimeItemName = task.getName()
+            newTimeItem.TimeItemCode = IIf(Not task.getText(1) Is Nothing, task.getText(1), task.getWBS())
         Catch ex As Exception
 
         End Try
 
-        If Not aa.getStart Is Nothing Then
-            newTimeItem.TimeItemEStarTime = datetimce4ms(aa.getStart)
+        If Not task.getStart Is Nothing Then
+            newTimeItem.TimeItemEStarTime = datetimce4ms(task.getStart)
         Else
             newTimeItem.TimeItemEStarTime = Date.Now
         End If
-        If Not aa.getFinish Is Nothing Then
-            newTimeItem.TimeItemEEndTime = datetimce4ms(aa.getFinish)
+        If Not task.getFinish Is Nothing Then
+            newTimeItem.TimeItemEEndTime = datetimce4ms(task.getFinish)
         Else
             newTimeItem.TimeItemEEndTime = Date.Now
         End If
-        If Not aa.getPercentageComplete Is Nothing Then
+        If Not task.getPercentageComplete Is Nothing Then
             ' MPXJ gives percent from 0 to 100, and the plan stores a fraction, so 75 becomes
             ' 0.75.
-            newTimeItem.FinishPercentage = aa.getPercentageComplete().floatValue() / 100
+            newTimeItem.FinishPercentage = task.getPercentageComplete().floatValue() / 100
         End If
         ' Clamps a finish before the start so the period below is never negative.
         If newTimeItem.TimeItemEEndTime < newTimeItem.TimeItemEStarTime Then
@@ -484,45 +484,45 @@ Partial Public Class ProjectMpxjReadWrite
         ' The period is in .NET ticks of 100 ns. For example, a one-day span is 864,000,000,000
         ' ticks.
         newTimeItem.TimeItemPeriod = (newTimeItem.TimeItemEEndTime.Subtract(newTimeItem.TimeItemEStarTime)).Ticks
-        If aa.getMilestone Then
+        If task.getMilestone Then
             newTimeItem.TimeItemType = ExcelPlanModule.TimeItemTypeEnum.Milestone_Start
             newTimeItem.TimeItemLayoutName = planOwner.TimeItemLayouts(3)._name
         End If
         ' MPXJ constraint types are shared instances, so Is compares them. A type that matches
         ' none of these leaves TimeItemLimitType at its default.
-        If aa.getConstraintType Is net.sf.mpxj.ConstraintType.AS_SOON_AS_POSSIBLE Then
+        If task.getConstraintType Is net.sf.mpxj.ConstraintType.AS_SOON_AS_POSSIBLE Then
             newTimeItem.TimeItemLimitType = TimeItem.TimeLimitEnum.Early
         End If
-        If aa.getConstraintType Is net.sf.mpxj.ConstraintType.AS_LATE_AS_POSSIBLE Then
+        If task.getConstraintType Is net.sf.mpxj.ConstraintType.AS_LATE_AS_POSSIBLE Then
             newTimeItem.TimeItemLimitType = TimeItem.TimeLimitEnum.Late
         End If
-        If aa.getConstraintType Is net.sf.mpxj.ConstraintType.FINISH_NO_EARLIER_THAN Then
+        If task.getConstraintType Is net.sf.mpxj.ConstraintType.FINISH_NO_EARLIER_THAN Then
             newTimeItem.TimeItemLimitType = TimeItem.TimeLimitEnum.NotEarlyFinished
         End If
-        If aa.getConstraintType Is net.sf.mpxj.ConstraintType.FINISH_NO_LATER_THAN Then
+        If task.getConstraintType Is net.sf.mpxj.ConstraintType.FINISH_NO_LATER_THAN Then
             newTimeItem.TimeItemLimitType = TimeItem.TimeLimitEnum.MustFinishedBefore
         End If
-        If aa.getConstraintType Is net.sf.mpxj.ConstraintType.MUST_FINISH_ON Then
+        If task.getConstraintType Is net.sf.mpxj.ConstraintType.MUST_FINISH_ON Then
             newTimeItem.TimeItemLimitType = TimeItem.TimeLimitEnum.MustFinishedAt
         End If
-        If aa.getConstraintType Is net.sf.mpxj.ConstraintType.MUST_START_ON Then
+        If task.getConstraintType Is net.sf.mpxj.ConstraintType.MUST_START_ON Then
             newTimeItem.TimeItemLimitType = TimeItem.TimeLimitEnum.MustStartAt
         End If
-        If aa.getConstraintType Is net.sf.mpxj.ConstraintType.START_NO_EARLIER_THAN Then
+        If task.getConstraintType Is net.sf.mpxj.ConstraintType.START_NO_EARLIER_THAN Then
             newTimeItem.TimeItemLimitType = TimeItem.TimeLimitEnum.NotEarlyStart
         End If
-        If aa.getConstraintType Is net.sf.mpxj.ConstraintType.START_NO_LATER_THAN Then
+        If task.getConstraintType Is net.sf.mpxj.ConstraintType.START_NO_LATER_THAN Then
             newTimeItem.TimeItemLimitType = TimeItem.TimeLimitEnum.MustStartBefore
         End If
         ' A missing constraint date falls back to the current time.
-        If Not aa.getConstraintDate Is Nothing Then
-            newTimeItem.LimitedTime = datetimce4ms(aa.getConstraintDate)
+        If Not task.getConstraintDate Is Nothing Then
+            newTimeItem.LimitedTime = datetimce4ms(task.getConstraintDate)
         Else
             newTimeItem.LimitedTime = Date.Now
         End If
 
-        Dim ass As java.util.List = aa.getPredecessors
-        obj.UniqueId = aa.getUniqueID.intValue
+        Dim ass As java.util.List = task.getPredecessors
+        obj.UniqueId = task.getUniqueID.intValue
         If Not ass Is Nothing Then
             For i = 0 To ass.size - 1
                 ' Only predecessors with no child tasks are kept, so links to summary tasks are
@@ -563,17 +563,17 @@ Partial Public Class ProjectMpxjReadWrite
                 End If
             Next
         End If
-        If Not aa.getBaselineDuration Is Nothing Then
+        If Not task.getBaselineDuration Is Nothing Then
             ' Takes the last character of the duration's text as its unit.
-            Dim houzhui As String = Mid(aa.getBaselineDuration().toString(), aa.getBaselineDuration().toString().Length, 1)
+            Dim houzhui As String = Mid(task.getBaselineDuration().toString(), task.getBaselineDuration().toString().Length, 1)
             If houzhui = "d" Then
                 ' Baseline durations are stored in hours. With 480 minutes per day, 3 d becomes 3
                 ' × 8 = 24 h, and 450 minutes per day gives 7.5 h per day.
-                obj.BaselineDurations.Add(CSng(aa.getBaselineDuration().getDuration() * (mpxjfile.getProjectProperties().getMinutesPerDay().intValue / 60)))
+                obj.BaselineDurations.Add(CSng(task.getBaselineDuration().getDuration() * (mpxjfile.getProjectProperties().getMinutesPerDay().intValue / 60)))
             ElseIf houzhui = "h" Then
-                obj.BaselineDurations.Add(CSng(aa.getBaselineDuration().getDuration()))
+                obj.BaselineDurations.Add(CSng(task.getBaselineDuration().getDuration()))
             ElseIf houzhui = "m" Then
-                obj.BaselineDurations.Add(CSng(aa.getBaselineDuration().getDuration() / 60))
+                obj.BaselineDurations.Add(CSng(task.getBaselineDuration().getDuration() / 60))
             Else
                 obj.BaselineDurations.Add(1)
             End If
@@ -583,7 +583,7 @@ Partial Public Class ProjectMpxjReadWrite
     End Function
     ''' <summary>
     ''' Turns the predecessor IDs stored on each row into TimeItemRelation links. Every row must
-    ''' carry a TaskLinkData, as rows from creatgantttimeitem do.
+    ''' carry a TaskLinkData, as rows from CreateTimeItem do.
     ''' </summary>
     Private Sub createGanttbar()
         Dim i, j, n As Integer
@@ -740,7 +740,7 @@ Partial Public Class ProjectMpxjReadWrite
     ''' Rebuilds the MPXJ task tree from each row's TimeItemJibie. Slot k of mpxjtask holds the most
     ''' recent task at level k. Rows at MaxClass become top-level tasks, and other rows become
     ''' children of the latest task one level up. Rows must arrive parent before children, which is
-    ''' the order do_outlinelevl produces.
+    ''' the order AddRowsByOutline produces.
     ''' </summary>
     Private Sub pepairproject()
         Dim i, e As Integer
