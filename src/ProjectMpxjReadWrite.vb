@@ -437,17 +437,17 @@ Partial Public Class ProjectMpxjReadWrite
     Private Function CreateTimeItem(task As net.sf.mpxj.Task) As TimeItem
         Dim i As Integer
         Dim newTimeItem As New TimeItem(Nothing)
-        Dim obj As New TaskLinkData
-        obj.Predecessors = New ArrayList()
-        obj.LinkTypes = New ArrayList()
-        obj.LagValues = New ArrayList()
-        obj.SpareValues = New ArrayList()
-        obj.ReservedValues = New ArrayList()
-        obj.BaselineDurations = New ArrayList()
+        Dim linkData As New TaskLinkData
+        linkData.Predecessors = New ArrayList()
+        linkData.LinkTypes = New ArrayList()
+        linkData.LagValues = New ArrayList()
+        linkData.SpareValues = New ArrayList()
+        linkData.ReservedValues = New ArrayList()
+        linkData.BaselineDurations = New ArrayList()
         ' A task without a start still gets a TaskLinkData, so later casts of UserReference work.
         ' Its UniqueId stays 0, and it has no name or dates.
         If task.getStart Is Nothing Then
-            newTimeItem.UserReference = obj
+            newTimeItem.UserReference = linkData
             Return newTimeItem
         End If
         Try
@@ -521,44 +521,44 @@ Partial Public Class ProjectMpxjReadWrite
             newTimeItem.LimitedTime = Date.Now
         End If
 
-        Dim ass As java.util.List = task.getPredecessors
-        obj.UniqueId = task.getUniqueID.intValue
-        If Not ass Is Nothing Then
-            For i = 0 To ass.size - 1
+        Dim predecessors As java.util.List = task.getPredecessors
+        linkData.UniqueId = task.getUniqueID.intValue
+        If Not predecessors Is Nothing Then
+            For i = 0 To predecessors.size - 1
                 ' Only predecessors with no child tasks are kept, so links to summary tasks are
                 ' dropped. Predecessors, LagValues and LinkTypes are read back by the same index j
                 ' in createGanttbar.
-                If CType(ass.[get](i), net.sf.mpxj.Relation).getTargetTask.getChildTasks().size() = 0 Then
-                    obj.Predecessors.Add(CType(ass.[get](i), net.sf.mpxj.Relation).getTargetTask().getUniqueID().intValue())
+                If CType(predecessors.[get](i), net.sf.mpxj.Relation).getTargetTask.getChildTasks().size() = 0 Then
+                    linkData.Predecessors.Add(CType(predecessors.[get](i), net.sf.mpxj.Relation).getTargetTask().getUniqueID().intValue())
                     ' The lag unit is matched by its text form. Units other than h, d and m give a
                     ' lag of 0.
-                    Select Case CType(ass.[get](i), net.sf.mpxj.Relation).getLag.getUnits().toString()
+                    Select Case CType(predecessors.[get](i), net.sf.mpxj.Relation).getLag.getUnits().toString()
                         Case "h"
                             ' 36,000,000,000 ticks make one hour, so a 2 h lag becomes
                             ' 72,000,000,000 ticks.
-                            obj.LagValues.Add(CType(ass.[get](i), net.sf.mpxj.Relation).getLag.getDuration * 36000000000.0)
+                            linkData.LagValues.Add(CType(predecessors.[get](i), net.sf.mpxj.Relation).getLag.getDuration * 36000000000.0)
                         Case "d"
                             ' Days go through the project's minutes per day. With 480 minutes per
                             ' day, a 1 d lag is 480 × 600,000,000 = 288,000,000,000 ticks.
-                            obj.LagValues.Add(CType(ass.[get](i), net.sf.mpxj.Relation).getLag.getDuration * mpxjfile.getProjectProperties().getMinutesPerDay().intValue * 600000000.0)
+                            linkData.LagValues.Add(CType(predecessors.[get](i), net.sf.mpxj.Relation).getLag.getDuration * mpxjfile.getProjectProperties().getMinutesPerDay().intValue * 600000000.0)
                         Case "m"
-                            obj.LagValues.Add(CType(ass.[get](i), net.sf.mpxj.Relation).getLag.getDuration * 600000000.0)
+                            linkData.LagValues.Add(CType(predecessors.[get](i), net.sf.mpxj.Relation).getLag.getDuration * 600000000.0)
                         Case Else
-                            obj.LagValues.Add(0)
+                            linkData.LagValues.Add(0)
                     End Select
                     ' The codes 0 to 3 are cast straight to TimeItemLinkStyle in createGanttbar,
                     ' so this order must match that enum: SS 0, SF 1, FS 2, FF 3.
-                    If CType(ass.[get](i), net.sf.mpxj.Relation).getType Is net.sf.mpxj.RelationType.START_START Then
-                        obj.LinkTypes.Add(0)
+                    If CType(predecessors.[get](i), net.sf.mpxj.Relation).getType Is net.sf.mpxj.RelationType.START_START Then
+                        linkData.LinkTypes.Add(0)
                     End If
-                    If CType(ass.[get](i), net.sf.mpxj.Relation).getType Is net.sf.mpxj.RelationType.START_FINISH Then
-                        obj.LinkTypes.Add(1)
+                    If CType(predecessors.[get](i), net.sf.mpxj.Relation).getType Is net.sf.mpxj.RelationType.START_FINISH Then
+                        linkData.LinkTypes.Add(1)
                     End If
-                    If CType(ass.[get](i), net.sf.mpxj.Relation).getType Is net.sf.mpxj.RelationType.FINISH_START Then
-                        obj.LinkTypes.Add(2)
+                    If CType(predecessors.[get](i), net.sf.mpxj.Relation).getType Is net.sf.mpxj.RelationType.FINISH_START Then
+                        linkData.LinkTypes.Add(2)
                     End If
-                    If CType(ass.[get](i), net.sf.mpxj.Relation).getType Is net.sf.mpxj.RelationType.FINISH_FINISH Then
-                        obj.LinkTypes.Add(3)
+                    If CType(predecessors.[get](i), net.sf.mpxj.Relation).getType Is net.sf.mpxj.RelationType.FINISH_FINISH Then
+                        linkData.LinkTypes.Add(3)
                     End If
                 End If
             Next
@@ -569,16 +569,16 @@ Partial Public Class ProjectMpxjReadWrite
             If houzhui = "d" Then
                 ' Baseline durations are stored in hours. With 480 minutes per day, 3 d becomes 3
                 ' × 8 = 24 h, and 450 minutes per day gives 7.5 h per day.
-                obj.BaselineDurations.Add(CSng(task.getBaselineDuration().getDuration() * (mpxjfile.getProjectProperties().getMinutesPerDay().intValue / 60)))
+                linkData.BaselineDurations.Add(CSng(task.getBaselineDuration().getDuration() * (mpxjfile.getProjectProperties().getMinutesPerDay().intValue / 60)))
             ElseIf houzhui = "h" Then
-                obj.BaselineDurations.Add(CSng(task.getBaselineDuration().getDuration()))
+                linkData.BaselineDurations.Add(CSng(task.getBaselineDuration().getDuration()))
             ElseIf houzhui = "m" Then
-                obj.BaselineDurations.Add(CSng(task.getBaselineDuration().getDuration() / 60))
+                linkData.BaselineDurations.Add(CSng(task.getBaselineDuration().getDuration() / 60))
             Else
-                obj.BaselineDurations.Add(1)
+                linkData.BaselineDurations.Add(1)
             End If
         End If
-        newTimeItem.UserReference = obj
+        newTimeItem.UserReference = linkData
         Return newTimeItem
     End Function
     ''' <summary>
