@@ -222,8 +222,8 @@ Partial Public Class ProjectMpxjReadWrite
 
     End Sub
     ''' <summary>
-    ''' The order matters. Rows must exist before createGanttbar scans them for predecessors, and
-    ''' finishpercentical needs both rows and links to build keys and relation text.
+    ''' The order matters. Rows must exist before CreateTimeItemLinks scans them for predecessors, and
+    ''' WriteRowKeysAndRelations needs both rows and links to build keys and relation text.
     ''' </summary>
     Private Sub Writeintoplan()
         Try
@@ -232,10 +232,10 @@ Partial Public Class ProjectMpxjReadWrite
             ' Links are built only while always_Resource_Allocation is not exactly "false".
             ' Without them, every TimeItemRelation string stays empty.
             If bAlwaysResourceAllocation Then
-                createGanttbar()
+                CreateTimeItemLinks()
             End If
             addlinkitem()
-            finishpercentical()
+            WriteRowKeysAndRelations()
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.OkOnly, "Writeintoplan")
         End Try
@@ -432,7 +432,7 @@ Partial Public Class ProjectMpxjReadWrite
     ''' <summary>
     ''' Converts one MPXJ task into a TimeItem. Its TaskLinkData keeps the unique ID, leaf
     ''' predecessors, link codes, lags in ticks and the baseline duration in hours for
-    ''' createGanttbar.
+    ''' CreateTimeItemLinks.
     ''' </summary>
     Private Function CreateTimeItem(task As net.sf.mpxj.Task) As TimeItem
         Dim i As Integer
@@ -527,7 +527,7 @@ Partial Public Class ProjectMpxjReadWrite
             For i = 0 To predecessors.size - 1
                 ' Only predecessors with no child tasks are kept, so links to summary tasks are
                 ' dropped. Predecessors, LagValues and LinkTypes are read back by the same index j
-                ' in createGanttbar.
+                ' in CreateTimeItemLinks.
                 If CType(predecessors.[get](i), net.sf.mpxj.Relation).getTargetTask.getChildTasks().size() = 0 Then
                     linkData.Predecessors.Add(CType(predecessors.[get](i), net.sf.mpxj.Relation).getTargetTask().getUniqueID().intValue())
                     ' The lag unit is matched by its text form. Units other than h, d and m give a
@@ -546,7 +546,7 @@ Partial Public Class ProjectMpxjReadWrite
                         Case Else
                             linkData.LagValues.Add(0)
                     End Select
-                    ' The codes 0 to 3 are cast straight to TimeItemLinkStyle in createGanttbar,
+                    ' The codes 0 to 3 are cast straight to TimeItemLinkStyle in CreateTimeItemLinks,
                     ' so this order must match that enum: SS 0, SF 1, FS 2, FF 3.
                     If CType(predecessors.[get](i), net.sf.mpxj.Relation).getType Is net.sf.mpxj.RelationType.START_START Then
                         linkData.LinkTypes.Add(0)
@@ -585,18 +585,18 @@ Partial Public Class ProjectMpxjReadWrite
     ''' Turns the predecessor IDs stored on each row into TimeItemRelation links. Every row must
     ''' carry a TaskLinkData, as rows from CreateTimeItem do.
     ''' </summary>
-    Private Sub createGanttbar()
+    Private Sub CreateTimeItemLinks()
         Dim i, j, n As Integer
         Dim objTimeItem As TimeItem
         Dim objBaseTimeItem As TimeItem
         Dim linkStyle As TimeItemLinkStyle
-        Dim constobj As TaskLinkData
+        Dim linkData As TaskLinkData
         For i = 0 To planOwner.ExcelGanttRows.Count - 1
-            constobj = CType(planOwner.ExcelGanttRows(i).UserReference, TaskLinkData)
-            If constobj.Predecessors.Count > 0 Then
+            linkData = CType(planOwner.ExcelGanttRows(i).UserReference, TaskLinkData)
+            If linkData.Predecessors.Count > 0 Then
                 objBaseTimeItem = planOwner.ExcelGanttRows(i)
-                constobj = CType(objBaseTimeItem.UserReference, TaskLinkData)
-                For j = 0 To constobj.Predecessors.Count - 1
+                linkData = CType(objBaseTimeItem.UserReference, TaskLinkData)
+                For j = 0 To linkData.Predecessors.Count - 1
                     linkStyle = CType(CType(objBaseTimeItem.UserReference, TaskLinkData).LinkTypes(j), TimeItemLinkStyle)
                     For n = 0 To planOwner.ExcelGanttRows.Count - 1
                         ' The predecessor is found by unique ID. Only the first matching row is
@@ -629,7 +629,7 @@ Partial Public Class ProjectMpxjReadWrite
     ''' The first loop must finish before the second, because relation text refers to the keys of
     ''' rows further down.
     ''' </summary>
-    Private Sub finishpercentical()
+    Private Sub WriteRowKeysAndRelations()
         Dim i, j As Integer
         Dim link As TimeItemRelation
         Dim links As ArrayList
@@ -1040,7 +1040,7 @@ Partial Public Class ProjectMpxjReadWrite
     End Property
 
     ''' <summary>
-    ''' Carried in TimeItem.UserReference between reading and createGanttbar. As a structure it is
+    ''' Carried in TimeItem.UserReference between reading and CreateTimeItemLinks. As a structure it is
     ''' copied when stored, but the ArrayLists inside are shared references. Lag values are ticks,
     ''' and baseline durations are hours.
     ''' </summary>
