@@ -458,12 +458,12 @@ Partial Public Class ProjectMpxjReadWrite
         End Try
 
         If Not task.getStart Is Nothing Then
-            newTimeItem.TimeItemEStarTime = datetimce4ms(task.getStart)
+            newTimeItem.TimeItemEStarTime = ToDate(task.getStart)
         Else
             newTimeItem.TimeItemEStarTime = Date.Now
         End If
         If Not task.getFinish Is Nothing Then
-            newTimeItem.TimeItemEEndTime = datetimce4ms(task.getFinish)
+            newTimeItem.TimeItemEEndTime = ToDate(task.getFinish)
         Else
             newTimeItem.TimeItemEEndTime = Date.Now
         End If
@@ -516,7 +516,7 @@ Partial Public Class ProjectMpxjReadWrite
         End If
         ' A missing constraint date falls back to the current time.
         If Not task.getConstraintDate Is Nothing Then
-            newTimeItem.LimitedTime = datetimce4ms(task.getConstraintDate)
+            newTimeItem.LimitedTime = ToDate(task.getConstraintDate)
         Else
             newTimeItem.LimitedTime = Date.Now
         End If
@@ -675,22 +675,22 @@ Partial Public Class ProjectMpxjReadWrite
             Case Else
         End Select
     End Sub
-    Private Function datetimce4ms(aa As java.util.Date) As Date
+    Private Function ToDate(value As java.util.Date) As Date
         Try
-            Dim javadate As New Date(1970, 1, 1)
+            Dim epoch As New Date(1970, 1, 1)
             ' getTimezoneOffset is in minutes, local minus UTC. For example, at UTC+8 it is −480,
             ' which adds 8 h, so the Date holds local wall-clock time. Any failure returns the
             ' current time.
-            datetimce4ms = javadate.AddMilliseconds(aa.getTime() - (aa.getTimezoneOffset()) * 60 * 1000)
+            ToDate = epoch.AddMilliseconds(value.getTime() - (value.getTimezoneOffset()) * 60 * 1000)
         Catch ex As Exception
-            datetimce4ms = Date.Now
+            ToDate = Date.Now
         End Try
 
 
     End Function
-    Private Function datetimce4ms(aa As Date) As java.util.Date
+    Private Function ToJavaDate(value As Date) As java.util.Date
         ' java.util.Date counts years from 1900 and months from 0. Milliseconds are dropped.
-        datetimce4ms = New java.util.Date(aa.Year - 1900, aa.Month - 1, aa.Day, aa.Hour, aa.Minute, aa.Second)
+        ToJavaDate = New java.util.Date(value.Year - 1900, value.Month - 1, value.Day, value.Hour, value.Minute, value.Second)
     End Function
     ''' <summary>
     ''' Each export builds a new ProjectFile from the Gantt rows and writes it to _filename.
@@ -748,8 +748,8 @@ Partial Public Class ProjectMpxjReadWrite
         mpxjfile.getProjectConfig().setAutoWBS(True)
         mpxjfile.getProjectConfig().setAutoTaskID(True)
 
-        mpxjfile.getProjectProperties().setStartDate(datetimce4ms(planOwner.ExcelGanttRows.ProjectStartTime))
-        mpxjfile.getProjectProperties().setFinishDate(datetimce4ms(planOwner.ExcelGanttRows.ProjectEndTime))
+        mpxjfile.getProjectProperties().setStartDate(ToJavaDate(planOwner.ExcelGanttRows.ProjectStartTime))
+        mpxjfile.getProjectProperties().setFinishDate(ToJavaDate(planOwner.ExcelGanttRows.ProjectEndTime))
         mpxjfile.getProjectProperties().setDaysPerMonth(java.lang.Integer.valueOf(30))
         ' This minutes-per-day value is written into the project properties of every export.
         mpxjfile.getProjectProperties().setMinutesPerDay(java.lang.Integer.valueOf(1440))
@@ -845,12 +845,12 @@ Partial Public Class ProjectMpxjReadWrite
         targetask.setDurationVariance(net.sf.mpxj.Duration.getInstance(begge, net.sf.mpxj.TimeUnit.HOURS))
         targetask.setBaselineDuration(net.sf.mpxj.Duration.getInstance(begge, net.sf.mpxj.TimeUnit.HOURS))
         targetask.setTotalSlack(net.sf.mpxj.Duration.getInstance(0, net.sf.mpxj.TimeUnit.HOURS))
-        targetask.setStart(datetimce4ms(targeitem.TimeItemEStarTime))
-        targetask.setFinish(datetimce4ms(targeitem.TimeItemEEndTime))
-        targetask.setEarlyStart(datetimce4ms(targeitem.TimeItemEStarTime))
-        targetask.setEarlyFinish(datetimce4ms(targeitem.TimeItemEEndTime))
-        targetask.setLateStart(datetimce4ms(targeitem.TimeItemLStarTime))
-        targetask.setLateFinish(datetimce4ms(targeitem.TimeItemLEndTime))
+        targetask.setStart(ToJavaDate(targeitem.TimeItemEStarTime))
+        targetask.setFinish(ToJavaDate(targeitem.TimeItemEEndTime))
+        targetask.setEarlyStart(ToJavaDate(targeitem.TimeItemEStarTime))
+        targetask.setEarlyFinish(ToJavaDate(targeitem.TimeItemEEndTime))
+        targetask.setLateStart(ToJavaDate(targeitem.TimeItemLStarTime))
+        targetask.setLateFinish(ToJavaDate(targeitem.TimeItemLEndTime))
         targetask.setPercentageComplete(java.lang.Double.valueOf(targeitem.FinishPercentage * 100))
         Select Case targeitem.TimeItemType
             Case ExcelPlanModule.TimeItemTypeEnum.Milestone_Start, ExcelPlanModule.TimeItemTypeEnum.Milestone_End
