@@ -479,7 +479,7 @@ Partial Public Class ProjectMpxjReadWrite
         ' Set by the Task_As_Finish_Percent ini key. This runs before the period is computed, so
         ' the period covers the widened whole days.
         If bTaskAsFinishPercent Then
-            settimereslution(newTimeItem, TimeResolution.days)
+            SnapToResolution(newTimeItem, TimeResolution.days)
         End If
         ' The period is in .NET ticks of 100 ns. For example, a one-day span is 864,000,000,000
         ' ticks.
@@ -667,11 +667,11 @@ Partial Public Class ProjectMpxjReadWrite
     ''' Only day resolution changes anything. Start moves to 00:00:00 and finish to 23:59:59, so a
     ''' one-day task spans 86,399 seconds.
     ''' </summary>
-    Private Sub settimereslution(totu As TimeItem, aaaa As TimeResolution)
-        Select Case aaaa
+    Private Sub SnapToResolution(item As TimeItem, resolution As TimeResolution)
+        Select Case resolution
             Case TimeResolution.days
-                totu.TimeItemEStarTime = New Date(totu.TimeItemEStarTime.Year, totu.TimeItemEStarTime.Month, totu.TimeItemEStarTime.Day, 0, 0, 0)
-                totu.TimeItemEEndTime = New Date(totu.TimeItemEEndTime.Year, totu.TimeItemEEndTime.Month, totu.TimeItemEEndTime.Day, 23, 59, 59)
+                item.TimeItemEStarTime = New Date(item.TimeItemEStarTime.Year, item.TimeItemEStarTime.Month, item.TimeItemEStarTime.Day, 0, 0, 0)
+                item.TimeItemEEndTime = New Date(item.TimeItemEEndTime.Year, item.TimeItemEEndTime.Month, item.TimeItemEEndTime.Day, 23, 59, 59)
             Case Else
         End Select
     End Sub
