@@ -699,7 +699,7 @@ Partial Public Class ProjectMpxjReadWrite
         MPXwriter = New net.sf.mpxj.mpx.MPXWriter
         mppReader = New net.sf.mpxj.mpp.MPPReader
         mpxjfile = New net.sf.mpxj.ProjectFile
-        pepairproject()
+        BuildProjectFile()
         MPXwriter.setUseLocaleDefaults(True)
         MPXwriter.write(mpxjfile, _filename)
     End Sub
@@ -709,26 +709,26 @@ Partial Public Class ProjectMpxjReadWrite
         mpxjfile = New net.sf.mpxj.ProjectFile
         ' The save version must be set before write.
         MSPDIwriter.setSaveVersion(net.sf.mpxj.mspdi.SaveVersion.Project2003)
-        pepairproject()
+        BuildProjectFile()
         MSPDIwriter.write(mpxjfile, _filename)
     End Sub
     Public Sub WritePrimaveraPM()
         PrimaveraPMwriter = New net.sf.mpxj.primavera.PrimaveraPMFileWriter
         mpxjfile = New net.sf.mpxj.ProjectFile
-        pepairproject()
+        BuildProjectFile()
         PrimaveraPMwriter.write(mpxjfile, _filename)
     End Sub
     Public Sub WritePlanner()
         PlannerWriter = New net.sf.mpxj.planner.PlannerWriter
         mpxjfile = New net.sf.mpxj.ProjectFile
-        pepairproject()
+        BuildProjectFile()
         PlannerWriter.write(mpxjfile, _filename)
     End Sub
     Public Sub WriteSDEFProject()
         SDEFwriter = New net.sf.mpxj.sdef.SDEFWriter
         mpxjfile = New net.sf.mpxj.ProjectFile
         mppReader = New net.sf.mpxj.mpp.MPPReader
-        pepairproject()
+        BuildProjectFile()
         Dim devnull As java.io.OutputStream = New java.io.FileOutputStream(_filename)
         Try
             SDEFwriter.write(mpxjfile, devnull)
@@ -742,7 +742,7 @@ Partial Public Class ProjectMpxjReadWrite
     ''' children of the latest task one level up. Rows must arrive parent before children, which is
     ''' the order AddRowsByOutline produces.
     ''' </summary>
-    Private Sub pepairproject()
+    Private Sub BuildProjectFile()
         Dim i, e As Integer
         Dim layeritemctrl As Integer = 1
         mpxjfile.getProjectConfig().setAutoWBS(True)
