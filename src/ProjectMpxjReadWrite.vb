@@ -755,7 +755,7 @@ Partial Public Class ProjectMpxjReadWrite
         mpxjfile.getProjectProperties().setMinutesPerDay(java.lang.Integer.valueOf(1440))
         mpxjfile.getProjectProperties().setWeekStartDay(PlanerDayOfWeek(planOwner.DateScaler.StartOfWeek))
         mpxjfile.getProjectProperties().setName("")
-        chukoukanekeyhou(planOwner.DateScaler.BackGroundScale)
+        SetDefaultWorkUnits(planOwner.DateScaler.BackGroundScale)
         ' The calendar must exist before any task, because settaskvalue looks it up by the
         ' defaultcalender name.
         createdalender()
@@ -808,8 +808,8 @@ Partial Public Class ProjectMpxjReadWrite
     ''' Maps the plan's background scale to default work units. Quarters also map to YEARS, and
     ''' other values leave the default.
     ''' </summary>
-    Private Sub chukoukanekeyhou(anfang As TimeResolution)
-        Select Case anfang
+    Private Sub SetDefaultWorkUnits(scale As TimeResolution)
+        Select Case scale
             Case TimeResolution.minutes, TimeResolution.minutes10
                 mpxjfile.getProjectProperties().setDefaultWorkUnits(net.sf.mpxj.TimeUnit.MINUTES)
             Case TimeResolution.hours, TimeResolution.hours3, TimeResolution.hours6
