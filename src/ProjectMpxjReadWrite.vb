@@ -83,10 +83,10 @@ Partial Public Class ProjectMpxjReadWrite
     Private bAlwaysResourceAllocation As Boolean = True
     Private bTaskAsFinishPercent As Boolean = False
     ''' <summary>
-    ''' This name is shared by createdalender, which creates the calendar, and settaskvalue, which
+    ''' This name is shared by CreateDefaultCalendar, which creates the calendar, and settaskvalue, which
     ''' looks it up.
     ''' </summary>
-    Private defaultcalender As String = "Standard"
+    Private defaultCalendarName As String = "Standard"
     Private maxtask As Integer = 0
 
     Public Sub New()
@@ -757,8 +757,8 @@ Partial Public Class ProjectMpxjReadWrite
         mpxjfile.getProjectProperties().setName("")
         SetDefaultWorkUnits(planOwner.DateScaler.BackGroundScale)
         ' The calendar must exist before any task, because settaskvalue looks it up by the
-        ' defaultcalender name.
-        createdalender()
+        ' defaultCalendarName.
+        CreateDefaultCalendar()
         ' A VB array bound is the upper index, so this gives MaxClass + 1 slots, levels 0 to
         ' MaxClass.
         Dim mpxjtask(planOwner.ExcelGanttRows.MaxClass) As net.sf.mpxj.Task
@@ -838,7 +838,7 @@ Partial Public Class ProjectMpxjReadWrite
         Dim begge As Single = targeitem.TimeItemPeriod / (10 ^ 7 * 60 * 60)
         Dim durr As net.sf.mpxj.Duration = net.sf.mpxj.Duration.getInstance(begge, net.sf.mpxj.TimeUnit.HOURS)
         targetask.setDuration(durr)
-        targetask.setCalendar(mpxjfile.getCalendarByName(defaultcalender))
+        targetask.setCalendar(mpxjfile.getCalendarByName(defaultCalendarName))
         ' Actual, variance and baseline durations are all set to the planned length, and total
         ' slack to zero.
         targetask.setActualDuration(net.sf.mpxj.Duration.getInstance(begge, net.sf.mpxj.TimeUnit.HOURS))
@@ -929,12 +929,12 @@ Partial Public Class ProjectMpxjReadWrite
         Next
     End Sub
     ''' <summary>
-    ''' Builds the calendar named by defaultcalender with all seven days working.
+    ''' Builds the calendar named by defaultCalendarName with all seven days working.
     ''' </summary>
-    Private Sub createdalender()
+    Private Sub CreateDefaultCalendar()
         Dim calendar As net.sf.mpxj.ProjectCalendar = New net.sf.mpxj.ProjectCalendar(mpxjfile)
         mpxjfile.getCalendars().add(calendar)
-        CType(calendar, net.sf.mpxj.ProjectCalendarWeek).setName(defaultcalender)
+        CType(calendar, net.sf.mpxj.ProjectCalendarWeek).setName(defaultCalendarName)
         CType(calendar, net.sf.mpxj.ProjectCalendarWeek).setWorkingDay(net.sf.mpxj.Day.MONDAY, True)
         CType(calendar, net.sf.mpxj.ProjectCalendarWeek).setWorkingDay(net.sf.mpxj.Day.TUESDAY, True)
         CType(calendar, net.sf.mpxj.ProjectCalendarWeek).setWorkingDay(net.sf.mpxj.Day.WEDNESDAY, True)
