@@ -753,7 +753,7 @@ Partial Public Class ProjectMpxjReadWrite
         mpxjfile.getProjectProperties().setDaysPerMonth(java.lang.Integer.valueOf(30))
         ' This minutes-per-day value is written into the project properties of every export.
         mpxjfile.getProjectProperties().setMinutesPerDay(java.lang.Integer.valueOf(1440))
-        mpxjfile.getProjectProperties().setWeekStartDay(PlanerDayOfWeek(planOwner.DateScaler.StartOfWeek))
+        mpxjfile.getProjectProperties().setWeekStartDay(ToMpxjDay(planOwner.DateScaler.StartOfWeek))
         mpxjfile.getProjectProperties().setName("")
         SetDefaultWorkUnits(planOwner.DateScaler.BackGroundScale)
         ' The calendar must exist before any task, because settaskvalue looks it up by the
@@ -969,8 +969,8 @@ Partial Public Class ProjectMpxjReadWrite
     ''' <summary>
     ''' Maps System.DayOfWeek to the MPXJ Day. Any other value gives Sunday.
     ''' </summary>
-    Private Function PlanerDayOfWeek(aa As System.DayOfWeek) As net.sf.mpxj.Day
-        Select Case aa
+    Private Function ToMpxjDay(day As System.DayOfWeek) As net.sf.mpxj.Day
+        Select Case day
             Case DayOfWeek.Sunday
                 Return net.sf.mpxj.Day.SUNDAY
             Case DayOfWeek.Monday
