@@ -729,11 +729,11 @@ Partial Public Class ProjectMpxjReadWrite
         mpxjfile = New net.sf.mpxj.ProjectFile
         mppReader = New net.sf.mpxj.mpp.MPPReader
         BuildProjectFile()
-        Dim devnull As java.io.OutputStream = New java.io.FileOutputStream(_filename)
+        Dim output As java.io.OutputStream = New java.io.FileOutputStream(_filename)
         Try
-            SDEFwriter.write(mpxjfile, devnull)
+            SDEFwriter.write(mpxjfile, output)
         Finally
-            devnull.close()
+            output.close()
         End Try
     End Sub
     ''' <summary>
