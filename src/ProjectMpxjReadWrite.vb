@@ -830,64 +830,64 @@ Partial Public Class ProjectMpxjReadWrite
     Private Sub collectvalueset(objGanttTreeControl As GanttRows, subx As Integer)
 
     End Sub
-    Private Sub settaskvalue(targeitem As TimeItem, ByRef targetask As net.sf.mpxj.Task)
-        targetask.setWBS(targeitem.TimeItemCode)
-        targetask.setName(targeitem.TimeItemName)
+    Private Sub settaskvalue(item As TimeItem, ByRef task As net.sf.mpxj.Task)
+        task.setWBS(item.TimeItemCode)
+        task.setName(item.TimeItemName)
         ' Ticks to hours: 10^7 ticks per second × 3600. For example, 864,000,000,000 ticks gives
         ' 24 h.
-        Dim begge As Single = targeitem.TimeItemPeriod / (10 ^ 7 * 60 * 60)
+        Dim begge As Single = item.TimeItemPeriod / (10 ^ 7 * 60 * 60)
         Dim durr As net.sf.mpxj.Duration = net.sf.mpxj.Duration.getInstance(begge, net.sf.mpxj.TimeUnit.HOURS)
-        targetask.setDuration(durr)
-        targetask.setCalendar(mpxjfile.getCalendarByName(defaultCalendarName))
+        task.setDuration(durr)
+        task.setCalendar(mpxjfile.getCalendarByName(defaultCalendarName))
         ' Actual, variance and baseline durations are all set to the planned length, and total
         ' slack to zero.
-        targetask.setActualDuration(net.sf.mpxj.Duration.getInstance(begge, net.sf.mpxj.TimeUnit.HOURS))
-        targetask.setDurationVariance(net.sf.mpxj.Duration.getInstance(begge, net.sf.mpxj.TimeUnit.HOURS))
-        targetask.setBaselineDuration(net.sf.mpxj.Duration.getInstance(begge, net.sf.mpxj.TimeUnit.HOURS))
-        targetask.setTotalSlack(net.sf.mpxj.Duration.getInstance(0, net.sf.mpxj.TimeUnit.HOURS))
-        targetask.setStart(ToJavaDate(targeitem.TimeItemEStarTime))
-        targetask.setFinish(ToJavaDate(targeitem.TimeItemEEndTime))
-        targetask.setEarlyStart(ToJavaDate(targeitem.TimeItemEStarTime))
-        targetask.setEarlyFinish(ToJavaDate(targeitem.TimeItemEEndTime))
-        targetask.setLateStart(ToJavaDate(targeitem.TimeItemLStarTime))
-        targetask.setLateFinish(ToJavaDate(targeitem.TimeItemLEndTime))
-        targetask.setPercentageComplete(java.lang.Double.valueOf(targeitem.FinishPercentage * 100))
-        Select Case targeitem.TimeItemType
+        task.setActualDuration(net.sf.mpxj.Duration.getInstance(begge, net.sf.mpxj.TimeUnit.HOURS))
+        task.setDurationVariance(net.sf.mpxj.Duration.getInstance(begge, net.sf.mpxj.TimeUnit.HOURS))
+        task.setBaselineDuration(net.sf.mpxj.Duration.getInstance(begge, net.sf.mpxj.TimeUnit.HOURS))
+        task.setTotalSlack(net.sf.mpxj.Duration.getInstance(0, net.sf.mpxj.TimeUnit.HOURS))
+        task.setStart(ToJavaDate(item.TimeItemEStarTime))
+        task.setFinish(ToJavaDate(item.TimeItemEEndTime))
+        task.setEarlyStart(ToJavaDate(item.TimeItemEStarTime))
+        task.setEarlyFinish(ToJavaDate(item.TimeItemEEndTime))
+        task.setLateStart(ToJavaDate(item.TimeItemLStarTime))
+        task.setLateFinish(ToJavaDate(item.TimeItemLEndTime))
+        task.setPercentageComplete(java.lang.Double.valueOf(item.FinishPercentage * 100))
+        Select Case item.TimeItemType
             Case ExcelPlanModule.TimeItemTypeEnum.Milestone_Start, ExcelPlanModule.TimeItemTypeEnum.Milestone_End
-                targetask.setMilestone(True)
+                task.setMilestone(True)
             Case Else
 
         End Select
         ' From here on UserReference holds the MPXJ unique ID as an Integer, not a TaskLinkData.
         ' addwritelinkitem matches tasks by this value.
-        targeitem.UserReference = targetask.getUniqueID.intValue
-        If targeitem.TimeItemLimitType = TimeItem.TimeLimitEnum.Early Then
-            targetask.setConstraintType(net.sf.mpxj.ConstraintType.AS_SOON_AS_POSSIBLE)
+        item.UserReference = task.getUniqueID.intValue
+        If item.TimeItemLimitType = TimeItem.TimeLimitEnum.Early Then
+            task.setConstraintType(net.sf.mpxj.ConstraintType.AS_SOON_AS_POSSIBLE)
         End If
-        If targeitem.TimeItemLimitType = TimeItem.TimeLimitEnum.Late Then
-            targetask.setConstraintType(net.sf.mpxj.ConstraintType.AS_LATE_AS_POSSIBLE)
+        If item.TimeItemLimitType = TimeItem.TimeLimitEnum.Late Then
+            task.setConstraintType(net.sf.mpxj.ConstraintType.AS_LATE_AS_POSSIBLE)
         End If
-        If targeitem.TimeItemLimitType = TimeItem.TimeLimitEnum.NotEarlyFinished Then
-            targetask.setConstraintType(net.sf.mpxj.ConstraintType.FINISH_NO_EARLIER_THAN)
+        If item.TimeItemLimitType = TimeItem.TimeLimitEnum.NotEarlyFinished Then
+            task.setConstraintType(net.sf.mpxj.ConstraintType.FINISH_NO_EARLIER_THAN)
         End If
-        If targeitem.TimeItemLimitType = TimeItem.TimeLimitEnum.MustFinishedBefore Then
-            targetask.setConstraintType(net.sf.mpxj.ConstraintType.FINISH_NO_LATER_THAN)
+        If item.TimeItemLimitType = TimeItem.TimeLimitEnum.MustFinishedBefore Then
+            task.setConstraintType(net.sf.mpxj.ConstraintType.FINISH_NO_LATER_THAN)
         End If
-        If targeitem.TimeItemLimitType = TimeItem.TimeLimitEnum.MustFinishedAt Then
-            targetask.setConstraintType(net.sf.mpxj.ConstraintType.MUST_FINISH_ON)
+        If item.TimeItemLimitType = TimeItem.TimeLimitEnum.MustFinishedAt Then
+            task.setConstraintType(net.sf.mpxj.ConstraintType.MUST_FINISH_ON)
         End If
-        If targeitem.TimeItemLimitType = TimeItem.TimeLimitEnum.MustStartAt Then
-            targetask.setConstraintType(net.sf.mpxj.ConstraintType.MUST_START_ON)
+        If item.TimeItemLimitType = TimeItem.TimeLimitEnum.MustStartAt Then
+            task.setConstraintType(net.sf.mpxj.ConstraintType.MUST_START_ON)
         End If
-        If targeitem.TimeItemLimitType = TimeItem.TimeLimitEnum.NotEarlyStart Then
-            targetask.setConstraintType(net.sf.mpxj.ConstraintType.START_NO_EARLIER_THAN)
+        If item.TimeItemLimitType = TimeItem.TimeLimitEnum.NotEarlyStart Then
+            task.setConstraintType(net.sf.mpxj.ConstraintType.START_NO_EARLIER_THAN)
         End If
-        If targeitem.TimeItemLimitType = TimeItem.TimeLimitEnum.MustStartBefore Then
-            targetask.setConstraintType(net.sf.mpxj.ConstraintType.START_NO_LATER_THAN)
+        If item.TimeItemLimitType = TimeItem.TimeLimitEnum.MustStartBefore Then
+            task.setConstraintType(net.sf.mpxj.ConstraintType.START_NO_LATER_THAN)
         End If
         ' None clears any constraint type on the task.
-        If targeitem.TimeItemLimitType = TimeItem.TimeLimitEnum.None Then
-            targetask.setConstraintType(Nothing)
+        If item.TimeItemLimitType = TimeItem.TimeLimitEnum.None Then
+            task.setConstraintType(Nothing)
         End If
     End Sub
     ''' <summary>
