@@ -835,15 +835,15 @@ Partial Public Class ProjectMpxjReadWrite
         task.setName(item.TimeItemName)
         ' Ticks to hours: 10^7 ticks per second × 3600. For example, 864,000,000,000 ticks gives
         ' 24 h.
-        Dim begge As Single = item.TimeItemPeriod / (10 ^ 7 * 60 * 60)
-        Dim durr As net.sf.mpxj.Duration = net.sf.mpxj.Duration.getInstance(begge, net.sf.mpxj.TimeUnit.HOURS)
-        task.setDuration(durr)
+        Dim durationHours As Single = item.TimeItemPeriod / (10 ^ 7 * 60 * 60)
+        Dim duration As net.sf.mpxj.Duration = net.sf.mpxj.Duration.getInstance(durationHours, net.sf.mpxj.TimeUnit.HOURS)
+        task.setDuration(duration)
         task.setCalendar(mpxjfile.getCalendarByName(defaultCalendarName))
         ' Actual, variance and baseline durations are all set to the planned length, and total
         ' slack to zero.
-        task.setActualDuration(net.sf.mpxj.Duration.getInstance(begge, net.sf.mpxj.TimeUnit.HOURS))
-        task.setDurationVariance(net.sf.mpxj.Duration.getInstance(begge, net.sf.mpxj.TimeUnit.HOURS))
-        task.setBaselineDuration(net.sf.mpxj.Duration.getInstance(begge, net.sf.mpxj.TimeUnit.HOURS))
+        task.setActualDuration(net.sf.mpxj.Duration.getInstance(durationHours, net.sf.mpxj.TimeUnit.HOURS))
+        task.setDurationVariance(net.sf.mpxj.Duration.getInstance(durationHours, net.sf.mpxj.TimeUnit.HOURS))
+        task.setBaselineDuration(net.sf.mpxj.Duration.getInstance(durationHours, net.sf.mpxj.TimeUnit.HOURS))
         task.setTotalSlack(net.sf.mpxj.Duration.getInstance(0, net.sf.mpxj.TimeUnit.HOURS))
         task.setStart(ToJavaDate(item.TimeItemEStarTime))
         task.setFinish(ToJavaDate(item.TimeItemEEndTime))
