@@ -899,30 +899,30 @@ Partial Public Class ProjectMpxjReadWrite
         Dim i, j As Integer
 
         Dim mpxjrezou As net.sf.mpxj.Relation
-        Dim pararei As net.sf.mpxj.RelationType
-        Dim receivetask As net.sf.mpxj.Task
+        Dim relationType As net.sf.mpxj.RelationType
+        Dim predecessorTask As net.sf.mpxj.Task
         Dim Duration As net.sf.mpxj.Duration
 
         For i = 0 To planOwner.ExcelGanttRows.TimeItemLinks.Count - 1
             For j = 0 To mpxjfile.getAllTasks().size - 1
                 If CInt(planOwner.ExcelGanttRows.TimeItemLinks(i).Target.UserReference.ToString()) = CInt(mpxjfile.getAllTasks().get(j).getUniqueID().ToString()) Then
-                    receivetask = mpxjfile.getTaskByUniqueID(java.lang.Integer.valueOf(planOwner.ExcelGanttRows.TimeItemLinks(i).Start.UserReference))
+                    predecessorTask = mpxjfile.getTaskByUniqueID(java.lang.Integer.valueOf(planOwner.ExcelGanttRows.TimeItemLinks(i).Start.UserReference))
                     Select Case planOwner.ExcelGanttRows.TimeItemLinks(i).TimeItemLinkStyle
                         Case TimeItemLinkStyle.StartToStart
-                            pararei = net.sf.mpxj.RelationType.START_START
+                            relationType = net.sf.mpxj.RelationType.START_START
                         Case TimeItemLinkStyle.StartToStop
-                            pararei = net.sf.mpxj.RelationType.START_FINISH
+                            relationType = net.sf.mpxj.RelationType.START_FINISH
                         Case TimeItemLinkStyle.StopToStart
-                            pararei = net.sf.mpxj.RelationType.FINISH_START
+                            relationType = net.sf.mpxj.RelationType.FINISH_START
                         Case TimeItemLinkStyle.StopToStop
-                            pararei = net.sf.mpxj.RelationType.FINISH_FINISH
+                            relationType = net.sf.mpxj.RelationType.FINISH_FINISH
                         Case Else
                             ' Any other style is written as finish-to-start.
-                            pararei = net.sf.mpxj.RelationType.FINISH_START
+                            relationType = net.sf.mpxj.RelationType.FINISH_START
                     End Select
                     ' Tag ticks back to minutes: 36,000,000,000 ticks / 600,000,000 = 60 minutes.
                     Duration = net.sf.mpxj.Duration.getInstance(planOwner.ExcelGanttRows.TimeItemLinks(i).Tag / (6 * 10 ^ 8), net.sf.mpxj.TimeUnit.MINUTES)
-                    mpxjrezou = CType(mpxjfile.getAllTasks().get(j), net.sf.mpxj.Task).addPredecessor(receivetask, pararei, Duration)
+                    mpxjrezou = CType(mpxjfile.getAllTasks().get(j), net.sf.mpxj.Task).addPredecessor(predecessorTask, relationType, Duration)
                     Exit For
                 End If
             Next
