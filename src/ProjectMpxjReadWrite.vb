@@ -898,7 +898,6 @@ Partial Public Class ProjectMpxjReadWrite
     Private Sub addwritelinkitem()
         Dim i, j As Integer
 
-        Dim mpxjrezou As net.sf.mpxj.Relation
         Dim relationType As net.sf.mpxj.RelationType
         Dim predecessorTask As net.sf.mpxj.Task
         Dim Duration As net.sf.mpxj.Duration
@@ -922,7 +921,7 @@ Partial Public Class ProjectMpxjReadWrite
                     End Select
                     ' Tag ticks back to minutes: 36,000,000,000 ticks / 600,000,000 = 60 minutes.
                     Duration = net.sf.mpxj.Duration.getInstance(planOwner.ExcelGanttRows.TimeItemLinks(i).Tag / (6 * 10 ^ 8), net.sf.mpxj.TimeUnit.MINUTES)
-                    mpxjrezou = CType(mpxjfile.getAllTasks().get(j), net.sf.mpxj.Task).addPredecessor(predecessorTask, relationType, Duration)
+                    CType(mpxjfile.getAllTasks().get(j), net.sf.mpxj.Task).addPredecessor(predecessorTask, relationType, Duration)
                     Exit For
                 End If
             Next
