@@ -744,7 +744,6 @@ Partial Public Class ProjectMpxjReadWrite
     ''' </summary>
     Private Sub BuildProjectFile()
         Dim i, e As Integer
-        Dim layeritemctrl As Integer = 1
         mpxjfile.getProjectConfig().setAutoWBS(True)
         mpxjfile.getProjectConfig().setAutoTaskID(True)
 
