@@ -932,15 +932,15 @@ Partial Public Class ProjectMpxjReadWrite
     Private Sub CreateDefaultCalendar()
         Dim calendar As net.sf.mpxj.ProjectCalendar = New net.sf.mpxj.ProjectCalendar(mpxjfile)
         mpxjfile.getCalendars().add(calendar)
-        CType(calendar, net.sf.mpxj.ProjectCalendarWeek).setName(defaultCalendarName)
-        CType(calendar, net.sf.mpxj.ProjectCalendarWeek).setWorkingDay(net.sf.mpxj.Day.MONDAY, True)
-        CType(calendar, net.sf.mpxj.ProjectCalendarWeek).setWorkingDay(net.sf.mpxj.Day.TUESDAY, True)
-        CType(calendar, net.sf.mpxj.ProjectCalendarWeek).setWorkingDay(net.sf.mpxj.Day.WEDNESDAY, True)
-        CType(calendar, net.sf.mpxj.ProjectCalendarWeek).setWorkingDay(net.sf.mpxj.Day.THURSDAY, True)
-        CType(calendar, net.sf.mpxj.ProjectCalendarWeek).setWorkingDay(net.sf.mpxj.Day.FRIDAY, True)
-        CType(calendar, net.sf.mpxj.ProjectCalendarWeek).setWorkingDay(net.sf.mpxj.Day.SATURDAY, True)
-        CType(calendar, net.sf.mpxj.ProjectCalendarWeek).setWorkingDay(net.sf.mpxj.Day.SUNDAY, True)
-        CType(calendar, net.sf.mpxj.ProjectCalendarWeek).setDateRange(New net.sf.mpxj.DateRange(New java.util.Date(0L), New java.util.Date(9999, 1, 1)))
+        calendar.setName(defaultCalendarName)
+        calendar.setWorkingDay(net.sf.mpxj.Day.MONDAY, True)
+        calendar.setWorkingDay(net.sf.mpxj.Day.TUESDAY, True)
+        calendar.setWorkingDay(net.sf.mpxj.Day.WEDNESDAY, True)
+        calendar.setWorkingDay(net.sf.mpxj.Day.THURSDAY, True)
+        calendar.setWorkingDay(net.sf.mpxj.Day.FRIDAY, True)
+        calendar.setWorkingDay(net.sf.mpxj.Day.SATURDAY, True)
+        calendar.setWorkingDay(net.sf.mpxj.Day.SUNDAY, True)
+        calendar.setDateRange(New net.sf.mpxj.DateRange(New java.util.Date(0L), New java.util.Date(9999, 1, 1)))
         For Each Day As net.sf.mpxj.Day In net.sf.mpxj.Day.values
             Dim hours As net.sf.mpxj.ProjectCalendarHours = calendar.addCalendarHours(Day)
             Dim dat1 As New java.util.Date(0L)
@@ -958,7 +958,7 @@ Partial Public Class ProjectMpxjReadWrite
     Private Function getprojectcalendar(title As String) As net.sf.mpxj.ProjectCalendar
         For i As Integer = 0 To mpxjfile.getCalendars().size - 1
             Dim calendar As net.sf.mpxj.ProjectCalendar = CType(mpxjfile.getCalendars().[get](i), net.sf.mpxj.ProjectCalendar)
-            If CType(calendar, net.sf.mpxj.ProjectCalendarWeek).getName() = title Then
+            If calendar.getName() = title Then
                 Return calendar
             End If
         Next
