@@ -595,20 +595,19 @@ Partial Public Class ProjectMpxjReadWrite
             linkData = CType(planOwner.ExcelGanttRows(i).UserReference, TaskLinkData)
             If linkData.Predecessors.Count > 0 Then
                 objBaseTimeItem = planOwner.ExcelGanttRows(i)
-                linkData = CType(objBaseTimeItem.UserReference, TaskLinkData)
                 For j = 0 To linkData.Predecessors.Count - 1
-                    linkStyle = CType(CType(objBaseTimeItem.UserReference, TaskLinkData).LinkTypes(j), TimeItemLinkStyle)
+                    linkStyle = CType(linkData.LinkTypes(j), TimeItemLinkStyle)
                     For n = 0 To planOwner.ExcelGanttRows.Count - 1
                         ' The predecessor is found by unique ID. Only the first matching row is
                         ' linked, and an ID with no row gives no link.
-                        If CType(objBaseTimeItem.UserReference, TaskLinkData).Predecessors(j) = CType(planOwner.ExcelGanttRows(n).UserReference, TaskLinkData).UniqueId Then
+                        If linkData.Predecessors(j) = CType(planOwner.ExcelGanttRows(n).UserReference, TaskLinkData).UniqueId Then
                             objTimeItem = planOwner.ExcelGanttRows(n)
                             ' objTimeItem is the predecessor row and objBaseTimeItem is the row
                             ' that depends on it.
                             Dim timeItemLink As New TimeItemRelation(planOwner.ExcelGanttRows.TimeItemLinks, objTimeItem, objBaseTimeItem)
                             timeItemLink.TimeItemLinkStyle = linkStyle
                             ' The lag stays in ticks in Tag.
-                            timeItemLink.Tag = CLng(CType(objBaseTimeItem.UserReference, TaskLinkData).LagValues(j))
+                            timeItemLink.Tag = CLng(linkData.LagValues(j))
                             ' Negative lags are reset to 0 for SS, SF and FF. Only finish-to-start
                             ' links keep a negative lag.
                             If (timeItemLink.TimeItemLinkStyle = TimeItemLinkStyle.StartToStart Or timeItemLink.TimeItemLinkStyle = TimeItemLinkStyle.StartToStop Or timeItemLink.TimeItemLinkStyle = TimeItemLinkStyle.StopToStop) And timeItemLink.Tag < 0 Then
