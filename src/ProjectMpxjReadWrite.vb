@@ -546,19 +546,19 @@ Partial Public Class ProjectMpxjReadWrite
                         Case Else
                             linkData.LagValues.Add(0)
                     End Select
-                    ' The codes 0 to 3 are cast straight to TimeItemLinkStyle in CreateTimeItemLinks,
-                    ' so this order must match that enum: SS 0, SF 1, FS 2, FF 3.
+                    ' Stored as TimeItemLinkStyle values, which CreateTimeItemLinks casts back: SS 0,
+                    ' SF 1, FS 2, FF 3.
                     If CType(predecessors.[get](i), net.sf.mpxj.Relation).getType Is net.sf.mpxj.RelationType.START_START Then
-                        linkData.LinkTypes.Add(0)
+                        linkData.LinkTypes.Add(TimeItemLinkStyle.StartToStart)
                     End If
                     If CType(predecessors.[get](i), net.sf.mpxj.Relation).getType Is net.sf.mpxj.RelationType.START_FINISH Then
-                        linkData.LinkTypes.Add(1)
+                        linkData.LinkTypes.Add(TimeItemLinkStyle.StartToStop)
                     End If
                     If CType(predecessors.[get](i), net.sf.mpxj.Relation).getType Is net.sf.mpxj.RelationType.FINISH_START Then
-                        linkData.LinkTypes.Add(2)
+                        linkData.LinkTypes.Add(TimeItemLinkStyle.StopToStart)
                     End If
                     If CType(predecessors.[get](i), net.sf.mpxj.Relation).getType Is net.sf.mpxj.RelationType.FINISH_FINISH Then
-                        linkData.LinkTypes.Add(3)
+                        linkData.LinkTypes.Add(TimeItemLinkStyle.StopToStop)
                     End If
                 End If
             Next
