@@ -19,8 +19,8 @@ Partial Public Class ExcelPlanDraw
         Dim quarterStarted, monthStarted As Boolean
         Dim endCol, beginCol As Integer
         Dim curTime As Date
-        ' The calculation style is zeroed while drawing and restored at the end of the Try
-        ' block, or in the Catch after an error.
+        ' The calculation style is zeroed while drawing and restored in the Finally, also after
+        ' an error.
         Dim oldStyle As Integer = _caculatestyle
         _caculatestyle = 0
         ' These are working copies, so the rounding below leaves _startTime and _endTime
@@ -527,23 +527,23 @@ Partial Public Class ExcelPlanDraw
             End Select
 
             If colOffset > 0 Then
-            rangeStart = GetColName(startCol) & DataRowStart.ToString()
-            ' After Exit Do, startCol + colOffset is one past the last header column, so this
-            ' end cell is exactly that column. After the loop condition fails, it is the last
-            ' column written.
-            rangeEnd = GetColName(startCol + colOffset - 1) & (DataRowStart + 2).ToString()
-            DrawSheet.Range(rangeStart & ResourceStrings3.StringTable.Get(1814) & rangeEnd).VerticalAlignment = Excel.XlVAlign.xlVAlignCenter
-            DrawSheet.Range(rangeStart & ResourceStrings3.StringTable.Get(1814) & rangeEnd).HorizontalAlignment = Excel.XlHAlign.xlHAlignCenter
-            DrawSheet.Range(rangeStart & ResourceStrings3.StringTable.Get(1814) & rangeEnd).Borders(Excel.XlBordersIndex.xlInsideHorizontal).LineStyle = Excel.XlLineStyle.xlContinuous
-            DrawSheet.Range(rangeStart & ResourceStrings3.StringTable.Get(1814) & rangeEnd).Borders(Excel.XlBordersIndex.xlInsideVertical).LineStyle = Excel.XlLineStyle.xlContinuous
-            DrawSheet.Range(rangeStart & ResourceStrings3.StringTable.Get(1814) & rangeEnd).Borders(Excel.XlBordersIndex.xlEdgeLeft).LineStyle = Excel.XlLineStyle.xlContinuous
-            ' The medium outer border starts at the column named by the string table, not at
-            ' startCol, and ends at the same end cell.
-            DrawSheet.Range(ResourceStrings3.StringTable.Get(1946) & DataRowStart.ToString() & ResourceStrings3.StringTable.Get(1814) & rangeEnd).BorderAround(Excel.XlLineStyle.xlContinuous, Excel.XlBorderWeight.xlMedium, Excel.XlColorIndex.xlColorIndexAutomatic)
+                rangeStart = GetColName(startCol) & DataRowStart.ToString()
+                ' After Exit Do, startCol + colOffset is one past the last header column, so this
+                ' end cell is exactly that column. After the loop condition fails, it is the last
+                ' column written.
+                rangeEnd = GetColName(startCol + colOffset - 1) & (DataRowStart + 2).ToString()
+                DrawSheet.Range(rangeStart & ResourceStrings3.StringTable.Get(1814) & rangeEnd).VerticalAlignment = Excel.XlVAlign.xlVAlignCenter
+                DrawSheet.Range(rangeStart & ResourceStrings3.StringTable.Get(1814) & rangeEnd).HorizontalAlignment = Excel.XlHAlign.xlHAlignCenter
+                DrawSheet.Range(rangeStart & ResourceStrings3.StringTable.Get(1814) & rangeEnd).Borders(Excel.XlBordersIndex.xlInsideHorizontal).LineStyle = Excel.XlLineStyle.xlContinuous
+                DrawSheet.Range(rangeStart & ResourceStrings3.StringTable.Get(1814) & rangeEnd).Borders(Excel.XlBordersIndex.xlInsideVertical).LineStyle = Excel.XlLineStyle.xlContinuous
+                DrawSheet.Range(rangeStart & ResourceStrings3.StringTable.Get(1814) & rangeEnd).Borders(Excel.XlBordersIndex.xlEdgeLeft).LineStyle = Excel.XlLineStyle.xlContinuous
+                ' The medium outer border starts at the column named by the string table, not at
+                ' startCol, and ends at the same end cell.
+                DrawSheet.Range(ResourceStrings3.StringTable.Get(1946) & DataRowStart.ToString() & ResourceStrings3.StringTable.Get(1814) & rangeEnd).BorderAround(Excel.XlLineStyle.xlContinuous, Excel.XlBorderWeight.xlMedium, Excel.XlColorIndex.xlColorIndexAutomatic)
             End If
-            _caculatestyle = oldStyle
         Catch ex As Exception
             MsgBox(ResourceStrings3.StringTable.Get(1952))
+        Finally
             _caculatestyle = oldStyle
         End Try
 

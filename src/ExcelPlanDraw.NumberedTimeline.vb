@@ -396,35 +396,35 @@ Partial Public Class ExcelPlanDraw
          End Select
 
          If kk > 0 Then
-         strStartCol = GetColName(ColStart) & DataRowStart.ToString
-         ' kk counts the drawn columns, so the last one is ColStart + kk - 1: 12 columns from
-         ' column 5 end at column 16. All formatting below covers this range across the three
-         ' header rows.
-         strEndCol = GetColName(ColStart + kk - 1) & (DataRowStart + 2).ToString
+            strStartCol = GetColName(ColStart) & DataRowStart.ToString
+            ' kk counts the drawn columns, so the last one is ColStart + kk - 1: 12 columns from
+            ' column 5 end at column 16. All formatting below covers this range across the three
+            ' header rows.
+            strEndCol = GetColName(ColStart + kk - 1) & (DataRowStart + 2).ToString
 
-         DrawSheet.Range(strStartCol & ResourceStrings3.StringTable.[Get](1814) & strEndCol).VerticalAlignment = XlVAlign.xlVAlignCenter
-         DrawSheet.Range(strStartCol & ResourceStrings3.StringTable.[Get](1814) & strEndCol).HorizontalAlignment = XlHAlign.xlHAlignCenter
+            DrawSheet.Range(strStartCol & ResourceStrings3.StringTable.[Get](1814) & strEndCol).VerticalAlignment = XlVAlign.xlVAlignCenter
+            DrawSheet.Range(strStartCol & ResourceStrings3.StringTable.[Get](1814) & strEndCol).HorizontalAlignment = XlHAlign.xlHAlignCenter
 
-         ' Only the inside lines and the left edge are set here. The outer frame comes from
-         ' BorderAround below, at medium weight.
-         DrawSheet.Range(strStartCol & ResourceStrings3.StringTable.[Get](1814) & strEndCol).Borders(XlBordersIndex.xlInsideHorizontal).LineStyle = XlLineStyle.xlContinuous
-         DrawSheet.Range(strStartCol & ResourceStrings3.StringTable.[Get](1814) & strEndCol).Borders(XlBordersIndex.xlInsideVertical).LineStyle = XlLineStyle.xlContinuous
+            ' Only the inside lines and the left edge are set here. The outer frame comes from
+            ' BorderAround below, at medium weight.
+            DrawSheet.Range(strStartCol & ResourceStrings3.StringTable.[Get](1814) & strEndCol).Borders(XlBordersIndex.xlInsideHorizontal).LineStyle = XlLineStyle.xlContinuous
+            DrawSheet.Range(strStartCol & ResourceStrings3.StringTable.[Get](1814) & strEndCol).Borders(XlBordersIndex.xlInsideVertical).LineStyle = XlLineStyle.xlContinuous
 
-         DrawSheet.Range(strStartCol & ResourceStrings3.StringTable.[Get](1814) & strEndCol).Borders(XlBordersIndex.xlEdgeLeft).LineStyle = XlLineStyle.xlContinuous
+            DrawSheet.Range(strStartCol & ResourceStrings3.StringTable.[Get](1814) & strEndCol).Borders(XlBordersIndex.xlEdgeLeft).LineStyle = XlLineStyle.xlContinuous
 
-         'Color Timescale
-         DrawSheet.Range(strStartCol & ResourceStrings3.StringTable.[Get](1814) & strEndCol).Interior.Color = ColorToBgr(_dateScaler.BackColor)
+            'Color Timescale
+            DrawSheet.Range(strStartCol & ResourceStrings3.StringTable.[Get](1814) & strEndCol).Interior.Color = ColorToBgr(_dateScaler.BackColor)
 
-         'Draw Borders
-         DrawSheet.Range(ResourceStrings3.StringTable.[Get](1946) & DataRowStart.ToString & ResourceStrings3.StringTable.[Get](1814) & strEndCol).BorderAround(XlLineStyle.xlContinuous, XlBorderWeight.xlMedium, XlColorIndex.xlColorIndexAutomatic)
+            'Draw Borders
+            DrawSheet.Range(ResourceStrings3.StringTable.[Get](1946) & DataRowStart.ToString & ResourceStrings3.StringTable.[Get](1814) & strEndCol).BorderAround(XlLineStyle.xlContinuous, XlBorderWeight.xlMedium, XlColorIndex.xlColorIndexAutomatic)
 
          End If
 
-         _caculatestyle = oldcalclevel
       Catch ex As Exception
          ' The message replaces the exception, and execution falls through to the lines that turn
          ' events and alerts back on.
          MsgBox(ResourceStrings3.StringTable.[Get](1952))
+      Finally
          _caculatestyle = oldcalclevel
       End Try
 
