@@ -34,42 +34,37 @@ Partial Public Class ExcelPlanFileWriter2
                 Dim RowName As String = _planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(count, 2, 0, 0)).Value
                 If IsNothing(RowName) = False Then
                     If RowName = "" = False Then
-                        ' All cells are read before the layout is added, so a row that fails is
-                        ' not added to the collection and is reported in the Catch.
-                        ' Column 3 holds the font name.
-                        Dim fontName As String = _planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(count, 3, 0, 0)).Value
+                        ' The layout is added only after all its cells are read, so a row that fails
+                        ' is not added to the collection and is reported in the Catch.
+                        Dim textItemLayout As New TimeItemTextLayout
+                        textItemLayout.Name = RowName
+
+                        ' RowName is reused here to hold the font name from column 3.
+                        RowName = _planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(count, 3, 0, 0)).Value
                         Dim fontsize As Integer = _planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(count, 4, 0, 0)).Value
                         ' The integer is taken as FontStyle flags, e.g. 3 = Bold (1) + Italic (2).
                         Dim textStyle As FontStyle = CType(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(count, 5, 0, 0)).Value, FontStyle)
 
+                        textItemLayout.Font = New Font(RowName, fontsize, textStyle)
                         ' An unknown colour name does not throw; FromName returns a colour with
                         ' all ARGB parts zero.
-                        Dim foreColor As Color = System.Drawing.Color.FromName(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(count, 6, 0, 0)).Value)
-                        Dim backColor As Color = System.Drawing.Color.FromName(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(count, 7, 0, 0)).Value)
+                        textItemLayout.Color = System.Drawing.Color.FromName(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(count, 6, 0, 0)).Value)
+                        textItemLayout.Backcolor = System.Drawing.Color.FromName(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(count, 7, 0, 0)).Value)
 
                         ' The cell holds a StringAlignment number: 0 Near, 1 Center, 2 Far.
-                        Dim horzAlign As StringAlignment = CType(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(count, 8, 0, 0)).Value, StringAlignment)
-                        Dim vertAlign As StringAlignment = CType(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(count, 9, 0, 0)).Value, StringAlignment)
+                        textItemLayout.HorzAlign = CType(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(count, 8, 0, 0)).Value, StringAlignment)
+                        textItemLayout.VertAlign = CType(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(count, 9, 0, 0)).Value, StringAlignment)
                         ' Any non-zero value counts as True here, while the calendar flags count
                         ' only 1 as True.
-                        Dim outsideText As Boolean = IIf(CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(count, 10, 0, 0)).Value) = 0, False, True)
+                        textItemLayout.OutsideText = IIf(CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(count, 10, 0, 0)).Value) = 0, False, True)
                         Dim bufX As Integer = _planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(count, 11, 0, 0)).Value
                         Dim bufY As Integer = _planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(count, 12, 0, 0)).Value
                         Dim bufW As Integer = _planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(count, 13, 0, 0)).Value
                         Dim bufH As Integer = _planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(count, 14, 0, 0)).Value
-                        Dim textFont As Font = New Font(fontName, fontsize, textStyle)
-
-                        Dim textItemLayout As TimeItemTextLayout = _planDraw.TimeItemTextLayouts.Add
-                        textItemLayout.Name = RowName
-                        textItemLayout.Font = textFont
-                        textItemLayout.Color = foreColor
-                        textItemLayout.Backcolor = backColor
-                        textItemLayout.HorzAlign = horzAlign
-                        textItemLayout.VertAlign = vertAlign
-                        textItemLayout.OutsideText = outsideText
                         ' The four cells are only carried in a Rectangle as X, Y, width and
                         ' height; no drawing area is implied.
                         textItemLayout.Padding = New Rectangle(bufX, bufY, bufW, bufH)
+                        _planDraw.TimeItemTextLayouts.Add(textItemLayout)
 
                     End If
                 End If
