@@ -5,7 +5,7 @@
     Inherits System.Collections.CollectionBase
     ''' <summary>
     ''' Latest starts at year 1 and earliest at 9999, so the first real item compared replaces each.
-    ''' They are set only here, so each calculation compares against items kept from earlier ones.
+    ''' InitializeTimeItems sets them so again at the start of each calculation.
     ''' </summary>
     Sub New()
         mTimeItemLinks = New TimeItemRelations
@@ -432,8 +432,8 @@
                 CType(allTimeItems(i), TimeItem).TimeItemFFloat = CType(allTimeItems(i), TimeItem).TimeItemTFloat
             End If
         Next
-        ' Year 1 is the constructor's sentinel end. It is still present only when no item has been
-        ' compared since construction, and in that case the project dates stay unchanged.
+        ' Year 1 is the sentinel end. It is still present only when no item has been compared in
+        ' this calculation, and in that case the project dates stay unchanged.
         If Me.mLatestItem.TimeItemEEndTime <> New Date(1, 1, 1) Then
             Me.mProjectStartTime = Me.mEarliestItem.TimeItemEStarTime
             ' The project end is the latest item's late end, not its early end.
@@ -450,6 +450,10 @@
     ''' </summary>
     Private Sub InitializeTimeItems(ByVal rows As GanttRows)
         Dim j As Integer
+        mLatestItem = New TimeItem(Nothing)
+        mLatestItem.TimeItemEEndTime = New Date(1, 1, 1)
+        mEarliestItem = New TimeItem(Nothing)
+        mEarliestItem.TimeItemEStarTime = New Date(9999, 1, 1)
         For j = 0 To rows.Count - 1
             Select Case rows(j).TimeItemType
                 Case TimeItemTypeEnum.NormalTimeItem

@@ -195,4 +195,20 @@ Public Class RulesTests
         Assert.Equal("sa", again.GetValue("Other", "User"))
         Assert.StartsWith("; settings", again.Contents)
     End Sub
+
+    ''' <summary>A recalculation after the latest-ending and earliest-starting row is removed takes the project dates and end items' late ends from the rows left.</summary>
+    <Fact>
+    Public Sub Recalculation_AfterTheLatestRowIsRemoved_ForgetsIt()
+        Dim rows As New GanttRows()
+        Dim a As TimeItem = Row(rows, "2024-01-02", "2024-01-03")
+        Dim b As TimeItem = Row(rows, "2024-01-04", "2024-01-05")
+        Dim gone As TimeItem = Row(rows, "2024-01-01", "2024-02-01")
+        rows.TimeItemLinks.AddLink(a, b, TimeItemLinkStyle.StopToStart)
+        rows.TimeCalculate_noCalendar()
+        rows.Remove(gone)
+        rows.TimeCalculate_noCalendar()
+        Assert.Equal(b.TimeItemEEndTime, b.TimeItemLEndTime)
+        Assert.Equal(D("2024-01-02"), rows.ProjectStartTime)
+        Assert.Equal(b.TimeItemEEndTime, rows.ProjectEndTime)
+    End Sub
 End Class
