@@ -344,6 +344,12 @@
             End If
         Next
 
+        ' Every row is compared again first, as the forward pass may have moved the row picked in
+        ' InitializeTimeItems earlier, or later for the earliest one.
+        For i = 0 To Me.Count - 1
+            Me.mLatestItem = IIf(Me.mLatestItem.TimeItemEEndTime > Me.Item(i).TimeItemEEndTime, Me.mLatestItem, Me.Item(i))
+            Me.mEarliestItem = IIf(Me.mEarliestItem.TimeItemEStarTime < Me.Item(i).TimeItemEStarTime, Me.mEarliestItem, Me.Item(i))
+        Next
         ' Widens the latest and earliest items using link endpoints after the forward pass has
         ' moved them. On a tie the endpoint wins.
         For i = 0 To Me.mTimeItemLinks.Count - 1

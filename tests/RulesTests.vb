@@ -211,4 +211,18 @@ Public Class RulesTests
         Assert.Equal(D("2024-01-02"), rows.ProjectStartTime)
         Assert.Equal(b.TimeItemEEndTime, rows.ProjectEndTime)
     End Sub
+
+    ''' <summary>An unlinked row that ends after a linked row which the forward pass moved earlier gives the project end.</summary>
+    <Fact>
+    Public Sub ProjectEnd_IsTheLatestRowAfterTheForwardPass()
+        Dim rows As New GanttRows()
+        Dim a As TimeItem = Row(rows, "2024-01-01", "2024-01-02")
+        Dim moved As TimeItem = Row(rows, "2024-01-15", "2024-01-20")
+        Row(rows, "2024-01-03", "2024-01-10")
+        rows.TimeItemLinks.AddLink(a, moved, TimeItemLinkStyle.StopToStart)
+        rows.TimeCalculate_noCalendar()
+        Assert.Equal(D("2024-01-07 00:00:01"), moved.TimeItemEEndTime)
+        Assert.Equal(D("2024-01-10"), moved.TimeItemLEndTime)
+        Assert.Equal(D("2024-01-10"), rows.ProjectEndTime)
+    End Sub
 End Class
