@@ -452,7 +452,7 @@ Public Class TimeItemSet
             Dim item2 As TimeItem = Me.planDraw.ExcelGanttRows.GetTimeItemFormKey(targetkey)
             If item2 Is Nothing = False Then
                 Dim link As TimeItemRelation
-                link = New TimeItemRelation(Me.planDraw.ExcelGanttRows.TimeItemLinks, Me.TimeItem, item2, CType(style, ExcelPlanModule.TimeItemStyle))
+                link = New TimeItemRelation(Me.planDraw.ExcelGanttRows.TimeItemLinks, Me.TimeItem, item2, style)
                 Dim a As String = Me.planDraw.ExcelGanttRows.TimeItemLinks.ValidateLink(Me.TimeItem, item2, style)
                 Return a
             Else

@@ -526,7 +526,7 @@ Public Class TimeItemRelation
     ''' <summary>
     ''' The style is applied after the base constructor has stored the owner and both ends.
     ''' </summary>
-    Public Sub New(ByVal owner As TimeItemRelations, ByVal aStart As TimeItem, ByVal aTarget As TimeItem, ByVal aLinkStyle As TimeItemStyle)
+    Public Sub New(ByVal owner As TimeItemRelations, ByVal aStart As TimeItem, ByVal aTarget As TimeItem, ByVal aLinkStyle As TimeItemLinkStyle)
         Me.New(owner, aStart, aTarget)
         _TimeItemLinkStyle = aLinkStyle
     End Sub
