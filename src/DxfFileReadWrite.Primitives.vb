@@ -312,13 +312,15 @@ Partial Public Class DxfFileReadWrite
                 NLeft = Left + (Right - Left - LetterColumnNumber * LetterTableSize.Height * LetterWidthSpace)
         End Select
 
+        ' NTop is the top edge of the letter block; row n's letter sits on the bottom of its cell,
+        ' n cells below it.
         Select Case Vr
             Case StringAlignment.Near
-                NTop = Top - LetterTableSize.Height * LetterHeightSpace
+                NTop = Top
             Case StringAlignment.Center
                 NTop = Top - (Top - Bottom - LetterRowNumber * LetterTableSize.Height * LetterHeightSpace) / 2
             Case StringAlignment.Far
-                NTop = Bottom
+                NTop = Bottom + LetterRowNumber * LetterTableSize.Height * LetterHeightSpace
         End Select
 
         For LetterColumn As Integer = 1 To LetterColumnNumber

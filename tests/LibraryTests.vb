@@ -103,4 +103,37 @@ Public Class LibraryTests
         Assert.Contains("Key=kept", ini)
         Assert.Contains("DatabaseType=MSSQLServer", ini)
     End Sub
+
+    ''' <summary>
+    ''' DXF wrapped text (one letter a cell 1.4 letter heights square, each column filled top down)
+    ''' keeps its letters inside the box: top alignment starts the first cell at the box's top, bottom
+    ''' alignment ends the last row's cell at its bottom. The draw is one that refused a plain workbook.
+    ''' </summary>
+    <Theory>
+    <InlineData(Drawing.StringAlignment.Near)>
+    <InlineData(Drawing.StringAlignment.Far)>
+    Public Sub DxfWrappedText_StaysInsideItsBox(vr As Drawing.StringAlignment)
+        Dim draw As ExcelPlanDraw
+        Using d As New DialogCloser()
+            draw = New ExcelPlanDraw(ExcelPlanAddin.Access.AddInAccessor.ThisAddIn.Application.Workbooks.Add())
+        End Using
+        draw.LegendRef(0, 5) = "100"
+        Dim file As String = TempFile("plan.dxf")
+        Dim dxf As New DxfFileReadWrite(draw, file) With {.Canvas = Drawing.Graphics.FromImage(New Drawing.Bitmap(1, 1))}
+        Dim doc As New netDxf.DxfDocument()
+        GetType(DxfFileReadWrite).GetField("_document", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(dxf, doc)
+        GetType(DxfFileReadWrite).GetMethod("DrawWrappedText", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(dxf, {0.0F, 100.0F, 50.0F, 0.0F, Drawing.StringAlignment.Near, vr, "ABCDEF", New Drawing.Font("Arial", 10), Drawing.Color.Black, New netDxf.Tables.Layer("t")})
+        doc.Save(file, False)
+        ' Each letter's insertion y (group 20) and height (group 40), from the ENTITIES section.
+        Dim lines As String() = IO.File.ReadAllLines(file)
+        Dim ys As New List(Of Double), h As Double
+        For i As Integer = Array.IndexOf(lines, "ENTITIES") + 1 To lines.Length - 2 Step 2
+            If lines(i).Trim() = "20" Then ys.Add(Double.Parse(lines(i + 1), Globalization.CultureInfo.InvariantCulture))
+            If lines(i).Trim() = "40" Then h = Double.Parse(lines(i + 1), Globalization.CultureInfo.InvariantCulture)
+        Next
+        Assert.Equal(6, ys.Count)
+        Assert.InRange(ys.Min(), 0.0, 100.0 - h)
+        Assert.InRange(ys.Max(), 0.0, 100.0 - h)
+        If vr = Drawing.StringAlignment.Near Then Assert.Equal(100.0, ys(0) + 1.4 * h, 3) Else Assert.Equal(0.0, ys.Min(), 3)
+    End Sub
 End Class
