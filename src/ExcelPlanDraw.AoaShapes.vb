@@ -31,9 +31,10 @@ Partial Public Class ExcelPlanDraw
                     If layoutstyle.ImageLayout = 0 Then
                         cellImage.Save(tmpimagePath)
                     Else
-                        ' Tiling builds a bitmap one pixel per point, as wide as the span and as
-                        ' high as the line. AddPicture then places it at the same size in points.
-                        Dim V As New System.Drawing.Bitmap(CInt(tx2 - tx1), CInt(layoutstyle.LineWidth))
+                        ' Tiling builds a bitmap one pixel per point, as wide as the span (at least
+                        ' one pixel, as a zero-length span is drawn too) and as high as the line.
+                        ' AddPicture then places it at the span's size in points.
+                        Dim V As New System.Drawing.Bitmap(Math.Max(CInt(tx2 - tx1), 1), CInt(layoutstyle.LineWidth))
                         Dim G As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(V)
                         ' Scales each tile so the image height fits LineWidth, keeping its aspect
                         ' ratio.

@@ -152,4 +152,28 @@ Public Class AddInTests
         Assert.Equal(1, draw.ExcelGanttRows.TimeItemLinks.Count)
         Assert.Equal(TimeItemLinkStyle.StopToStart, draw.ExcelGanttRows.TimeItemLinks.GetTimeItemLinkStyle(b, a))
     End Sub
+
+    ''' <summary>
+    ''' An AOA activity drawn as a tiled picture with equal start and end (nothing left between the
+    ''' node trims) is still placed, as a stretched one is. The draw is one that refused a plain
+    ''' workbook, with a fresh sheet as its AOA sheet.
+    ''' </summary>
+    <Fact>
+    Public Sub AoaTiledPictureLine_WithEqualEndsIsPlaced()
+        Dim wb As Workbook = fx.App.Workbooks.Add()
+        Try
+            Dim draw As ExcelPlanDraw
+            Using d As New DialogCloser()
+                draw = New ExcelPlanDraw(fx.App.Workbooks.Add())
+            End Using
+            draw.AOAworkSheet = Microsoft.Office.Tools.Excel.Worksheet.GetVstoObject(CType(wb.ActiveSheet, Worksheet))
+            Dim style As AOATimeItemStyle = draw.AOAPlan.AOATimeItemStyles(0)
+            style.LineType = AOALineShape.Picture
+            style.ImageLayout = 1
+            GetType(ExcelPlanDraw).GetMethod("DrawLineItem", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(draw, {style, New Drawing.Bitmap(20, 10), 100.0F, 100.0F, 50.0F, False})
+            Assert.Equal(Microsoft.Office.Core.MsoShapeType.msoPicture, draw.AOAworkSheet.Shapes.Item(1).Type)
+        Finally
+            wb.Close(False)
+        End Try
+    End Sub
 End Class
