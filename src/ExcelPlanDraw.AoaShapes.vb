@@ -221,6 +221,12 @@ Partial Public Class ExcelPlanDraw
                         Else
                             s.Fill.ForeColor.RGB = RGB(255, 255, 255)
                         End If
+                        ' A picture has no text frame, so the label goes on a clear text box laid
+                        ' over it, as a milestone's number does.
+                        s = AOAworkSheet.Shapes.AddTextbox(Microsoft.Office.Core.MsoTextOrientation.msoTextOrientationHorizontal, s.Left, s.Top, s.Width, s.Height)
+                        s.Name = "$Line"
+                        s.Fill.Transparency = 1
+                        s.Line.Visible = Microsoft.Office.Core.MsoTriState.msoFalse
 
                         s.TextFrame.MarginTop = 0
                         s.TextFrame.MarginLeft = 0

@@ -176,4 +176,30 @@ Public Class AddInTests
             wb.Close(False)
         End Try
     End Sub
+
+    ''' <summary>
+    ''' An AOA image node keeps its picture and carries its label on a clear text box laid over it,
+    ''' as a picture has no text frame in Excel.
+    ''' </summary>
+    <Fact>
+    Public Sub AoaImageNode_CarriesItsLabelOnATextBoxOverThePicture()
+        Dim wb As Workbook = fx.App.Workbooks.Add()
+        Try
+            Dim draw As ExcelPlanDraw
+            Using d As New DialogCloser()
+                draw = New ExcelPlanDraw(fx.App.Workbooks.Add())
+            End Using
+            draw.AOAworkSheet = Microsoft.Office.Tools.Excel.Worksheet.GetVstoObject(CType(wb.ActiveSheet, Worksheet))
+            draw.AOAPlan.ItemPointStyle.Image = New Drawing.Bitmap(20, 10)
+            draw.AOAPlan.ItemPointStyle.TextFont = New Drawing.Font("Arial", 8)
+            draw.AOAPlan.ItemPointStyle.Region = New Drawing.Point(20, 20)
+            GetType(ExcelPlanDraw).GetMethod("DrawPointItem", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(draw, {Nothing, ShapeComboBox.AOAPointShape.PUBImage, 100, 50, "7"})
+            Dim shapes As List(Of Shape) = draw.AOAworkSheet.Shapes.Cast(Of Shape)().ToList()
+            Assert.Equal({Microsoft.Office.Core.MsoShapeType.msoPicture, Microsoft.Office.Core.MsoShapeType.msoTextBox}, shapes.Select(Function(s) s.Type).ToArray())
+            Assert.Equal({"", "7"}, shapes.Select(Function(s) s.TextFrame.Characters().Text).ToArray())
+            Assert.Equal({90.0F, 40.0F, 20.0F, 20.0F}, {shapes(1).Left, shapes(1).Top, shapes(1).Width, shapes(1).Height})
+        Finally
+            wb.Close(False)
+        End Try
+    End Sub
 End Class
