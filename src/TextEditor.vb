@@ -189,7 +189,11 @@ Public Class TextEditor
     Dim mVertAlign As StringAlignment = StringAlignment.Center
     Dim mHorzAlign As StringAlignment = StringAlignment.Center
 
-    Public Overrides Property Font() As Font
+    ''' <summary>
+    ''' The font being edited. It shadows the form's own Font, which the dialog and its controls
+    ''' keep for showing themselves.
+    ''' </summary>
+    Public Shadows Property Font() As Font
         Get
             Return mFont
         End Get

@@ -202,4 +202,18 @@ Public Class AddInTests
             wb.Close(False)
         End Try
     End Sub
+
+    ''' <summary>
+    ''' The text style dialog holds the font that it edits (here a large one) apart from its own: the
+    ''' dialog and its controls keep the form's font.
+    ''' </summary>
+    <Fact>
+    Public Sub TextEditor_EditsAFontWithoutShowingItselfInIt()
+        Using editor As New TextEditor()
+            Dim own As Single = CType(editor, Windows.Forms.Form).Font.Size
+            editor.Font = New Drawing.Font("Arial", 48)
+            Assert.Equal(48.0F, editor.Font.Size)
+            Assert.Equal({own, own}, {CType(editor, Windows.Forms.Form).Font.Size, editor.OKButton.Font.Size})
+        End Using
+    End Sub
 End Class
