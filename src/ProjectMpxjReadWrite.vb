@@ -285,11 +285,10 @@ Partial Public Class ProjectMpxjReadWrite
 
         Dim cn As java.sql.Connection
         Dim props As java.util.Properties = New java.util.Properties()
-        props.setProperty("driver", "com.microsoft.sqlserver.jdbc.SQLServerDriver")
-        props.setProperty("user", "sa")
-        props.setProperty("password", "YOUR_DB_PASSWORD")
-        ' Here _filename carries the server part of the JDBC URL, not a file path.
-        cn = java.sql.DriverManager.getConnection("jdbc:sqlserver://" + _filename, props)
+        ' Here _filename is the SQLite file chosen in the Primavera database dialog. It is
+        ' opened read-only and, as SQLite has no accounts, without a login.
+        props.setProperty("readOnly", "true")
+        cn = java.sql.DriverManager.getConnection("jdbc:sqlite:" + _filename, props)
         Try
             PrimaveraNetReader.setProjectID(selectedProjectID)
             PrimaveraNetReader.setConnection(cn)

@@ -136,4 +136,38 @@ Public Class LibraryTests
         Assert.InRange(ys.Max(), 0.0, 100.0 - h)
         If vr = Drawing.StringAlignment.Near Then Assert.Equal(100.0, ys(0) + 1.4 * h, 3) Else Assert.Equal(0.0, ys.Min(), 3)
     End Sub
+
+    ''' <summary>
+    ''' The Primavera import of a SQLite file (the dialog's SQLite choice) opens that file, with no
+    ''' login, and hands its tasks on to the plan, which without a plan ends in Writeintoplan's
+    ''' message.
+    ''' </summary>
+    <Fact>
+    Public Sub PrimaveraSqliteImport_ReadsTheChosenFile()
+        Dim db As String = TempFile("p6.db3")
+        SQLitePCL.raw.SetProvider(New SQLitePCL.SQLite3Provider_e_sqlite3())
+        Using cn As New Microsoft.Data.Sqlite.SqliteConnection("Data Source=" & db)
+            cn.Open()
+            Using cmd = cn.CreateCommand()
+                cmd.CommandText = "CREATE TABLE PROJECT (proj_id INTEGER, proj_short_name TEXT);" &
+                    "CREATE TABLE PROJWBS (wbs_id INTEGER, proj_id INTEGER, parent_wbs_id INTEGER, wbs_short_name TEXT, wbs_name TEXT, seq_num INTEGER, proj_node_flag TEXT);" &
+                    "CREATE TABLE TASK (task_id INTEGER, proj_id INTEGER, wbs_id INTEGER, task_code TEXT, task_name TEXT, task_type TEXT, phys_complete_pct REAL, act_start_date TEXT, act_end_date TEXT, restart_date TEXT, reend_date TEXT, early_start_date TEXT, early_end_date TEXT, target_start_date TEXT, target_end_date TEXT, cstr_type TEXT, cstr_date TEXT);" &
+                    "CREATE TABLE TASKPRED (task_id INTEGER, pred_task_id INTEGER, proj_id INTEGER, pred_type TEXT, lag_hr_cnt REAL);" &
+                    "INSERT INTO PROJECT VALUES (1, 'BRG');" &
+                    "INSERT INTO TASK (task_id, proj_id, task_code, task_name, target_start_date, target_end_date) VALUES (5, 1, 'A10', 'Pour the slab', '2024-01-02 08:00', '2024-01-05 17:00');"
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+        Microsoft.Data.Sqlite.SqliteConnection.ClearAllPools()
+        java.sql.DriverManager.registerDriver(New org.sqlite.JDBC)
+
+        Dim reader As New ProjectMpxjReadWrite(ExcelPlanModule.GetActiveExcelPlanDraw(), db)
+        reader.ProjectType = ProjectMpxjReadWrite.EnumProjectType.PrimaveraSqlite
+        Using d As New DialogCloser()
+            reader.ReadProject()
+            Assert.Equal("Writeintoplan", Assert.Single(d.Dialogs).Caption)
+        End Using
+        Dim tasks As java.util.List = GetType(ProjectMpxjReadWrite).GetField("plane", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(reader)
+        Assert.Equal({"Pour the slab"}, tasks.toArray().Select(Function(t) CStr(t.getName())).ToArray())
+    End Sub
 End Class
