@@ -90,7 +90,7 @@ Partial Public Class ExcelPlanFileWriter2
         End Try
 
         Dim tt1 As String
-        Dim tt1r() As String
+        Dim tt1r() As String = {}
         Dim timeitemtext As TimeItemText
         Try
             tt1 = _planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 19, 0, 0)).Value
