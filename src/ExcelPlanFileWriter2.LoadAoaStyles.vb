@@ -70,19 +70,23 @@ Partial Public Class ExcelPlanFileWriter2
         End Try
 
         Try
-            ' sAOARowNum keeps its previous value when the Match above fails. The reads that
-            ' follow this Try then use the row found for the previous style.
+            ' sAOARowNum is 0 when the Match above fails, and each later style sets it back to 0
+            ' before its own Match. A read of row 0 addresses no cell and so keeps the target's
+            ' value, and the two unwrapped reads below are skipped.
             _planDraw.AOAPlan.AOATimeItemStyles(0).BackgrandColor = CType(Color.FromName(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 15, 0, 0)).Value), Color)
         Catch ex As Exception
 
         End Try
 
 
-        ' This read is not wrapped in a Try. A cell that cannot convert to an integer raises out
-        ' of the method, and none of the later styles, node, grid or layout settings are read.
-        _planDraw.AOAPlan.AOATimeItemStyles(0).BackgrandHatch = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 16, 0, 0)).Value)
+        ' This read is not wrapped in a Try. A cell of a found row that cannot convert to an
+        ' integer raises out of the method, and none of the later styles, node, grid or layout
+        ' settings are read.
+        If sAOARowNum > 0 Then
+            _planDraw.AOAPlan.AOATimeItemStyles(0).BackgrandHatch = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 16, 0, 0)).Value)
 
-        _planDraw.AOAPlan.AOATimeItemStyles(0).ImageLayout = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 17, 0, 0)).Value)
+            _planDraw.AOAPlan.AOATimeItemStyles(0).ImageLayout = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 17, 0, 0)).Value)
+        End If
         Try
             _planDraw.AOAPlan.AOATimeItemStyles(0).BackImage = ExcelPlanModule.FromBase64String(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 18, 0, 0)).Value)
         Catch ex As Exception
@@ -121,6 +125,7 @@ Partial Public Class ExcelPlanFileWriter2
         Try
             ' Style 1 reads no font columns G to K, and the same holds for style 5. Their text
             ' font and color are left unchanged here.
+            sAOARowNum = 0
             sAOARowNum = _planDraw.excelapp.WorksheetFunction.Match(rwt.GetResString(rwt.SSN.DummyWorkItem), _planDraw.InteropSheet.Range(rwt.GetResString(rwt.SSN.TitleCol)), 0)
             _planDraw.AOAPlan.AOATimeItemStyles(1).LineType = CInt(_planDraw.InteropSheet.Range("B" & sAOARowNum.ToString).Value)
             _planDraw.AOAPlan.AOATimeItemStyles(1).LineWidth = CSng(_planDraw.InteropSheet.Range("C" & sAOARowNum.ToString).Value)
@@ -139,8 +144,10 @@ Partial Public Class ExcelPlanFileWriter2
         Catch ex As Exception
 
         End Try
-        _planDraw.AOAPlan.AOATimeItemStyles(1).BackgrandHatch = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 16, 0, 0)).Value)
-        _planDraw.AOAPlan.AOATimeItemStyles(1).ImageLayout = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 17, 0, 0)).Value)
+        If sAOARowNum > 0 Then
+            _planDraw.AOAPlan.AOATimeItemStyles(1).BackgrandHatch = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 16, 0, 0)).Value)
+            _planDraw.AOAPlan.AOATimeItemStyles(1).ImageLayout = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 17, 0, 0)).Value)
+        End If
         Try
             _planDraw.AOAPlan.AOATimeItemStyles(1).BackImage = ExcelPlanModule.FromBase64String(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 18, 0, 0)).Value)
         Catch ex As Exception
@@ -148,6 +155,7 @@ Partial Public Class ExcelPlanFileWriter2
         End Try
 
         Try
+            sAOARowNum = 0
             sAOARowNum = _planDraw.excelapp.WorksheetFunction.Match(rwt.GetResString(rwt.SSN.VirtualWorkItem), _planDraw.InteropSheet.Range(rwt.GetResString(rwt.SSN.TitleCol)), 0)
             _planDraw.AOAPlan.AOATimeItemStyles(2).LineType = CInt(_planDraw.InteropSheet.Range("B" & sAOARowNum.ToString).Value)
             _planDraw.AOAPlan.AOATimeItemStyles(2).LineWidth = CSng(_planDraw.InteropSheet.Range("C" & sAOARowNum.ToString).Value)
@@ -186,8 +194,10 @@ Partial Public Class ExcelPlanFileWriter2
 
         End Try
 
-        _planDraw.AOAPlan.AOATimeItemStyles(2).BackgrandHatch = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 16, 0, 0)).Value)
-        _planDraw.AOAPlan.AOATimeItemStyles(2).ImageLayout = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 17, 0, 0)).Value)
+        If sAOARowNum > 0 Then
+            _planDraw.AOAPlan.AOATimeItemStyles(2).BackgrandHatch = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 16, 0, 0)).Value)
+            _planDraw.AOAPlan.AOATimeItemStyles(2).ImageLayout = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 17, 0, 0)).Value)
+        End If
 
         Try
             _planDraw.AOAPlan.AOATimeItemStyles(2).BackImage = ExcelPlanModule.FromBase64String(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 18, 0, 0)).Value)
@@ -196,6 +206,7 @@ Partial Public Class ExcelPlanFileWriter2
         End Try
 
         Try
+            sAOARowNum = 0
             sAOARowNum = _planDraw.excelapp.WorksheetFunction.Match(rwt.GetResString(rwt.SSN.TheoryWorkItem), _planDraw.InteropSheet.Range(rwt.GetResString(rwt.SSN.TitleCol)), 0)
             _planDraw.AOAPlan.AOATimeItemStyles(3).LineType = CInt(_planDraw.InteropSheet.Range("B" & sAOARowNum.ToString).Value)
             _planDraw.AOAPlan.AOATimeItemStyles(3).LineWidth = CSng(_planDraw.InteropSheet.Range("C" & sAOARowNum.ToString).Value)
@@ -235,8 +246,10 @@ Partial Public Class ExcelPlanFileWriter2
         Catch ex As Exception
 
         End Try
-        _planDraw.AOAPlan.AOATimeItemStyles(3).BackgrandHatch = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 16, 0, 0)).Value)
-        _planDraw.AOAPlan.AOATimeItemStyles(3).ImageLayout = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 17, 0, 0)).Value)
+        If sAOARowNum > 0 Then
+            _planDraw.AOAPlan.AOATimeItemStyles(3).BackgrandHatch = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 16, 0, 0)).Value)
+            _planDraw.AOAPlan.AOATimeItemStyles(3).ImageLayout = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 17, 0, 0)).Value)
+        End If
         Try
             _planDraw.AOAPlan.AOATimeItemStyles(3).BackImage = ExcelPlanModule.FromBase64String(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 18, 0, 0)).Value)
         Catch ex As Exception
@@ -259,6 +272,7 @@ Partial Public Class ExcelPlanFileWriter2
 
         Try
 
+            sAOARowNum = 0
             sAOARowNum = _planDraw.excelapp.WorksheetFunction.Match(rwt.GetResString(1102), _planDraw.InteropSheet.Range(rwt.GetResString(rwt.SSN.TitleCol)), 0)
             _planDraw.AOAPlan.AOATimeItemStyles(5).LineType = CInt(_planDraw.InteropSheet.Range("B" & sAOARowNum.ToString).Value)
             _planDraw.AOAPlan.AOATimeItemStyles(5).LineWidth = CSng(_planDraw.InteropSheet.Range("C" & sAOARowNum.ToString).Value)
@@ -277,8 +291,10 @@ Partial Public Class ExcelPlanFileWriter2
         Catch ex As Exception
 
         End Try
-        _planDraw.AOAPlan.AOATimeItemStyles(5).BackgrandHatch = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 16, 0, 0)).Value)
-        _planDraw.AOAPlan.AOATimeItemStyles(5).ImageLayout = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 17, 0, 0)).Value)
+        If sAOARowNum > 0 Then
+            _planDraw.AOAPlan.AOATimeItemStyles(5).BackgrandHatch = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 16, 0, 0)).Value)
+            _planDraw.AOAPlan.AOATimeItemStyles(5).ImageLayout = CInt(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 17, 0, 0)).Value)
+        End If
         Try
             _planDraw.AOAPlan.AOATimeItemStyles(5).BackImage = ExcelPlanModule.FromBase64String(_planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(sAOARowNum, 18, 0, 0)).Value)
         Catch ex As Exception
@@ -287,6 +303,7 @@ Partial Public Class ExcelPlanFileWriter2
 
 
         Try
+            sAOARowNum = 0
             sAOARowNum = _planDraw.excelapp.WorksheetFunction.Match(rwt.GetResString(7001), _planDraw.InteropSheet.Range(rwt.GetResString(rwt.SSN.TitleCol)), 0)
             _planDraw.AOAPlan.ItemPointStyle.LineWidth = CSng(_planDraw.InteropSheet.Range("C" & sAOARowNum.ToString).Value)
             _planDraw.AOAPlan.ItemPointStyle.LineStyle = CInt(_planDraw.InteropSheet.Range("D" & sAOARowNum.ToString).Value)

@@ -216,4 +216,29 @@ Public Class AddInTests
             Assert.Equal({own, own}, {CType(editor, Windows.Forms.Form).Font.Size, editor.OKButton.Font.Size})
         End Using
     End Sub
+
+    ''' <summary>
+    ''' Loading the AOA styles from a settings sheet whose titles are not found keeps the styles as
+    ''' they were and reads on: the later blocks show their messages and the eight text layouts
+    ''' are added.
+    ''' </summary>
+    <Fact>
+    Public Sub AoaStyles_WithoutTheirTitles_ReadOnToTheLaterSettings()
+        Dim draw As ExcelPlanDraw
+        Using d As New DialogCloser()
+            draw = New ExcelPlanDraw(fx.App.Workbooks.Add())
+        End Using
+        Dim wb As Workbook = fx.App.Workbooks.Add()
+        Try
+            draw.ExcelApp = fx.App
+            draw.InteropSheet = CType(wb.ActiveSheet, Worksheet)
+            Using d As New DialogCloser()
+                GetType(ExcelPlanFileWriter2).GetMethod("LoadAoaPlanStyles", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(New ExcelPlanFileWriter2(draw), Nothing)
+                Assert.Equal(4, d.Messages.Count)
+            End Using
+            Assert.Equal(8, draw.AOAClassref.Count)
+        Finally
+            wb.Close(False)
+        End Try
+    End Sub
 End Class
