@@ -82,7 +82,7 @@ Partial Public Class ExcelPlanFileWriter
         _planDraw.InteropSheet.Range(RowColToExcelRange(lastrowindex, 13)).Value = _planDraw.DateScaler.DayShowStyle
 
         Dim lastrowindex1 As Integer
-        lastrowindex1 = _planDraw.ExcelApp.WorksheetFunction.Match("周结构设置", _planDraw.InteropSheet.Range("C1:C2000"), 0)
+        lastrowindex1 = _planDraw.ExcelApp.WorksheetFunction.Match("周结构设置", _planDraw.InteropSheet.Range("A1:A2000"), 0)
         Dim shownum() As Integer = _planDraw.DateScaler.VisibleDays
         For i As Integer = 1 To 7
             _planDraw.InteropSheet.Range(RowColToExcelRange(lastrowindex1, i + 1)).Value = 0
@@ -106,7 +106,7 @@ Partial Public Class ExcelPlanFileWriter
         Try
             ' This section is optional: if its label is missing or a write fails, the error is
             ' swallowed and whatever was written so far stays.
-            lastrowindex1 = _planDraw.ExcelApp.WorksheetFunction.Match("背景颜色设置", _planDraw.InteropSheet.Range("C1:C2000"), 0)
+            lastrowindex1 = _planDraw.ExcelApp.WorksheetFunction.Match("背景颜色设置", _planDraw.InteropSheet.Range("A1:A2000"), 0)
             If _planDraw.DateScaler.IsDrawBackcolor Then
                 _planDraw.InteropSheet.Range(RowColToExcelRange(lastrowindex1, 2)).Value = _true
             Else
@@ -127,14 +127,15 @@ Partial Public Class ExcelPlanFileWriter
         End Try
 
         Dim lastrowindex2 As Integer
-        lastrowindex2 = _planDraw.ExcelApp.WorksheetFunction.Match("样式类别名称", _planDraw.InteropSheet.Range("C1:C2000"), 0)
+        lastrowindex2 = _planDraw.ExcelApp.WorksheetFunction.Match("样式类别名称", _planDraw.InteropSheet.Range("A1:A2000"), 0)
         Dim lastrowindex3 As Integer
-        lastrowindex3 = _planDraw.ExcelApp.WorksheetFunction.Match("样式类别名称结尾", _planDraw.InteropSheet.Range("C1:C2000"), 0)
+        lastrowindex3 = _planDraw.ExcelApp.WorksheetFunction.Match("样式类别名称结尾", _planDraw.InteropSheet.Range("A1:A2000"), 0)
 
-        _planDraw.InteropSheet.Range(RowColToExcelRange(lastrowindex2 + 3, 2, lastrowindex3, 26)).Clear()
+        _planDraw.InteropSheet.Range(RowColToExcelRange(lastrowindex2, 2, lastrowindex3, 26)).Clear()
         Dim itemlayouts As String
-        ' The row count is capped by the distance between the two marker rows. With markers at
-        ' rows 40 and 60 and 25 layouts, i runs 0..20 and the remaining layouts are not written.
+        ' The layouts fill the rows from the start label through the end label, the span cleared
+        ' above; the labels sit in column A, so no layout overwrites them. With markers at rows 40
+        ' and 60 and 25 layouts, i runs 0..20 and the remaining layouts are not written.
         For i As Integer = 0 To Math.Min(lastrowindex3 - lastrowindex2, _planDraw.TimeItemLayouts.Count - 1)
             _planDraw.InteropSheet.Range(RowColToExcelRange(lastrowindex2 + i, 2)).Value = _planDraw.TimeItemLayouts(i)._name
 
@@ -177,7 +178,7 @@ Partial Public Class ExcelPlanFileWriter
         itemlayouts = ""
         Try
             Dim i As Integer
-            lastrowindex1 = _planDraw.ExcelApp.WorksheetFunction.Match("外部聚类字列表", _planDraw.InteropSheet.Range("C1:C2000"), 0)
+            lastrowindex1 = _planDraw.ExcelApp.WorksheetFunction.Match("外部聚类字列表", _planDraw.InteropSheet.Range("A1:A2000"), 0)
             ' After this loop i equals Length - 1, so the last element is appended without a
             ' trailing separator; {3, 5, 7} becomes "3->5->7". An empty or Nothing array throws
             ' here, the Catch swallows it, and neither list is written.

@@ -241,4 +241,45 @@ Public Class AddInTests
             wb.Close(False)
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Saving through the older-format settings writer: its section labels sit in column A and each
+    ''' section's values from column B on the label's row; the bar layouts fill the rows from the
+    ''' layout label through its end label, a later save with fewer layouts clears the rows left
+    ''' over, and the labels stay for the next save. The save stops afterwards at the style rows,
+    ''' which it finds by hidden labels.
+    ''' </summary>
+    <Fact>
+    Public Sub OldFormatSettingsWriter_KeepsItsLabelsAndClearsUnusedLayoutRows()
+        Dim draw As ExcelPlanDraw
+        Using d As New DialogCloser()
+            draw = New ExcelPlanDraw(fx.App.Workbooks.Add())
+        End Using
+        Dim wb As Workbook = fx.App.Workbooks.Add()
+        Try
+            Dim ws As Worksheet = CType(wb.ActiveSheet, Worksheet)
+            draw.InteropSheet = ws
+            draw.ExcelApp = fx.App
+            Dim names As Object = GetType(Workbook).GetField("NameList", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(wb)
+            names.GetType().GetMethod("AddInternal", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(names, {"是否绘制链接线", ws.Range("Z1"), Nothing})
+            Dim labels() As String = {"时间单位比例缩放系数", "时间单位后缀", "周结构设置", "背景颜色设置", "样式类别名称", Nothing, Nothing, "样式类别名称结尾", "外部聚类字列表"}
+            For r As Integer = 0 To labels.Length - 1
+                ws.Range("A" & (10 + r)).Value = labels(r)
+            Next
+            For n As Integer = 0 To 5
+                draw.TimeItemLayouts.Add()._name = "L" & n
+            Next
+            Dim writer As New ExcelPlanFileWriter(draw)
+            For Each kept As Integer In {6, 1}
+                While draw.TimeItemLayouts.Count > kept
+                    draw.TimeItemLayouts.RemoveAt(kept)
+                End While
+                Assert.Contains("WriteStylesToSheet", Assert.ThrowsAny(Of Exception)(Sub() writer.WriteInfo()).StackTrace)
+                Assert.Equal(labels, Enumerable.Range(10, labels.Length).Select(Function(r) CStr(ws.Range("A" & r).Value)).ToArray())
+            Next
+            Assert.Equal({"L0", Nothing, Nothing, Nothing}, Enumerable.Range(14, 4).Select(Function(r) CStr(ws.Range("B" & r).Value)).ToArray())
+        Finally
+            wb.Close(False)
+        End Try
+    End Sub
 End Class
