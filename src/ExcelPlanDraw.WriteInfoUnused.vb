@@ -135,10 +135,9 @@ Partial Public Class ExcelPlanDraw
         '资源区域
         In_worksheet = ExcelApp.WorksheetFunction.Match("ResourceRow", InteropSheet.Range(ResourceStrings4.ResourceLookup.Get(826)), 0)
         Dim In_worksheet_EndRow As Integer = ExcelApp.WorksheetFunction.Match("ResourceEndRow", InteropSheet.Range(ResourceStrings4.ResourceLookup.Get(826)), 0)
-        ' Clear also removes cell fills, which hold the colours written below. Clearing starts
-        ' three rows down, so rows not overwritten within the first three resource rows keep their
-        ' old content.
-        InteropSheet.Range(RowColToExcelRange(In_worksheet + 3, 2, In_worksheet_EndRow, 26)).Clear()
+        ' Clear also removes cell fills, which hold the colours written below. It covers the rows
+        ' the layouts go to, from the start row through the end row, so none keeps old content.
+        InteropSheet.Range(RowColToExcelRange(In_worksheet, 2, In_worksheet_EndRow, 26)).Clear()
 
         ' At most EndRow - Row + 1 layouts are written, one per row. With ResourceRow 20,
         ' ResourceEndRow 25 and ten layouts, only the first six are written, to rows 20 to 25.

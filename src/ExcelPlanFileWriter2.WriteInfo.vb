@@ -131,9 +131,10 @@ Partial Public Class ExcelPlanFileWriter2
         Dim row1 As Integer = ExcelPlanModule.GetRowFromMatchString(Me._planDraw.InteropSheet, "[时标项]")
         Dim row2 As Integer = ExcelPlanModule.GetRowFromMatchString(Me._planDraw.InteropSheet, "[时间行定义-结束]")
 
-        ' Clears values and formats from three rows below the marker through the end-marker row,
-        ' in columns 2 to 26. Stale layouts and fill colours inside that span do not survive.
-        Me._planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(row1 + 3, 2, row2, 26)).Clear()
+        ' Clears values and formats from the marker row through the end-marker row, in columns 2
+        ' to 26, the rows the layouts go to below. Stale layouts and fill colours do not survive;
+        ' the markers in column A stay.
+        Me._planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(row1, 2, row2, 26)).Clear()
 
         ' At most row2 - row1 + 1 layouts are written, and any beyond that are dropped. For
         ' example, row1 = 10, row2 = 15 and 8 layouts writes indexes 0 to 5 into rows 10 to 15.
