@@ -180,19 +180,19 @@ Partial Public Class ExcelPlanFileWriter
             Dim i As Integer
             lastrowindex1 = _planDraw.ExcelApp.WorksheetFunction.Match("外部聚类字列表", _planDraw.InteropSheet.Range("A1:A2000"), 0)
             ' After this loop i equals Length - 1, so the last element is appended without a
-            ' trailing separator; {3, 5, 7} becomes "3->5->7". An empty or Nothing array throws
-            ' here, the Catch swallows it, and neither list is written.
+            ' trailing separator; {3, 5, 7} becomes "3->5->7". An empty array writes an empty
+            ' list; a Nothing array throws here and the Catch swallows it.
             For i = 0 To _planDraw.outwordcol.Length - 2
                 itemlayouts = itemlayouts + _planDraw.outwordcol(i).ToString + "->"
             Next
-            itemlayouts = itemlayouts + _planDraw.outwordcol(i).ToString
+            If _planDraw.outwordcol.Length > 0 Then itemlayouts = itemlayouts + _planDraw.outwordcol(i).ToString
             _planDraw.InteropSheet.Range(RowColToExcelRange(lastrowindex1, 2)).Value = itemlayouts
 
             itemlayouts = ""
             For i = 0 To _planDraw.outcadcol.Length - 2
                 itemlayouts = itemlayouts + _planDraw.outcadcol(i).ToString + "->"
             Next
-            itemlayouts = itemlayouts + _planDraw.outcadcol(i).ToString
+            If _planDraw.outcadcol.Length > 0 Then itemlayouts = itemlayouts + _planDraw.outcadcol(i).ToString
             _planDraw.InteropSheet.Range(RowColToExcelRange(lastrowindex1, 3)).Value = itemlayouts
         Catch
 

@@ -197,19 +197,19 @@ Partial Public Class ExcelPlanFileWriter2
             Dim row As Integer = ExcelPlanModule.GetRowFromMatchString(Me._planDraw.InteropSheet, "[输出内容]")
             Dim i As Integer
             ' When the loop ends, i equals Length - 1, so the last element is appended without a
-            ' separator. For example, {3, 5, 7} gives 3, sep, 5, sep, 7. An empty array leaves i
-            ' at 0, the element access throws, and the Catch skips both columns.
+            ' separator. For example, {3, 5, 7} gives 3, sep, 5, sep, 7. An empty array gives an
+            ' empty list.
             For i = 0 To Me._planDraw.outwordcol.Length - 2
                 str = str + Me._planDraw.outwordcol(i).ToString + ResourceStrings3.StringTable.Get(1614)
             Next
-            str = str + Me._planDraw.outwordcol(i).ToString
+            If Me._planDraw.outwordcol.Length > 0 Then str = str + Me._planDraw.outwordcol(i).ToString
             Me._planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(row, 2, 0, 0)).Value = str
 
             str = ""
             For i = 0 To Me._planDraw.outcadcol.Length - 2
                 str = str + Me._planDraw.outcadcol(i).ToString + ResourceStrings3.StringTable.Get(1614)
             Next
-            str = str + Me._planDraw.outcadcol(i).ToString
+            If Me._planDraw.outcadcol.Length > 0 Then str = str + Me._planDraw.outcadcol(i).ToString
             Me._planDraw.InteropSheet.Range(ExcelPlanModule.RowColToExcelRange(row, 3, 0, 0)).Value = str
         Catch ex As Exception
 

@@ -246,8 +246,9 @@ Public Class AddInTests
     ''' Saving through the older-format settings writer: its section labels sit in column A and each
     ''' section's values from column B on the label's row; the bar layouts fill the rows from the
     ''' layout label through its end label, a later save with fewer layouts clears the rows left
-    ''' over, and the labels stay for the next save. The save stops afterwards at the style rows,
-    ''' which it finds by hidden labels.
+    ''' over, and the labels stay for the next save; with no Word output column chosen the CAD
+    ''' output columns are still written. The save stops afterwards at the style rows, which it
+    ''' finds by hidden labels.
     ''' </summary>
     <Fact>
     Public Sub OldFormatSettingsWriter_KeepsItsLabelsAndClearsUnusedLayoutRows()
@@ -269,6 +270,9 @@ Public Class AddInTests
             For n As Integer = 0 To 5
                 draw.TimeItemLayouts.Add()._name = "L" & n
             Next
+            ws.Range("B18:C18").Value = "1"
+            draw.outwordcol = {}
+            draw.outcadcol = {2, 4}
             Dim writer As New ExcelPlanFileWriter(draw)
             For Each kept As Integer In {6, 1}
                 While draw.TimeItemLayouts.Count > kept
@@ -278,6 +282,7 @@ Public Class AddInTests
                 Assert.Equal(labels, Enumerable.Range(10, labels.Length).Select(Function(r) CStr(ws.Range("A" & r).Value)).ToArray())
             Next
             Assert.Equal({"L0", Nothing, Nothing, Nothing}, Enumerable.Range(14, 4).Select(Function(r) CStr(ws.Range("B" & r).Value)).ToArray())
+            Assert.Equal({"", "2->4"}, {ws.Range("B18").Text, ws.Range("C18").Text})
         Finally
             wb.Close(False)
         End Try
