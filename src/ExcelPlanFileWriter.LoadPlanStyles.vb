@@ -316,10 +316,10 @@ Partial Public Class ExcelPlanFileWriter
                 _planDraw.AOAClassref.Add(New TimeItemTextLayout)
             Next
             For scalestyleCount = 0 To 7
-                ' Rows are found by exact text "AOAScaleStyle0" to "AOAScaleStyle7" in column B.
-                ' If any of the eight is missing, the loop stops there and later scale styles keep
-                ' their blank layouts.
-                readrowpos = CInt(_planDraw.ExcelApp.WorksheetFunction.Match("AOAScaleStyle" & scalestyleCount.ToString, _planDraw.InteropSheet.Range("B:B"), 0))
+                ' Rows are found by exact text "AOAScaleStyle0" to "AOAScaleStyle7" in column A;
+                ' the values follow from column B. If any of the eight is missing, the loop stops
+                ' there and later scale styles keep their blank layouts.
+                readrowpos = CInt(_planDraw.ExcelApp.WorksheetFunction.Match("AOAScaleStyle" & scalestyleCount.ToString, _planDraw.InteropSheet.Range("A:A"), 0))
                 tempfaceName = CType(_planDraw.InteropSheet.Range(RowColToExcelRange(readrowpos, 2, 0, 0)).Value, String)
                 ' Converting to Integer rounds the size before it becomes Single. For example,
                 ' 10.5 becomes 10 and 11.5 becomes 12. A size of 0 or an empty cell makes New Font

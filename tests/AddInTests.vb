@@ -287,4 +287,42 @@ Public Class AddInTests
             wb.Close(False)
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Loading the older-format chart styles: each of the eight scale style rows is found by its key
+    ''' in column A and gives its font (family from column B, size, style) to the AOA class layouts.
+    ''' The groups before it are found by hidden labels and end in their own messages.
+    ''' </summary>
+    <Fact>
+    Public Sub OldFormatStyleLoader_ReadsTheScaleFontsBesideTheirKeys()
+        Dim draw As ExcelPlanDraw
+        Using d As New DialogCloser()
+            draw = New ExcelPlanDraw(fx.App.Workbooks.Add())
+        End Using
+        Dim wb As Workbook = fx.App.Workbooks.Add()
+        Try
+            Dim ws As Worksheet = CType(wb.ActiveSheet, Worksheet)
+            draw.InteropSheet = ws
+            draw.ExcelApp = fx.App
+            For n As Integer = 0 To 7
+                ws.Range("A" & (5 + n)).Value = "AOAScaleStyle" & n
+                ws.Range("B" & (5 + n)).Value = "DejaVu Serif"
+                ws.Range("C" & (5 + n)).Value = 12
+                ws.Range("D" & (5 + n)).Value = 1
+                ws.Range("E" & (5 + n)).Value = "Red"
+                ws.Range("F" & (5 + n)).Value = "White"
+            Next
+            Using d As New DialogCloser()
+                GetType(ExcelPlanFileWriter).GetMethod("LoadPlanStylesFromSheet", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(New ExcelPlanFileWriter(draw), Nothing)
+            End Using
+            Assert.Equal(8, draw.AOAClassref.Count)
+            For n As Integer = 0 To 7
+                Assert.Equal("DejaVu Serif", draw.AOAClassref(n).Font.Name)
+                Assert.Equal(12.0F, draw.AOAClassref(n).Font.Size)
+                Assert.True(draw.AOAClassref(n).Font.Bold)
+            Next
+        Finally
+            wb.Close(False)
+        End Try
+    End Sub
 End Class
