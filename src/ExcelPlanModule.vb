@@ -824,6 +824,7 @@ Public Module ExcelPlanModule
 
         filebytes = Convert.FromBase64String(base64Str)
         ms.Write(filebytes, 0, filebytes.Length)
+        ms.Position = 0
 
         Dim g As Graphics
 
