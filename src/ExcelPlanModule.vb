@@ -1182,7 +1182,7 @@ Public Module ExcelPlanModule
             myfontstyle = System.Drawing.FontStyle.Bold
         ElseIf (i = "斜体") OrElse (i = "Italic") Then
             myfontstyle = System.Drawing.FontStyle.Italic
-        ElseIf (i = Excel.XlUnderlineStyle.xlUnderlineStyleSingle) OrElse (i = Excel.XlUnderlineStyle.xlUnderlineStyleDouble) OrElse (i = Excel.XlUnderlineStyle.xlUnderlineStyleDoubleAccounting) OrElse (i = Excel.XlUnderlineStyle.xlUnderlineStyleSingleAccounting) Then
+        ElseIf (_font.Underline = Excel.XlUnderlineStyle.xlUnderlineStyleSingle) OrElse (_font.Underline = Excel.XlUnderlineStyle.xlUnderlineStyleDouble) OrElse (_font.Underline = Excel.XlUnderlineStyle.xlUnderlineStyleDoubleAccounting) OrElse (_font.Underline = Excel.XlUnderlineStyle.xlUnderlineStyleSingleAccounting) Then
             myfontstyle = System.Drawing.FontStyle.Underline
         Else
             myfontstyle = System.Drawing.FontStyle.Regular

@@ -225,4 +225,15 @@ Public Class RulesTests
         Assert.Equal(D("2024-01-10"), moved.TimeItemLEndTime)
         Assert.Equal(D("2024-01-10"), rows.ProjectEndTime)
     End Sub
+
+    ''' <summary>A cell font in bold italic is taken over, underlined or not.</summary>
+    <Theory>
+    <InlineData(False, Drawing.FontStyle.Regular)>
+    <InlineData(True, Drawing.FontStyle.Underline)>
+    Public Sub ExcelFont_InBoldItalic_BecomesANetFont(underline As Boolean, style As Drawing.FontStyle)
+        Dim font As Microsoft.Office.Interop.Excel.Font = New Microsoft.Office.Interop.Excel.Application().Workbooks.Add().ActiveSheet.Range("A1").Font
+        font.FontStyle = "Bold Italic"
+        font.Underline = underline
+        Assert.Equal(style, ExcelFont2Font(font).Style)
+    End Sub
 End Class
