@@ -1471,11 +1471,14 @@ Public Module ExcelPlanModule
                     End If
                 Next
                 If owner.DateScaler.VisibleDays.Contains(PTime.DayOfWeek) Then
-                    For d = 0 To 23
+                    For d = 0 To PTime.Hour - 1
                         If owner.DateScaler.VisibleHours.Contains(d) Then
                             numvalue = numvalue + 1
                         End If
                     Next
+                    If owner.DateScaler.VisibleHours.Contains(PTime.Hour) Then
+                        numvalue = numvalue + ((PTime.Minute) / 60)
+                    End If
                 End If
                 If numvalue < 0 Then numvalue = 0
                 Return numvalue

@@ -236,4 +236,14 @@ Public Class RulesTests
         font.Underline = underline
         Assert.Equal(style, ExcelFont2Font(font).Style)
     End Sub
+
+    ''' <summary>The RTF bar position on the hour scale counts the end day's hours up to the point's time only.</summary>
+    <Theory>
+    <InlineData("2024-05-13 20:00", "2024-05-14 08:30", 12.5F)>
+    <InlineData("2024-05-13 20:00", "2024-05-15 02:00", 30.0F)>
+    Public Sub GridNumber_OnTheHourScale_StopsAtThePointTime(start As String, at As String, position As Single)
+        Dim draw As ExcelPlanDraw = Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(ExcelPlanDraw))
+        draw.DateScaler = New DateScaler()
+        Assert.Equal(position, GetGridNumAccordTime(draw, D(start), D("2024-05-20"), D(at), TimeResolution.hours), 3)
+    End Sub
 End Class
