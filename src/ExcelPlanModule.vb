@@ -2116,21 +2116,22 @@ Public Module ExcelPlanModule
             Case CodeNumStyle.UpperEnglishName
                 If num < 1 Then Return num.ToString
                 numlist = New ArrayList
-                dividnum = num Mod 26
+                dividnum = (num - 1) Mod 26 + 1
                 If num > 26 Then
                     numlist.Add(Chr(64 + dividnum))
                 Else
                     Return Chr(64 + num).ToString
                 End If
-                dividnum = Int(num / 26) * 26
+                dividnum = num - dividnum
                 Do While True
                     If dividnum < 26 Then Exit Do
                     dividnum = Int(dividnum / 26)
                     If dividnum >= 1 And dividnum <= 26 Then
                         numlist.Add(Chr(64 + dividnum))
                     Else
-                        numlist.Add("Z"c)
+                        numlist.Add(Chr(64 + (dividnum - 1) Mod 26 + 1))
                     End If
+                    dividnum = dividnum - ((dividnum - 1) Mod 26 + 1)
 
                 Loop
                 For titem = numlist.Count - 1 To 0 Step -1
@@ -2139,21 +2140,22 @@ Public Module ExcelPlanModule
             Case CodeNumStyle.LowerEnglishName
                 If num < 1 Then Return num.ToString
                 numlist = New ArrayList
-                dividnum = num Mod 26
+                dividnum = (num - 1) Mod 26 + 1
                 If num > 26 Then
                     numlist.Add(Chr(96 + dividnum))
                 Else
                     Return Chr(96 + num).ToString
                 End If
-                dividnum = Int(num / 26) * 26
+                dividnum = num - dividnum
                 Do While True
                     If dividnum < 26 Then Exit Do
                     dividnum = Int(dividnum / 26)
                     If dividnum >= 1 And dividnum <= 26 Then
                         numlist.Add(Chr(96 + dividnum))
                     Else
-                        numlist.Add("z"c)
+                        numlist.Add(Chr(96 + (dividnum - 1) Mod 26 + 1))
                     End If
+                    dividnum = dividnum - ((dividnum - 1) Mod 26 + 1)
 
                 Loop
                 For titem = numlist.Count - 1 To 0 Step -1

@@ -246,4 +246,15 @@ Public Class RulesTests
         draw.DateScaler = New DateScaler()
         Assert.Equal(position, GetGridNumAccordTime(draw, D(start), D("2024-05-20"), D(at), TimeResolution.hours), 3)
     End Sub
+
+    ''' <summary>Letter numbering of AOA nodes counts as column names do.</summary>
+    <Theory>
+    <InlineData(52, CodeNumStyle.UpperEnglishName, "AZ")>
+    <InlineData(702, CodeNumStyle.UpperEnglishName, "ZZ")>
+    <InlineData(703, CodeNumStyle.UpperEnglishName, "AAA")>
+    <InlineData(78, CodeNumStyle.LowerEnglishName, "bz")>
+    <InlineData(731, CodeNumStyle.LowerEnglishName, "abc")>
+    Public Sub LetterNumbering_CountsAsColumnNames(num As Integer, style As CodeNumStyle, text As String)
+        Assert.Equal(text, GetSerielStringfromNum(num, style))
+    End Sub
 End Class
