@@ -1811,7 +1811,7 @@ Public Module ExcelPlanModule
 
                 End If
                 tshp.CopyPicture(Excel.XlPictureAppearance.xlScreen, Excel.XlCopyPictureFormat.xlBitmap)
-                g.DrawImage(My.Computer.Clipboard.GetImage(), x, CInt(y + height / 2 - lenoftriangle / 4), width, CInt(lenoftriangle / 1.75))
+                g.DrawImage(My.Computer.Clipboard.GetImage(), 0, CInt(height / 2 - lenoftriangle / 4), width, CInt(lenoftriangle / 1.75))
 
                 tshp.Delete()
 
@@ -1844,7 +1844,7 @@ Public Module ExcelPlanModule
 
                 tshp.CopyPicture(Excel.XlPictureAppearance.xlScreen, Excel.XlCopyPictureFormat.xlBitmap)
 
-                g.DrawImage(My.Computer.Clipboard.GetImage(), x, y, height, height)
+                g.DrawImage(My.Computer.Clipboard.GetImage(), 0, 0, height, height)
 
                 tshp.Delete()
                 tshp = tshps.AddShape(Microsoft.Office.Core.MsoAutoShapeType.msoShapeRectangle, x + width - height / 2, y, height, height)
@@ -1876,8 +1876,9 @@ Public Module ExcelPlanModule
 
                 End If
                 tshp.CopyPicture(Excel.XlPictureAppearance.xlScreen, Excel.XlCopyPictureFormat.xlBitmap)
-                g.DrawImage(My.Computer.Clipboard.GetImage(), CInt(x + width - height / 2), y, height, height)
+                g.DrawImage(My.Computer.Clipboard.GetImage(), CInt(width - height / 2), 0, height, height)
                 tshp.Delete()
+                g.Dispose()
                 Return tbit
 
             Case Is = TimeItemStyle.LineWEnd
