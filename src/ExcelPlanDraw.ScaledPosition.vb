@@ -239,6 +239,7 @@ Partial Public Class ExcelPlanDraw
                         For t = 0 To ByCheckDate.Hour - 1
                             If _dateScaler.VisibleHours.Contains(t) Then CalculateScaledPosition = CalculateScaledPosition + 1
                         Next
+                        If _dateScaler.VisibleHours.Contains(ByCheckDate.Hour) Then CalculateScaledPosition = CalculateScaledPosition + ByCheckDate.Minute / 60
                     End If
 
                     If CalculateScaledPosition < 0 Then CalculateScaledPosition = 0

@@ -77,7 +77,7 @@ Public Class RulesTests
     ''' </summary>
     <Theory>
     <InlineData(TimeResolution.hours6, "2024-05-13 18:00", "2024-05-15 06:00", 6.0F)>
-    <InlineData(TimeResolution.hours, "2024-05-13 20:00", "2024-05-15 08:00", 36.0F)>
+    <InlineData(TimeResolution.hours, "2024-05-13 20:00", "2024-05-15 08:30", 36.5F)>
     <InlineData(TimeResolution.minutes10, "2024-05-13", "2024-05-15", 288.0F)>
     Public Sub ScaledPosition_CountsTheDayInBetween(unit As TimeResolution, start As String, at As String, position As Single)
         Dim draw As ExcelPlanDraw = Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(ExcelPlanDraw))
