@@ -23,6 +23,13 @@ Public NotInheritable Class AddInFixture
         AddIn.HostShutdown()
     End Sub
 
+    ''' <summary>A draw that refused a plain workbook, its constructor's message closed, whose parts the tests call directly.</summary>
+    Friend Shared Function RefusedDraw() As ExcelPlanAddin.ExcelPlanDraw
+        Using d As New DialogCloser()
+            Return New ExcelPlanAddin.ExcelPlanDraw(ExcelPlanAddin.Access.AddInAccessor.ThisAddIn.Application.Workbooks.Add())
+        End Using
+    End Function
+
     Public ReadOnly Property Ribbon As ExcelPlanAddin.ExcelPlanRibbon
         Get
             Return ExcelPlanAddin.Access.AddInAccessor.GetRibbonHost().ExcelPlanRibbon

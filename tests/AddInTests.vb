@@ -139,10 +139,7 @@ Public Class AddInTests
     ''' </summary>
     <Fact>
     Public Sub RelationWithOnlyAKey_LinksFinishToStart()
-        Dim draw As ExcelPlanDraw
-        Using d As New DialogCloser()
-            draw = New ExcelPlanDraw(fx.App.Workbooks.Add())
-        End Using
+        Dim draw As ExcelPlanDraw = AddInFixture.RefusedDraw()
         Dim a As TimeItem = draw.ExcelGanttRows.AddNewTimeItem()
         a.TimeItemKey = "A"
         Dim b As TimeItem = draw.ExcelGanttRows.AddNewTimeItem()
@@ -162,10 +159,7 @@ Public Class AddInTests
     Public Sub AoaTiledPictureLine_WithEqualEndsIsPlaced()
         Dim wb As Workbook = fx.App.Workbooks.Add()
         Try
-            Dim draw As ExcelPlanDraw
-            Using d As New DialogCloser()
-                draw = New ExcelPlanDraw(fx.App.Workbooks.Add())
-            End Using
+            Dim draw As ExcelPlanDraw = AddInFixture.RefusedDraw()
             draw.AOAworkSheet = Microsoft.Office.Tools.Excel.Worksheet.GetVstoObject(CType(wb.ActiveSheet, Worksheet))
             Dim style As AOATimeItemStyle = draw.AOAPlan.AOATimeItemStyles(0)
             style.LineType = AOALineShape.Picture
@@ -185,10 +179,7 @@ Public Class AddInTests
     Public Sub AoaImageNode_CarriesItsLabelOnATextBoxOverThePicture()
         Dim wb As Workbook = fx.App.Workbooks.Add()
         Try
-            Dim draw As ExcelPlanDraw
-            Using d As New DialogCloser()
-                draw = New ExcelPlanDraw(fx.App.Workbooks.Add())
-            End Using
+            Dim draw As ExcelPlanDraw = AddInFixture.RefusedDraw()
             draw.AOAworkSheet = Microsoft.Office.Tools.Excel.Worksheet.GetVstoObject(CType(wb.ActiveSheet, Worksheet))
             draw.AOAPlan.ItemPointStyle.Image = New Drawing.Bitmap(20, 10)
             draw.AOAPlan.ItemPointStyle.TextFont = New Drawing.Font("Arial", 8)
@@ -224,10 +215,7 @@ Public Class AddInTests
     ''' </summary>
     <Fact>
     Public Sub AoaStyles_WithoutTheirTitles_ReadOnToTheLaterSettings()
-        Dim draw As ExcelPlanDraw
-        Using d As New DialogCloser()
-            draw = New ExcelPlanDraw(fx.App.Workbooks.Add())
-        End Using
+        Dim draw As ExcelPlanDraw = AddInFixture.RefusedDraw()
         Dim wb As Workbook = fx.App.Workbooks.Add()
         Try
             draw.ExcelApp = fx.App
@@ -252,10 +240,7 @@ Public Class AddInTests
     ''' </summary>
     <Fact>
     Public Sub OldFormatSettingsWriter_KeepsItsLabelsAndClearsUnusedLayoutRows()
-        Dim draw As ExcelPlanDraw
-        Using d As New DialogCloser()
-            draw = New ExcelPlanDraw(fx.App.Workbooks.Add())
-        End Using
+        Dim draw As ExcelPlanDraw = AddInFixture.RefusedDraw()
         Dim wb As Workbook = fx.App.Workbooks.Add()
         Try
             Dim ws As Worksheet = CType(wb.ActiveSheet, Worksheet)
@@ -295,10 +280,7 @@ Public Class AddInTests
     ''' </summary>
     <Fact>
     Public Sub OldFormatStyleLoader_ReadsTheScaleFontsBesideTheirKeys()
-        Dim draw As ExcelPlanDraw
-        Using d As New DialogCloser()
-            draw = New ExcelPlanDraw(fx.App.Workbooks.Add())
-        End Using
+        Dim draw As ExcelPlanDraw = AddInFixture.RefusedDraw()
         Dim wb As Workbook = fx.App.Workbooks.Add()
         Try
             Dim ws As Worksheet = CType(wb.ActiveSheet, Worksheet)

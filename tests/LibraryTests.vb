@@ -113,10 +113,7 @@ Public Class LibraryTests
     <InlineData(Drawing.StringAlignment.Near)>
     <InlineData(Drawing.StringAlignment.Far)>
     Public Sub DxfWrappedText_StaysInsideItsBox(vr As Drawing.StringAlignment)
-        Dim draw As ExcelPlanDraw
-        Using d As New DialogCloser()
-            draw = New ExcelPlanDraw(ExcelPlanAddin.Access.AddInAccessor.ThisAddIn.Application.Workbooks.Add())
-        End Using
+        Dim draw As ExcelPlanDraw = AddInFixture.RefusedDraw()
         draw.LegendRef(0, 5) = "100"
         Dim file As String = TempFile("plan.dxf")
         Dim dxf As New DxfFileReadWrite(draw, file) With {.Canvas = Drawing.Graphics.FromImage(New Drawing.Bitmap(1, 1))}
