@@ -2512,7 +2512,7 @@ l:
                     Sp.Y = System.Math.Max(a.Item(i).AOATimeItems.Item(j)(4), Sp.Y)
                 Next j
                 For u = i + 1 To a.Count - 1
-                    If Not a.Item(u).IsClass = "" Then
+                    If a.Item(u).IsClass Then
                         Exit For
                     End If
                     tSP = New System.Drawing.Point(Integer.MaxValue, Integer.MinValue)
