@@ -258,7 +258,7 @@ Partial Public Class ExcelPlanDraw
                         pointtext.TextFrame.Characters(Type.Missing, Type.Missing).Font.Size = _aoaCode.ItemPointStyle.TextFont.Size
                         pointtext.TextFrame.Characters(Type.Missing, Type.Missing).Font.Bold = _aoaCode.ItemPointStyle.TextFont.Bold
                         pointtext.TextFrame.Characters(Type.Missing, Type.Missing).Font.Color = ColorToBgr(_aoaCode.ItemPointStyle.TextColor)
-                        pointtext.TextFrame.Characters(Type.Missing, Type.Missing).Font.Underline = IIf(_aoaCode.ItemPointStyle.TextFont.Underline, Microsoft.Office.Core.XlUnderlineStyle.xlUnderlineStyleSingle, Microsoft.Office.Core.XlUnderlineStyle.xlUnderlineStyleNone)
+                        pointtext.TextFrame.Characters(Type.Missing, Type.Missing).Font.Underline = IIf(_aoaCode.ItemPointStyle.TextFont.Underline, Microsoft.Office.Interop.Excel.XlUnderlineStyle.xlUnderlineStyleSingle, Microsoft.Office.Interop.Excel.XlUnderlineStyle.xlUnderlineStyleNone)
                         pointtext.TextFrame.Characters(Type.Missing, Type.Missing).Font.Strikethrough = _aoaCode.ItemPointStyle.TextFont.Strikeout
                         pointtext.TextFrame.HorizontalAlignment = Microsoft.Office.Interop.Excel.XlHAlign.xlHAlignCenter
                         pointtext.TextFrame.VerticalAlignment = Microsoft.Office.Interop.Excel.XlVAlign.xlVAlignCenter

@@ -169,7 +169,7 @@ Partial Public Class ExcelPlanDraw
                     s.TextFrame.Characters().Font.Size = _aoaCode.ItemPointStyle.TextFont.Size
                     s.TextFrame.Characters().Font.Bold = _aoaCode.ItemPointStyle.TextFont.Bold
                     s.TextFrame.Characters().Font.Color = ColorToBgr(_aoaCode.ItemPointStyle.TextColor)
-                    s.TextFrame.Characters().Font.Underline = IIf(_aoaCode.ItemPointStyle.TextFont.Underline, Microsoft.Office.Core.XlUnderlineStyle.xlUnderlineStyleSingle, Microsoft.Office.Core.XlUnderlineStyle.xlUnderlineStyleNone)
+                    s.TextFrame.Characters().Font.Underline = IIf(_aoaCode.ItemPointStyle.TextFont.Underline, Microsoft.Office.Interop.Excel.XlUnderlineStyle.xlUnderlineStyleSingle, Microsoft.Office.Interop.Excel.XlUnderlineStyle.xlUnderlineStyleNone)
                     s.TextFrame.Characters().Font.Strikethrough = _aoaCode.ItemPointStyle.TextFont.Strikeout
                     s.TextFrame.HorizontalAlignment = Microsoft.Office.Interop.Excel.XlHAlign.xlHAlignCenter
                     s.TextFrame.VerticalAlignment = Microsoft.Office.Interop.Excel.XlVAlign.xlVAlignCenter
@@ -193,7 +193,7 @@ Partial Public Class ExcelPlanDraw
                     s.TextFrame.Characters().Font.Size = _aoaCode.ItemPointStyle.TextFont.Size
                     s.TextFrame.Characters().Font.Bold = _aoaCode.ItemPointStyle.TextFont.Bold
                     s.TextFrame.Characters().Font.Color = ColorToBgr(_aoaCode.ItemPointStyle.TextColor)
-                    s.TextFrame.Characters().Font.Underline = IIf(_aoaCode.ItemPointStyle.TextFont.Underline, Microsoft.Office.Core.XlUnderlineStyle.xlUnderlineStyleSingle, Microsoft.Office.Core.XlUnderlineStyle.xlUnderlineStyleNone)
+                    s.TextFrame.Characters().Font.Underline = IIf(_aoaCode.ItemPointStyle.TextFont.Underline, Microsoft.Office.Interop.Excel.XlUnderlineStyle.xlUnderlineStyleSingle, Microsoft.Office.Interop.Excel.XlUnderlineStyle.xlUnderlineStyleNone)
                     s.TextFrame.Characters().Font.Strikethrough = _aoaCode.ItemPointStyle.TextFont.Strikeout
                     s.TextFrame.HorizontalAlignment = Microsoft.Office.Interop.Excel.XlHAlign.xlHAlignCenter
                     s.TextFrame.VerticalAlignment = Microsoft.Office.Interop.Excel.XlVAlign.xlVAlignCenter
@@ -236,7 +236,7 @@ Partial Public Class ExcelPlanDraw
                         s.TextFrame.Characters().Font.Size = _aoaCode.ItemPointStyle.TextFont.Size
                         s.TextFrame.Characters().Font.Bold = _aoaCode.ItemPointStyle.TextFont.Bold
                         s.TextFrame.Characters().Font.Color = ColorToBgr(_aoaCode.ItemPointStyle.TextColor)
-                        s.TextFrame.Characters().Font.Underline = IIf(_aoaCode.ItemPointStyle.TextFont.Underline, Microsoft.Office.Core.XlUnderlineStyle.xlUnderlineStyleSingle, Microsoft.Office.Core.XlUnderlineStyle.xlUnderlineStyleNone)
+                        s.TextFrame.Characters().Font.Underline = IIf(_aoaCode.ItemPointStyle.TextFont.Underline, Microsoft.Office.Interop.Excel.XlUnderlineStyle.xlUnderlineStyleSingle, Microsoft.Office.Interop.Excel.XlUnderlineStyle.xlUnderlineStyleNone)
                         s.TextFrame.Characters().Font.Strikethrough = _aoaCode.ItemPointStyle.TextFont.Strikeout
                         s.TextFrame.HorizontalAlignment = Microsoft.Office.Interop.Excel.XlHAlign.xlHAlignCenter
                         s.TextFrame.VerticalAlignment = Microsoft.Office.Interop.Excel.XlVAlign.xlVAlignCenter

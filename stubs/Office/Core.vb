@@ -123,12 +123,6 @@ Namespace Microsoft.Office.Core
         msoPatternDiagonalCross = 54
     End Enum
 
-    ''' <summary>The add-in names Excel's underline enum through this namespace (8 sites); same values as Excel's XlUnderlineStyle.</summary>
-    Public Enum XlUnderlineStyle
-        xlUnderlineStyleNone = -4142
-        xlUnderlineStyleSingle = 2
-    End Enum
-
     Public Enum RibbonControlSize
         RibbonControlSizeRegular = 0
         RibbonControlSizeLarge = 1
