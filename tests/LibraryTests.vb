@@ -13,6 +13,21 @@ Public Class LibraryTests
         Return Path.Combine(dir, name)
     End Function
 
+    ''' <summary>A SQLite file of that name in a fresh temporary folder, made by the SQL given.</summary>
+    Private Shared Function SqliteFile(name As String, sql As String) As String
+        Dim db As String = TempFile(name)
+        SQLitePCL.raw.SetProvider(New SQLitePCL.SQLite3Provider_e_sqlite3())
+        Using cn As New Microsoft.Data.Sqlite.SqliteConnection("Data Source=" & db)
+            cn.Open()
+            Using cmd = cn.CreateCommand()
+                cmd.CommandText = sql
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+        Microsoft.Data.Sqlite.SqliteConnection.ClearAllPools()
+        Return db
+    End Function
+
     ''' <summary>
     ''' An import picks its reader by the file's extension: an MPX file named .mpx is read and its
     ''' task handed on to the plan, which without a plan ends in Writeintoplan's message; the same
@@ -47,19 +62,10 @@ Public Class LibraryTests
     ''' </summary>
     <Fact>
     Public Sub PrimaveraDatabase_LinkListsTheProjectsOfASqliteFile()
-        Dim db As String = TempFile("p6.db")
-        SQLitePCL.raw.SetProvider(New SQLitePCL.SQLite3Provider_e_sqlite3())
-        Using cn As New Microsoft.Data.Sqlite.SqliteConnection("Data Source=" & db)
-            cn.Open()
-            Using cmd = cn.CreateCommand()
-                cmd.CommandText = "CREATE TABLE PROJECT (proj_id INTEGER, proj_short_name TEXT);" &
-                    "CREATE TABLE PROJWBS (wbs_id INTEGER, proj_id INTEGER, parent_wbs_id INTEGER, wbs_short_name TEXT, wbs_name TEXT, seq_num INTEGER, proj_node_flag TEXT);" &
-                    "INSERT INTO PROJECT VALUES (2, 'TUN'), (1, 'BRG');" &
-                    "INSERT INTO PROJWBS VALUES (10, 1, NULL, 'BRG', 'Bridge', 1, 'Y'), (11, 1, 10, 'D', 'Deck', 1, 'N');"
-                cmd.ExecuteNonQuery()
-            End Using
-        End Using
-        Microsoft.Data.Sqlite.SqliteConnection.ClearAllPools()
+        Dim db As String = SqliteFile("p6.db", "CREATE TABLE PROJECT (proj_id INTEGER, proj_short_name TEXT);" &
+            "CREATE TABLE PROJWBS (wbs_id INTEGER, proj_id INTEGER, parent_wbs_id INTEGER, wbs_short_name TEXT, wbs_name TEXT, seq_num INTEGER, proj_node_flag TEXT);" &
+            "INSERT INTO PROJECT VALUES (2, 'TUN'), (1, 'BRG');" &
+            "INSERT INTO PROJWBS VALUES (10, 1, NULL, 'BRG', 'Bridge', 1, 'Y'), (11, 1, 10, 'D', 'Deck', 1, 'N');")
 
         Using form As New PrimaveraDatabase(), d As New DialogCloser()
             form.DataBaseTypeCB.SelectedItem = "SQLite"
@@ -141,21 +147,12 @@ Public Class LibraryTests
     ''' </summary>
     <Fact>
     Public Sub PrimaveraSqliteImport_ReadsTheChosenFile()
-        Dim db As String = TempFile("p6.db3")
-        SQLitePCL.raw.SetProvider(New SQLitePCL.SQLite3Provider_e_sqlite3())
-        Using cn As New Microsoft.Data.Sqlite.SqliteConnection("Data Source=" & db)
-            cn.Open()
-            Using cmd = cn.CreateCommand()
-                cmd.CommandText = "CREATE TABLE PROJECT (proj_id INTEGER, proj_short_name TEXT);" &
-                    "CREATE TABLE PROJWBS (wbs_id INTEGER, proj_id INTEGER, parent_wbs_id INTEGER, wbs_short_name TEXT, wbs_name TEXT, seq_num INTEGER, proj_node_flag TEXT);" &
-                    "CREATE TABLE TASK (task_id INTEGER, proj_id INTEGER, wbs_id INTEGER, task_code TEXT, task_name TEXT, task_type TEXT, phys_complete_pct REAL, act_start_date TEXT, act_end_date TEXT, restart_date TEXT, reend_date TEXT, early_start_date TEXT, early_end_date TEXT, target_start_date TEXT, target_end_date TEXT, cstr_type TEXT, cstr_date TEXT);" &
-                    "CREATE TABLE TASKPRED (task_id INTEGER, pred_task_id INTEGER, proj_id INTEGER, pred_type TEXT, lag_hr_cnt REAL);" &
-                    "INSERT INTO PROJECT VALUES (1, 'BRG');" &
-                    "INSERT INTO TASK (task_id, proj_id, task_code, task_name, target_start_date, target_end_date) VALUES (5, 1, 'A10', 'Pour the slab', '2024-01-02 08:00', '2024-01-05 17:00');"
-                cmd.ExecuteNonQuery()
-            End Using
-        End Using
-        Microsoft.Data.Sqlite.SqliteConnection.ClearAllPools()
+        Dim db As String = SqliteFile("p6.db3", "CREATE TABLE PROJECT (proj_id INTEGER, proj_short_name TEXT);" &
+            "CREATE TABLE PROJWBS (wbs_id INTEGER, proj_id INTEGER, parent_wbs_id INTEGER, wbs_short_name TEXT, wbs_name TEXT, seq_num INTEGER, proj_node_flag TEXT);" &
+            "CREATE TABLE TASK (task_id INTEGER, proj_id INTEGER, wbs_id INTEGER, task_code TEXT, task_name TEXT, task_type TEXT, phys_complete_pct REAL, act_start_date TEXT, act_end_date TEXT, restart_date TEXT, reend_date TEXT, early_start_date TEXT, early_end_date TEXT, target_start_date TEXT, target_end_date TEXT, cstr_type TEXT, cstr_date TEXT);" &
+            "CREATE TABLE TASKPRED (task_id INTEGER, pred_task_id INTEGER, proj_id INTEGER, pred_type TEXT, lag_hr_cnt REAL);" &
+            "INSERT INTO PROJECT VALUES (1, 'BRG');" &
+            "INSERT INTO TASK (task_id, proj_id, task_code, task_name, target_start_date, target_end_date) VALUES (5, 1, 'A10', 'Pour the slab', '2024-01-02 08:00', '2024-01-05 17:00');")
         java.sql.DriverManager.registerDriver(New org.sqlite.JDBC)
 
         Dim reader As New ProjectMpxjReadWrite(ExcelPlanModule.GetActiveExcelPlanDraw(), db)
